@@ -1,0 +1,30 @@
+Public Class BroadcastQuote
+    Private Sub New()
+    End Sub
+    ''' <summary>
+    ''' Each subscriber is invoked on its own so that one failing handler cannot stop the rest. Its
+    ''' exception is discarded.
+    ''' </summary>
+    Public Shared Sub SendMsg(ByVal quote As Alvero.YieldX.Data.CurrencyFutureQuote)
+        If Not (onMsgArrived Is Nothing) Then
+            For Each del As OnMsgArrivedDel In onMsgArrived.GetInvocationList
+                Try
+                    del.Invoke(quote)
+                Catch ex As Exception
+                End Try
+            Next
+        End If
+    End Sub
+
+    Public Delegate Sub OnMsgArrivedDel(ByVal quote As Alvero.YieldX.Data.CurrencyFutureQuote)
+    Public Shared onMsgArrived As OnMsgArrivedDel
+    Public Shared Sub ClientConnect(ByVal onMsgArrivedObj As OnMsgArrivedDel)
+        ' Combining with an empty list yields just the new handler. Removing the last handler
+        ' leaves Nothing, which SendMsg checks for.
+        onMsgArrived = [Delegate].Combine(onMsgArrived, onMsgArrivedObj)
+    End Sub
+    Public Shared Sub ClientDisconnect(ByVal onMsgArrivedObj As OnMsgArrivedDel)
+        onMsgArrived = [Delegate].Remove(onMsgArrived, onMsgArrivedObj)
+    End Sub
+
+End Class

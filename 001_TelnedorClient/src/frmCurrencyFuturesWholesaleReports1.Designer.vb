@@ -1,0 +1,124 @@
+Partial Class frmCurrencyFuturesWholesaleReports1
+    Inherits Ralmedex.Bases.BaseGridForm
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents PersistentRepository2 As DevExpress.XtraEditors.Repository.PersistentRepository
+    Friend WithEvents cmDeals As System.Windows.Forms.ContextMenu
+    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHideGroupPanel As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuShowGroupPanel As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuExpandAll As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCollapseAll As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuChangeStyle As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSaveDealsToCVS As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuRemoveAllGroups As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuRemoveAllFilters As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuRemoveAllSorting As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuBestFitColumns As System.Windows.Forms.MenuItem
+    Private WithEvents GridControl1 As DevExpress.XtraGrid.GridControl
+    Private WithEvents GridView1 As DevExpress.XtraGrid.Views.Grid.GridView
+
+    Friend WithEvents PersistentRepository1 As DevExpress.XtraEditors.Repository.PersistentRepository
+
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmCurrencyFuturesWholesaleReports1))
+        Me.GridControl1 = New DevExpress.XtraGrid.GridControl
+        Me.GridView1 = New DevExpress.XtraGrid.Views.Grid.GridView
+        Me.PersistentRepository1 = New DevExpress.XtraEditors.Repository.PersistentRepository
+        Me.PersistentRepository2 = New DevExpress.XtraEditors.Repository.PersistentRepository
+        Me.cmDeals = New System.Windows.Forms.ContextMenu
+        Me.MenuItem9 = New System.Windows.Forms.MenuItem
+        Me.mnuHideGroupPanel = New System.Windows.Forms.MenuItem
+        Me.mnuShowGroupPanel = New System.Windows.Forms.MenuItem
+        Me.MenuItem2 = New System.Windows.Forms.MenuItem
+        Me.mnuExpandAll = New System.Windows.Forms.MenuItem
+        Me.mnuCollapseAll = New System.Windows.Forms.MenuItem
+        Me.MenuItem4 = New System.Windows.Forms.MenuItem
+        Me.mnuChangeStyle = New System.Windows.Forms.MenuItem
+        Me.MenuItem1 = New System.Windows.Forms.MenuItem
+        Me.mnuSaveDealsToCVS = New System.Windows.Forms.MenuItem
+        Me.MenuItem5 = New System.Windows.Forms.MenuItem
+        Me.mnuRemoveAllGroups = New System.Windows.Forms.MenuItem
+        Me.mnuRemoveAllFilters = New System.Windows.Forms.MenuItem
+        Me.mnuRemoveAllSorting = New System.Windows.Forms.MenuItem
+        Me.mnuBestFitColumns = New System.Windows.Forms.MenuItem
+        CType(Me.GridControl1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.GridView1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'GridControl1
+        '
+        Me.GridControl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.GridControl1.Location = New System.Drawing.Point(0, 0)
+        Me.GridControl1.MainView = Me.GridView1
+        Me.GridControl1.Name = "GridControl1"
+        Me.GridControl1.Size = New System.Drawing.Size(837, 368)
+        Me.GridControl1.TabIndex = 1
+        '
+        'GridView1
+        '
+        Me.GridView1.BehaviorOptions = CType(442694, DevExpress.XtraGrid.Views.Grid.BehaviorOptionsFlags)
+        Me.GridView1.BorderStyle = CType(3, DevExpress.XtraGrid.Views.Grid.ViewBorderStyle)
+        Me.GridView1.MenuOptions = CType(1, DevExpress.XtraGrid.Views.Grid.MenuOptionsFlags)
+        Me.GridView1.VertScrollTipFieldName = Nothing
+        Me.GridView1.ViewOptions = CType(8262, DevExpress.XtraGrid.Views.Grid.ViewOptionsFlags)
+        Me.cmDeals.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem9, Me.mnuHideGroupPanel, Me.mnuShowGroupPanel, Me.MenuItem2, Me.mnuExpandAll, Me.mnuCollapseAll, Me.MenuItem4, Me.mnuChangeStyle, Me.MenuItem1, Me.mnuSaveDealsToCVS, Me.MenuItem5, Me.mnuRemoveAllGroups, Me.mnuRemoveAllFilters, Me.mnuRemoveAllSorting, Me.mnuBestFitColumns})
+        Me.MenuItem9.Index = 0
+        Me.MenuItem9.Text = "-"
+        Me.mnuHideGroupPanel.Index = 1
+        Me.mnuHideGroupPanel.Text = "Hide Group Panel"
+        Me.mnuShowGroupPanel.Index = 2
+        Me.mnuShowGroupPanel.Text = "Show Group Panel"
+        Me.MenuItem2.Index = 3
+        Me.MenuItem2.Text = "-"
+        Me.mnuExpandAll.Index = 4
+        Me.mnuExpandAll.Text = "Expand All Groups"
+        Me.mnuCollapseAll.Index = 5
+        Me.mnuCollapseAll.Text = "Collapse All Groups"
+        Me.MenuItem4.Index = 6
+        Me.MenuItem4.Text = "-"
+        Me.mnuChangeStyle.Index = 7
+        Me.mnuChangeStyle.Text = "Change Style"
+        Me.MenuItem1.Index = 8
+        Me.MenuItem1.Text = "-"
+        Me.mnuSaveDealsToCVS.Index = 9
+        Me.mnuSaveDealsToCVS.Text = "Save Deals to CVS file"
+        Me.MenuItem5.Index = 10
+        Me.MenuItem5.Text = "-"
+        Me.mnuRemoveAllGroups.Index = 11
+        Me.mnuRemoveAllGroups.Text = "Remove All Groups"
+        Me.mnuRemoveAllFilters.Index = 12
+        Me.mnuRemoveAllFilters.Text = "Remove All Filters"
+        Me.mnuRemoveAllSorting.Index = 13
+        Me.mnuRemoveAllSorting.Text = "Remove All Sorting"
+        Me.mnuBestFitColumns.Index = 14
+        Me.mnuBestFitColumns.Text = "Best Fit Columns"
+        '
+        'frmCurrencyFuturesWholesaleReports1
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(837, 368)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmCurrencyFuturesWholesaleReports1"
+        Me.Text = "Silo Auctions"
+        CType(Me.GridControl1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.GridView1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

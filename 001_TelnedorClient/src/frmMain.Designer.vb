@@ -1,0 +1,51 @@
+Partial Class frmMain
+    Inherits Ralmedex.Bases.BaseForm
+
+    Friend WithEvents mnuClients As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewClients As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuIP As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSaveSettings As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuLoadSettings As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuChangePassword As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuMTM As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuVersion As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPrintReports As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewReports As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPrintDeals As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewDeals As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPrintMTM As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewMTM As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPrintFutures As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPrintOptions As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPrintDeltas As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPrintSpreads As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewFutures As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewOptions As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewDeltas As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewSpreads As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewDealers As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuConnections As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSplits As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuImportBalances As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSelectDeals As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuMaintenance As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuShowPopups As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuMarketTicker As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDealTicker As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPlugins As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCheckForUpgrades As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuNewGraphs As System.Windows.Forms.MenuItem
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents mnuDeleteAllSettings As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuLoadTemplate As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSaveTemplate As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents SaveFileDialog2 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents mnuUnmatchedDeals As System.Windows.Forms.MenuItem
+End Class

@@ -1,0 +1,74 @@
+Partial Class frmStoplossOrders
+    Inherits Ralmedex.Bases.BaseListViewForm
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Friend WithEvents cmOrders As System.Windows.Forms.ContextMenu
+    Friend WithEvents mnuSuspendOrder As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSuspendAllOrders As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuExit As System.Windows.Forms.MenuItem
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmStoplossOrders))
+        Me.cmOrders = New System.Windows.Forms.ContextMenu
+        Me.mnuSuspendOrder = New System.Windows.Forms.MenuItem
+        Me.mnuSuspendAllOrders = New System.Windows.Forms.MenuItem
+        Me.MenuItem2 = New System.Windows.Forms.MenuItem
+        Me.mnuExit = New System.Windows.Forms.MenuItem
+        Me.SuspendLayout()
+        '
+        'lv
+        '
+        Me.lv.Size = New System.Drawing.Size(512, 165)
+        '
+        'cmOrders
+        '
+        Me.cmOrders.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSuspendOrder, Me.mnuSuspendAllOrders, Me.MenuItem2, Me.mnuExit})
+        '
+        'mnuSuspendOrder
+        '
+        Me.mnuSuspendOrder.Index = 0
+        Me.mnuSuspendOrder.Text = "Suspend StoplossOrder"
+        '
+        'mnuSuspendAllOrders
+        '
+        Me.mnuSuspendAllOrders.Index = 1
+        Me.mnuSuspendAllOrders.Text = "Suspend All Orders"
+        '
+        'MenuItem2
+        '
+        Me.MenuItem2.Index = 2
+        Me.MenuItem2.Text = "-"
+        '
+        'mnuExit
+        '
+        Me.mnuExit.Index = 3
+        Me.mnuExit.Text = "Exit"
+        '
+        'frmStoplossOrders
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(512, 165)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmStoplossOrders"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = "Stoploss Orders"
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

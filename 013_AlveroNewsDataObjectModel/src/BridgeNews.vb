@@ -1,0 +1,31 @@
+Imports Alvero.Broadcast
+
+<Serializable()> Public Class BridgeNews
+    Inherits News
+    Implements IBroadcast
+
+    ''' <summary>
+    ''' Always 204, and assignments are ignored.
+    ''' </summary>
+    Public Shadows Property MessageNumber() As Byte Implements IBroadcast.MessageNumber
+        Get
+            Return 204
+        End Get
+        Set(ByVal Value As Byte)
+        End Set
+    End Property
+
+    Public Shadows Function Serialize() As Byte() Implements Alvero.Broadcast.IBroadcast.Serialize
+        ' Copies 204 into the base field that the header writes. A call through a News or
+        ' ISocketMessage reference skips this step and writes the base value instead.
+        MyBase.MessageNumber = Me.MessageNumber
+        Return MyBase.Serialize()
+    End Function
+
+    Public ReadOnly Property Code() As Byte Implements IBroadcast.Code
+        Get
+            Return 204
+        End Get
+    End Property
+
+End Class
