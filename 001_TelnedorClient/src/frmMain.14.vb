@@ -189,7 +189,7 @@ Partial Public Class frmMain
         Select Case type
             Case Alvero.IP.ClientEventType.DataReceived
                 WorkBuffer(CType(e, Alvero.IP.DataReceivedEventArgs).Data, CType(e, Alvero.IP.DataReceivedEventArgs).Nr)
-            Case Alvero.IP.ClientEventType.OnDisconnected
+            Case Alvero.IP.ClientEventType.Disconnected
                 StopKeepAliveTimer()
                 m_InInit = True
                 Me.BeginInvoke(New EmptyInvoker(AddressOf Me.UpdateConnected))

@@ -412,3 +412,13 @@ Message = msg;
 }
 }
 }
+
+namespace Alvero.IP {
+    public enum ClientEventType {
+        DataReceived,
+        Disconnected,
+        PacketReceived,
+        SocketError,
+        InfoMessage
+    }
+}

@@ -101,6 +101,8 @@ namespace Alvero.Messaging.Compression
             msg.BodyType = message.BodyType;
 
             // BodyStreamへセットする
+            // A new Message has no body stream under Mono, so one is given before the write.
+            msg.BodyStream = new MemoryStream();
             msg.BodyStream.Write(dByte, 0, dByte.Length);
 
             // Rewind so the wrapped formatter reads from the start of the inflated body.

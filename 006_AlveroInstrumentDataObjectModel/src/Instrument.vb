@@ -111,7 +111,7 @@ End Enum
         Return cmp
     End Function
 
-    Public Function Serialize() As Byte()
+    Public Function Serialize() As Byte() Implements ISocketMessage.Serialize
         Dim buf() As Byte
         Dim stm As New MemoryStream
         Dim writer As New BinaryWriter(stm)
@@ -170,7 +170,7 @@ End Enum
         Return buf
     End Function
 
-    Public Sub Deserialize(ByVal buf() As Byte)
+    Public Sub Deserialize(ByVal buf() As Byte) Implements ISocketMessage.Deserialize
         Dim stm As New MemoryStream(buf)
         Dim reader As New BinaryReader(stm)
         Dim rstm As MemoryStream

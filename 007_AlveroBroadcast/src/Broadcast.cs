@@ -112,6 +112,14 @@ namespace Alvero.Broadcast {
     public interface IBroadcast
     {
         byte Code { get; }
+        byte MessageNumber { get; set; }
+        byte[] Serialize();
+    }
+
+    public enum BroadcastCode : byte
+    {
+        Stock = 202,
+        StockFastFeed = 203
     }
 
     public interface IReceiver

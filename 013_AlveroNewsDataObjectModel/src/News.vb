@@ -94,7 +94,7 @@ Imports Alvero.Services.Protocol
         Return sendPack
     End Function
 
-    Public Sub Deserialize(ByVal buf() As Byte)
+    Public Sub Deserialize(ByVal buf() As Byte) Implements ISocketMessage.Deserialize
         Dim mStream As New MemoryStream(buf)
         Dim bReader As New BinaryReader(mStream)
 
@@ -139,7 +139,7 @@ Imports Alvero.Services.Protocol
     End Function
 
     Private _Length As Integer
-    Public Property Length() As System.Int32
+    Public Property Length() As System.Int32 Implements ISocketMessage.Length
         Get
             Return _Length
         End Get
@@ -148,13 +148,13 @@ Imports Alvero.Services.Protocol
         End Set
     End Property
 
-    Public ReadOnly Property Compressed() As Boolean
+    Public ReadOnly Property Compressed() As Boolean Implements ISocketMessage.Compressed
         Get
             Return True
         End Get
     End Property
 
-    Public ReadOnly Property Encrypted() As Boolean
+    Public ReadOnly Property Encrypted() As Boolean Implements ISocketMessage.Encrypted
         Get
             Return False
         End Get
