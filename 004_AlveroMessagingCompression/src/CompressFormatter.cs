@@ -6,6 +6,7 @@ using System.Text;
 using System.Messaging;
 using System.IO;
 using System.IO.Compression;
+using System.Xml;
 
 namespace Alvero.Messaging.Compression
 {
@@ -107,6 +108,19 @@ namespace Alvero.Messaging.Compression
 
             // Rewind so the wrapped formatter reads from the start of the inflated body.
             msg.BodyStream.Position = 0;
+
+            // Mono's XmlMessageFormatter tries its target types one after another on the same
+            // stream without rewinding it, so only its first type can be read: the type whose
+            // name the root element carries is handed on alone.
+            XmlMessageFormatter xmlFormatter = m_BaseFormatter as XmlMessageFormatter;
+            if (xmlFormatter != null)
+            {
+                XmlReader root = XmlReader.Create(new MemoryStream(dByte));
+                root.MoveToContent();
+                Type type = Array.Find(xmlFormatter.TargetTypes, t => t.Name == root.LocalName);
+                if (type != null)
+                    return new XmlMessageFormatter(new Type[] { type }).Read(msg);
+            }
 
             // 内部のフォーマッタで逆シリアル化する
             return m_BaseFormatter.Read(msg);
