@@ -2,7 +2,7 @@
 ''' Plain field holder. ContractGroup here holds a String, not a ContractGroup instance.
 ''' </summary>
 Public Class ContractClass
-    Public common As String
+    Public Name As String
     Public NRE() As Double
     Public IMR As Double
     Public Delta As Double

@@ -3,7 +3,7 @@
 ''' AdjustedNRE and UnadjustedNRE start as Nothing.
 ''' </summary>
 Public Class ContractGroup
-    Public Name As String
+    Public GroupName As String
     Public PRE() As Double
     Public MinPRE As Double
     Public MinPREPosition As Integer

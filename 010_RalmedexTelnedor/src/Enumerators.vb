@@ -6,6 +6,7 @@ Public Enum Action
 	Insert
 	Update
 	Delete
+	Add = Insert
 End Enum
 
 Public Enum UserTypes As Byte
@@ -28,12 +29,17 @@ Public Enum ParamType As Byte
 	GreaterThan = 2
 	LessEqualThan = 3
 	GreaterEqualThan = 4
+	[String] = 5
+	Text = [String]
+	Date_ = 6
+	DateTime = 7
 End Enum
 
 Public Enum SystemType As Byte
 	FinancialFutures = 1
 	AgriFutures = 3
 	YieldXFutures = 4
+	Financial = FinancialFutures
 End Enum
 
 Public Enum Exchange As Byte
@@ -57,6 +63,34 @@ Public Enum ContractTypes As Byte
 	Split = 9
 	SpotAgri = 10
 	CurrencyFuture = 11
+	Derivative = 12
+	Security = 13
+	Warrants = 14
+	Spread_Option = 15
+	' Other names the client uses for the types above.
+	Futures = Future
+	Options = [Option]
+	Spreads = Spread
+	Deltas = Delta
+	DeltaFutures = Delta
+	EquityFutures = EquityFuture
+	EquityOptions = EquityOption
+	EquityFutureDelta = Delta
+	Strategy = Split
+	[Single] = Split
+	Spots = SpotAgri
+	IndividualFutures = CurrencyFuture
+	[Call] = [Option]
+	Put = [Option]
+	CallOption = [Option]
+	PutOption = [Option]
+	PutCall_Future = [Option]
+	Delta_Future = Delta
+	Spread_Future = Spread
+	Equity_Future = EquityFuture
+	Equity_PutCall_Future = EquityOption
+	Equity_Delta_Future = EquityDelta
+	Equity_Spread_Future = EquitySpread
 End Enum
 
 ''' <summary>
@@ -159,6 +193,9 @@ Public Enum RequestFileType As Byte
 	Position
 	Deal
 	Contract
+	TraderFile
+	PositionFile = Position
+	ContractFile = Contract
 End Enum
 
 Public Enum ReportType As Byte

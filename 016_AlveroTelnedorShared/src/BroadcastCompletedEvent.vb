@@ -22,4 +22,5 @@ Public Enum CompletedEventID As Byte
     ''' Set to 7, past EventID's range of 1 to 6, so the two enums never share a value.
     ''' </summary>
     GetInstrumentListCompleted = 7
+    GraphList
 End Enum

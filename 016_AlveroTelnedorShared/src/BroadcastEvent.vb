@@ -28,4 +28,12 @@ Public Enum EventID As Byte
     SelectChartDataArrived
     PlaceOrder
     GetInstrumentList
+    ContractList
+    CalculateRule
+    ' Other names the client and the chart use for the events above.
+    Graphs = ContractList
+    OpenGraph = SelectChartData
+    GraphSelectionReceived = SelectChartDataArrived
+    DatabaseChanged = SelectChartDataArrived
+    NewOrder = PlaceOrder
 End Enum

@@ -26,4 +26,8 @@ Public Enum BroadcastID As Byte
     Chart = 1
     Deal
     Depth
+    Graph
+    Account
+    Inquiry
+    LastDate
 End Enum
