@@ -31,7 +31,7 @@ Public Class NewsViewer
         End Set
     End Property
 
-    Public Sub UpdateData(ByVal data As Broadcast.IBroadcast)
+    Public Sub UpdateData(ByVal data As Broadcast.IBroadcast) Implements IPluginUpdate.UpdateData
         _loading = True
 
         Dim n As NewsData.ObjectModel.News = CType(data, NewsData.ObjectModel.News)
@@ -76,7 +76,7 @@ Public Class NewsViewer
         lv.EndUpdate()
     End Sub
 
-    Public Function Init() As InitData Implements IPlugin.Init
+    Public Function Init() As InitData Implements IPluginUpdate.Init
         _BroadcasterDelegate = New Alvero.Broadcast.Broadcaster.OnMsgArrivedDel(AddressOf onMsgArrived)
         Broadcast.Broadcaster.AddListener(_BroadcasterDelegate)
 

@@ -43,7 +43,7 @@ Partial Public Class InstrumentViewer1
 
 #Region " Init "
 
-    Public Function Init() As Interfaces.InitData
+    Public Function Init() As Interfaces.InitData Implements IPluginUpdate.Init
         _BroadcasterDelegate = New Broadcast.Broadcaster.OnMsgArrivedDel(AddressOf Me.onMsgArrived)
         Broadcast.Broadcaster.AddListener(_BroadcasterDelegate)
         Dim i As Interfaces.InitData = New Interfaces.InitData
@@ -243,11 +243,12 @@ Partial Public Class InstrumentViewer1
                 ' Every 100 ms, clears the highlight of each cell whose reset time has passed.
                 ' _modifying is set so the change event raised by restoring the colour does not
                 ' re-queue the cell.
-                For Each key As ResetItem In _resetList.Values
+                For Each entry As DictionaryEntry In New Hashtable(_resetList)
+                    Dim key As ResetItem = CType(entry.Value, ResetItem)
                     If Now >= key.resetTime Then
                         _modifying = True
                         key.subItem.BackColor = Color.White
-                        _resetList.Remove(key)
+                        _resetList.Remove(entry.Key)
                         _modifying = False
                     End If
                 Next
