@@ -562,6 +562,36 @@ Public Class BufferFactory
 
 #End Region
 
+    ''' <summary>
+    ''' The mirror of GetTradeHistoryBuffer: the first trade in full, then each later one as the
+    ''' seconds since the one before, a direction byte (1 up or equal, 2 down), the price move and
+    ''' the quantity.
+    ''' </summary>
+    Private Shared Function GetTradeHistoryListObject(ByVal data As Byte()) As TradeHistoryList
+        Dim reader As New Alvero.Serialization.Fast.SerializationReader(Alvero.Compression.QuickCompression.Decompress(data))
+        Dim objs As New TradeHistoryList
+        Dim decplaces As Integer = reader.ReadOptimizedInt32
+        objs.Symbol = reader.ReadStringDirect
+        Dim lastTrade As TradeHistory = Nothing
+        While reader.BaseStream.Position < reader.BaseStream.Length
+            Dim obj As New TradeHistory
+            If lastTrade Is Nothing Then
+                obj.Time = New DateTime(reader.ReadInt64)
+                obj.Price = CSng(System.Math.Round(reader.ReadOptimizedDecimal, decplaces))
+            Else
+                obj.Time = lastTrade.Time.AddSeconds(reader.ReadOptimizedInt32)
+                Dim direction As Byte = reader.ReadByte
+                Dim move As Single = CSng(System.Math.Round(reader.ReadOptimizedDecimal, decplaces))
+                obj.Price = If(direction = 1, lastTrade.Price + move, lastTrade.Price - move)
+            End If
+            obj.Qty = reader.ReadOptimizedInt32
+            objs.Add(obj)
+            lastTrade = obj
+        End While
+        reader.Close()
+        Return objs
+    End Function
+
     Private Shared Function GetGraphObject(ByVal data As Byte()) As Graph
         Dim reader As New Alvero.Serialization.Fast.SerializationReader(data)
         Dim decplaces As Short = CShort(reader.ReadOptimizedInt32)

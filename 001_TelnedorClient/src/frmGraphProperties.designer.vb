@@ -3,6 +3,179 @@ Partial Class frmGraphProperties
 
 #Region " Windows Form Designer generated code "
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        MyBase.Dispose(disposing)
+    End Sub
+
+    ''' <summary>The chart settings this dialog edits.</summary>
+    Private _Settings As New Ralmedex.Bases.IsolatedSettings("Graph Properties.dro")
+
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents lbVolumeColor As System.Windows.Forms.Label
+    Friend WithEvents btnVolumeColor As System.Windows.Forms.Button
+    Friend WithEvents Label58 As System.Windows.Forms.Label
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents cbLineLineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents nudVolumeSize As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbLineColor As System.Windows.Forms.Label
+    Friend WithEvents btnLineColor As System.Windows.Forms.Button
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents nudLineLineSize As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbDCandleColor As System.Windows.Forms.Label
+    Friend WithEvents btnDCandleColor As System.Windows.Forms.Button
+    Friend WithEvents lbUCandleColor As System.Windows.Forms.Label
+    Friend WithEvents btnUCandleColor As System.Windows.Forms.Button
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents btnOK As System.Windows.Forms.Button
+    Friend WithEvents nudNoOFTicks As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents cbBB3LineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents cbBB2LineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents cbBB1LineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents nudBB3Line As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbBB3Color As System.Windows.Forms.Label
+    Friend WithEvents btnBB3Color As System.Windows.Forms.Button
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents nudBB2Line As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbBB2Color As System.Windows.Forms.Label
+    Friend WithEvents btnBB2Color As System.Windows.Forms.Button
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents nudBB1Line As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbBB1Color As System.Windows.Forms.Label
+    Friend WithEvents nudBBSD As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudBBP As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btnBB1Color As System.Windows.Forms.Button
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents cbEMA3LineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents cbEMA2LineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents cbEMA1LineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents nudEMA3Line As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbEMA3Color As System.Windows.Forms.Label
+    Friend WithEvents btnEMA3Color As System.Windows.Forms.Button
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents nudEMA2Line As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbEMA2Color As System.Windows.Forms.Label
+    Friend WithEvents btnEMA2Color As System.Windows.Forms.Button
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents nudEMA1Line As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbEMA1Color As System.Windows.Forms.Label
+    Friend WithEvents nudEMA3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudEMA2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudEMA1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btnEMA1Color As System.Windows.Forms.Button
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents cbMA3LineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents cbMA2LineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents cbMA1LineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents nudMA3Line As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbMA3Color As System.Windows.Forms.Label
+    Friend WithEvents btnMA3Color As System.Windows.Forms.Button
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents nudMA2Line As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbMA2Color As System.Windows.Forms.Label
+    Friend WithEvents btnMA2Color As System.Windows.Forms.Button
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents nudMA1Line As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbMA1Color As System.Windows.Forms.Label
+    Friend WithEvents nudMA3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudMA2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudMA1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btnMA1Color As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents cbRSIMLineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents nudRSIMLine As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbRSIMColor As System.Windows.Forms.Label
+    Friend WithEvents nudRSIM As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btnRSIMColor As System.Windows.Forms.Button
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents cbRSILineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents nudRSILine As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbRSIColor As System.Windows.Forms.Label
+    Friend WithEvents nudRSI As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btnRSIColor As System.Windows.Forms.Button
+    Friend WithEvents Label77 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents rbSE As System.Windows.Forms.RadioButton
+    Friend WithEvents rbSS As System.Windows.Forms.RadioButton
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents cbSTOC2LineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents cbSTOC1LineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents nudSTOC2Line As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbSTOC2Color As System.Windows.Forms.Label
+    Friend WithEvents btnSTOC2Color As System.Windows.Forms.Button
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents nudSTOC1Line As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbSTOC1Color As System.Windows.Forms.Label
+    Friend WithEvents nudSP As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudSD As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudSK As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btnSTOC1Color As System.Windows.Forms.Button
+    Friend WithEvents Label63 As System.Windows.Forms.Label
+    Friend WithEvents Label64 As System.Windows.Forms.Label
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents cbMACDSLineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents cbMACDLineStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents nudMACDSLine As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbMACDSColor As System.Windows.Forms.Label
+    Friend WithEvents btnMACDSColor As System.Windows.Forms.Button
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents nudMACDLine As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lbMACDColor As System.Windows.Forms.Label
+    Friend WithEvents nudMACDS As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudMACD2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudMACD1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btnMACDColor As System.Windows.Forms.Button
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents chkDoNotShowDayLines As System.Windows.Forms.CheckBox
+
+
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmGraphProperties))
         Me.TabControl1 = New System.Windows.Forms.TabControl()

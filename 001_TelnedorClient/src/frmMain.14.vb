@@ -370,7 +370,7 @@ Partial Public Class frmMain
 
     Private Sub MenuItem13_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim ac As Account = GetAccountForSAFEX("CWE78")
+        Dim ac As Ralmedex.Telnedor.Account = GetAccountForSAFEX("CWE78")
         Dim posx As Telnedor.Positions = ac.TodaysPositions
         posx.GetPositions("CWE78")
 

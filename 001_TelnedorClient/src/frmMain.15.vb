@@ -142,14 +142,14 @@ Partial Public Class frmMain
     Private Sub CancelSpotOrder(ByVal msg As Alvero.Safex.API.SpotSuspendActiveOrder)
         ' The request is serialized with GetCompressFormatterBuffer, wrapped with 242 by
         ' GetBufferFromCFB, then sent. The split request uses 243 instead.
-        Dim buff() As Byte = GetBufferFromCFB(GetCompressFormatterBuffer(Of Alvero.Safex.API.SpotSuspendActiveOrder)(msg), 242)
+        Dim buff() As Byte = GetBufferFromCFB(GetCompressFormatterBuffer(msg), 242)
         SendData(buff)
     End Sub
 #End Region
 
     Private Sub SplitAssignSpotDeal(ByVal msg As Alvero.Safex.API.SpotSplitDeal)
         ' This uses the same send path as CancelSpotOrder but with 243.
-        Dim buff() As Byte = GetBufferFromCFB(GetCompressFormatterBuffer(Of Alvero.Safex.API.SpotSplitDeal)(msg), 243)
+        Dim buff() As Byte = GetBufferFromCFB(GetCompressFormatterBuffer(msg), 243)
         SendData(buff)
     End Sub
 

@@ -110,7 +110,7 @@ Partial Public Class frmMain
             Dim frm As New frmOKOrder
             AddHandler frm.OrderOK, AddressOf OrderOK
             AddHandler frm.OrderFailed, AddressOf OrderFailed
-            Dim a As Account = GetAccountForSAFEX(pOrder.SAFEXCode)
+            Dim a As Ralmedex.Telnedor.Account = GetAccountForSAFEX(pOrder.SAFEXCode)
             If a Is Nothing Then
                 Exit Sub
             End If

@@ -33,17 +33,10 @@ Partial Public Class frmMain
 	Private m_StartTime As Int32 = 0
 
 	Private m_SaveDealsToFile As Boolean = False
-	Public WithEvents m_Reader As TelnedorClientProtocolReader
-
-	Private m_ChatForm As frmChat
-
-	Private m_ArbitrageForm As frmArbitrage
-	Private m_ArbitragesExtendedForm As frmArbitragesExtended
-	Private m_ActiveOrdersForm As ActiveOrders
-	Private m_StoplossesForm As frmStoploss
 
 
-	Private m_SpreadscapeForm As frmSpreadScape
+
+
 
 	Private m_Graphs As New Graphs
 	Private m_Contracts As New Contracts
@@ -52,7 +45,6 @@ Partial Public Class frmMain
 	Private m_Chats As New ChatMessages
 
 	Private m_Users As New Users
-	Private m_Configuration As frmConfig
 	Private m_Dealers As New TelnedorDealers
 
 	Private m_ErrorList As New ArrayList
@@ -103,7 +95,7 @@ Partial Public Class frmMain
 	Public siloOrigins As New Dictionary(Of Int32, Alvero.Safex.API.SiloCertificateOrigin)
 	Public siloGrades As New Dictionary(Of Int32, Alvero.Safex.API.SiloCertificateGrade)
 
-	Public clients As New Dictionary(Of Int32, Client)
+	Public clients As New Dictionary(Of Int32, Alvero.Safex.API.Client)
 	Public logdepthon As Boolean = True 'log depth?
 	Dim nis As New NewsInstrumentsSerializer 'Auxiliary class for data files handling
 

@@ -371,7 +371,7 @@ Partial Public Class frmMain
             Return
 
         End If
-        Dim accObj As Account = m_Users.GetAccountForSAFEX(account)
+        Dim accObj As Ralmedex.Telnedor.Account = m_Users.GetAccountForSAFEX(account)
         If accObj Is Nothing Then
             Return
         End If
@@ -477,7 +477,7 @@ Partial Public Class frmMain
             Dim buffer As Byte()
 
             Dim user As User = m_Users.GetUserForSAFEX(pOrder.Account)
-            Dim account As Account
+            Dim account As Ralmedex.Telnedor.Account
 
             If Not user Is Nothing Then
                 If Not user.CanTrade And Not (m_LoginReply.IsDealer) Then

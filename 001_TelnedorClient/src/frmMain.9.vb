@@ -139,7 +139,7 @@ Partial Public Class frmMain
                 Dim ActionMessage As Ralmedex.Telnedor.User
                 objBuffer = QuickCompression.Decompress(sw.ReadBytes(y))
                 ActionMessage = CType(GetObjectFromStream(objBuffer), Ralmedex.Telnedor.User)
-                Me.BeginInvoke(New UserInvoker((AddressOf UserReceived)), New Object() {ActionMessage})
+                Me.BeginInvoke(New UserInvoker(AddressOf UserReceived), New Object() {ActionMessage})
 
             ''Update Dealers\Update Dealer
             Case TelnedorMessage.UpdateDealersTelnedorMessageType

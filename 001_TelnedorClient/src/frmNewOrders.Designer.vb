@@ -1,4 +1,4 @@
-Partial Class frmNewOrders
+Partial Class frmOrders
     Inherits Ralmedex.Bases.BaseListViewForm
 
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -16,16 +16,18 @@ Partial Class frmNewOrders
     Friend WithEvents cmOrders As System.Windows.Forms.ContextMenu
     Friend WithEvents mnuSuspendOrder As System.Windows.Forms.MenuItem
     Friend WithEvents mnuSuspendAllOrders As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuEditOrder As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuExit As System.Windows.Forms.MenuItem
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmNewOrders))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmOrders))
         Me.cmOrders = New System.Windows.Forms.ContextMenu()
         Me.mnuSuspendOrder = New System.Windows.Forms.MenuItem()
         Me.mnuSuspendAllOrders = New System.Windows.Forms.MenuItem()
+        Me.mnuEditOrder = New System.Windows.Forms.MenuItem()
         Me.MenuItem2 = New System.Windows.Forms.MenuItem()
         Me.mnuExit = New System.Windows.Forms.MenuItem()
         Me.SuspendLayout()
@@ -36,7 +38,7 @@ Partial Class frmNewOrders
         '
         'cmOrders
         '
-        Me.cmOrders.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSuspendOrder, Me.mnuSuspendAllOrders, Me.MenuItem2, Me.mnuExit})
+        Me.cmOrders.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSuspendOrder, Me.mnuSuspendAllOrders, Me.mnuEditOrder, Me.MenuItem2, Me.mnuExit})
         '
         'mnuSuspendOrder
         '
@@ -48,14 +50,19 @@ Partial Class frmNewOrders
         Me.mnuSuspendAllOrders.Index = 1
         Me.mnuSuspendAllOrders.Text = "Suspend All Orders"
         '
+        'mnuEditOrder
+        '
+        Me.mnuEditOrder.Index = 2
+        Me.mnuEditOrder.Text = "Edit Order Quantity"
+        '
         'MenuItem2
         '
-        Me.MenuItem2.Index = 2
+        Me.MenuItem2.Index = 3
         Me.MenuItem2.Text = "-"
         '
         'mnuExit
         '
-        Me.mnuExit.Index = 3
+        Me.mnuExit.Index = 4
         Me.mnuExit.Text = "Exit"
         '
         'frmNewOrders

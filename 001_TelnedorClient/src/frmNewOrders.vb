@@ -4,12 +4,13 @@ Imports Alvero.Telnedor.Controls
 Imports System.Windows.Forms
 Imports Infragistics.Win
 
-Public Class frmNewOrders
+Public Class frmOrders
 
 #Region " Events "
     Public Event CloseForm()
     Public Event OrderFormError(ByVal pError As String)
     Public Event SuspendOrder(ByVal pSeq As Integer, ByVal bStoploss As Boolean)
+    Public Event EditOrder(ByVal pSeq As Long, ByVal account As String)
 #End Region
 
 #Region " Constructor "
@@ -105,6 +106,10 @@ Public Class frmNewOrders
         lv.Items.Clear()
     End Sub
 
+    Public Sub DeleteAll()
+        DeleteAllOrders()
+    End Sub
+
     Private Sub AddItem(ByVal item As Ralmedex.Telnedor.Order)
         lv.BeginUpdate()
 
@@ -198,6 +203,16 @@ Public Class frmNewOrders
                     ' is converted to Integer for the event.
                     RaiseEvent SuspendOrder(lvitem.SubItems(5).Text, False)
                 End If
+            Next
+        Catch ex As Exception
+            RaiseEvent OrderFormError(ex.ToString)
+        End Try
+    End Sub
+
+    Private Sub mnuEditOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditOrder.Click
+        Try
+            For Each lvitem As ListViewItem In lv.SelectedItems
+                RaiseEvent EditOrder(CLng(lvitem.Tag), lvitem.SubItems(6).Text)
             Next
         Catch ex As Exception
             RaiseEvent OrderFormError(ex.ToString)

@@ -15,7 +15,7 @@ Public Class frmPlaceCurrencyWholesaleOrder
     Private m_Starting As Boolean = True
     Private m_Calculating As Boolean = False
     Private m_Users As Users
-    Private m_SelectedAccount As Account
+    Private m_SelectedAccount As Ralmedex.Telnedor.Account
     Private m_StartPrice As Single
     Private m_IsDealer As Boolean
     Private _FollowPrice As Boolean = False
@@ -89,7 +89,7 @@ Public Class frmPlaceCurrencyWholesaleOrder
         ' SortedList.Add throws on a duplicate key, so this relies on GetAccounts returning
         ' each code once. The codes come out sorted, which decides which one index 0 selects.
         Dim SFXCodes As New SortedList
-        For Each acct As Account In AccountList
+        For Each acct As Ralmedex.Telnedor.Account In AccountList
             SFXCodes.Add(acct.SAFEXCode, acct.SAFEXCode)
         Next
 
@@ -145,7 +145,7 @@ Public Class frmPlaceCurrencyWholesaleOrder
         m_Starting = False
     End Sub
 
-    Private Function GetMaxOrderQty(ByVal acc As Account) As Integer
+    Private Function GetMaxOrderQty(ByVal acc As Ralmedex.Telnedor.Account) As Integer
         Return acc.FutureLimit
 
     End Function
@@ -256,7 +256,7 @@ Public Class frmPlaceCurrencyWholesaleOrder
 
         ' When several users share a code, the first account found for it is kept.
         For Each usr As User In m_Users
-            For Each acct As Account In usr.Accounts
+            For Each acct As Ralmedex.Telnedor.Account In usr.Accounts
                 If Not iAccounts.Contains(acct.SAFEXCode) Then
                     iAccounts.Add(acct)
                 End If
@@ -265,11 +265,11 @@ Public Class frmPlaceCurrencyWholesaleOrder
         Return iAccounts
     End Function
 
-    Private Function GetAccount(ByVal pSAFEX As String) As Account
+    Private Function GetAccount(ByVal pSAFEX As String) As Ralmedex.Telnedor.Account
         Dim iAccounts As New Accounts
 
         For Each usr As User In m_Users
-            For Each acct As Account In usr.Accounts
+            For Each acct As Ralmedex.Telnedor.Account In usr.Accounts
                 If acct.SAFEXCode = pSAFEX Then
                     Return acct
                 End If

@@ -155,6 +155,18 @@ namespace Alvero.Safex.API
 	{
 	}
 
+	public class PriceUpdate
+	{
+	}
+
+	public class PriceUpdates
+	{
+	}
+
+	public class Prices
+	{
+	}
+
 	public class SiloCertificateSpotContractsList : SpotItemsList<SiloCertificateSpotContract>
 	{
 	}

@@ -104,22 +104,22 @@ namespace Infragistics.Win.UltraWinGrid
 
     public class GroupByBox
     {
-        public Appearance Appearance { get; set; }
-        public Appearance BandLabelAppearance { get; set; }
-        public Appearance PromptAppearance { get; set; }
+        public Infragistics.Win.Appearance Appearance { get; set; }
+        public Infragistics.Win.Appearance BandLabelAppearance { get; set; }
+        public Infragistics.Win.Appearance PromptAppearance { get; set; }
         public UIElementBorderStyle BorderStyle { get; set; }
     }
 
     public class UltraGridOverride
     {
-        public Appearance ActiveCellAppearance { get; set; }
-        public Appearance ActiveRowAppearance { get; set; }
-        public Appearance CardAreaAppearance { get; set; }
-        public Appearance CellAppearance { get; set; }
-        public Appearance GroupByRowAppearance { get; set; }
-        public Appearance HeaderAppearance { get; set; }
-        public Appearance RowAppearance { get; set; }
-        public Appearance TemplateAddRowAppearance { get; set; }
+        public Infragistics.Win.Appearance ActiveCellAppearance { get; set; }
+        public Infragistics.Win.Appearance ActiveRowAppearance { get; set; }
+        public Infragistics.Win.Appearance CardAreaAppearance { get; set; }
+        public Infragistics.Win.Appearance CellAppearance { get; set; }
+        public Infragistics.Win.Appearance GroupByRowAppearance { get; set; }
+        public Infragistics.Win.Appearance HeaderAppearance { get; set; }
+        public Infragistics.Win.Appearance RowAppearance { get; set; }
+        public Infragistics.Win.Appearance TemplateAddRowAppearance { get; set; }
         public UIElementBorderStyle BorderStyleCell { get; set; }
         public UIElementBorderStyle BorderStyleRow { get; set; }
         public CellClickAction CellClickAction { get; set; }
@@ -131,7 +131,7 @@ namespace Infragistics.Win.UltraWinGrid
 
     public class UltraGridLayout
     {
-        public Appearance Appearance { get; set; }
+        public Infragistics.Win.Appearance Appearance { get; set; }
         public AutoFitStyle AutoFitStyle { get; set; }
         public UIElementBorderStyle BorderStyle { get; set; }
         public DefaultableBoolean CaptionVisible { get; set; }
