@@ -42,6 +42,10 @@ Public Class frmPlaceOrderNew
             cbSAFEXCode.Items.Add(a)
         Next
         cbSAFEXCode.Text = If(pDefaultAccount <> "", pDefaultAccount, If(cbSAFEXCode.Items.Count > 0, CStr(cbSAFEXCode.Items(0)), ""))
+        ' Prices and quantities of every contract fit in these ranges.
+        txtQty.Maximum = 100000
+        txtPrice.Maximum = 10000000
+        txtPrice.DecimalPlaces = 2
         txtQty.Value = Math.Min(Math.Max(pDefaultOrderQty, txtQty.Minimum), txtQty.Maximum)
         txtPrice.Value = Math.Min(Math.Max(pPrice, txtPrice.Minimum), txtPrice.Maximum)
         cbExecuteType.SelectedIndex = 0
