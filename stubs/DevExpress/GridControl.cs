@@ -609,9 +609,9 @@ namespace DevExpress.XtraGrid.Views.Grid
         private string GroupText(Node group)
         {
             string text = (string.IsNullOrEmpty(group.GroupColumn.Caption) ? group.GroupColumn.FieldName : group.GroupColumn.Caption) + ": " + group.Value;
+            List<DataRow> rows = DataRows(group).ToList();
             foreach (GroupSummaryItem item in GroupSummary)
             {
-                List<DataRow> rows = DataRows(group).ToList();
                 object value = item.SummaryType == SummaryItemType.Count ? (object)rows.Count
                     : rows.Where(r => r.Table.Columns.Contains(item.FieldName) && r[item.FieldName] != DBNull.Value).Sum(r => Convert.ToDecimal(r[item.FieldName]));
                 text += " " + string.Format(string.IsNullOrEmpty(item.DisplayFormat) ? "(" + item.SummaryType + "={0})" : item.DisplayFormat, value);
