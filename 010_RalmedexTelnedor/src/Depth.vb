@@ -930,4 +930,13 @@ End Class
 		End Set
 	End Property
 
+	''' <summary>
+	''' The depth at a position in the list, for callers that walk it by index.
+	''' </summary>
+	Default Public Shadows ReadOnly Property Item(ByVal index As Integer) As Depth
+		Get
+			Return CType(MyBase.Item(index), Depth)
+		End Get
+	End Property
+
 End Class

@@ -192,8 +192,8 @@ namespace DevExpress.XtraGrid.Views.Grid
     [Flags]
     public enum ViewOptionsFlags
     {
-        ShowColumnHeaders = 1,
-        ShowGroupedColumnHeaders = 2,
+        ShowColumnHeaders = 2,
+        ShowGroupedColumnHeaders = 1,
         ShowCheckOrSelection = 4,
         DrawOddOrEvenRows = 8,
         EnableColumnHints = 16,

@@ -3,7 +3,7 @@ Public Class TestDialogs
 
     ''' <summary>Answers each dialog that opens over the test, in turn, while the test waits on it.</summary>
     Public Class DialogAnswers
-        Private ReadOnly _answers As New Queue(Of Action(Of Form))
+        Private ReadOnly _answers As New List(Of KeyValuePair(Of String, Action(Of Form)))
         Private ReadOnly _seen As New List(Of Form)
         Public ReadOnly Titles As New List(Of String)
 
@@ -15,8 +15,13 @@ Public Class TestDialogs
         End Sub
 
         Public Sub Add(ByVal answer As Action(Of Form))
+            Add(Nothing, answer)
+        End Sub
+
+        ''' <summary>An answer for the next dialog with this title only (Nothing: with any title).</summary>
+        Public Sub Add(ByVal title As String, ByVal answer As Action(Of Form))
             SyncLock _answers
-                _answers.Enqueue(answer)
+                _answers.Add(New KeyValuePair(Of String, Action(Of Form))(title, answer))
             End SyncLock
         End Sub
 
@@ -24,17 +29,29 @@ Public Class TestDialogs
             Dim deadline As Date = Now.AddSeconds(60)
             While Now < deadline
                 Threading.Thread.Sleep(100)
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                    SyncLock _answers
-                        If Not _seen.Contains(f) AndAlso f.Visible AndAlso _answers.Count > 0 Then
-                            _seen.Add(f)
-                            Titles.Add(f.Text)
-                            Dim answer As Action(Of Form) = _answers.Dequeue()
-                            f.BeginInvoke(New MethodInvoker(Sub() answer(f)))
-                        End If
-                    End SyncLock
-                Next
+                Try
+                    Answer()
+                Catch ex As InvalidOperationException
+                    ' The open forms changed while they were read; read them again.
+                End Try
             End While
+        End Sub
+
+        ''' <summary>Answers the newest dialog first: a box that opens over another must close before it.</summary>
+        Private Sub Answer()
+            For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToArray()
+                SyncLock _answers
+                    Dim i As Integer = _answers.FindIndex(Function(a) a.Key Is Nothing OrElse a.Key = f.Text)
+                    If Not _seen.Contains(f) AndAlso f.Visible AndAlso i >= 0 Then
+                        _seen.Add(f)
+                        Titles.Add(f.Text)
+                        Dim answer As Action(Of Form) = _answers(i).Value
+                        _answers.RemoveAt(i)
+                        f.BeginInvoke(New MethodInvoker(Sub() answer(f)))
+                        Return
+                    End If
+                End SyncLock
+            Next
         End Sub
     End Class
 

@@ -1,0 +1,155 @@
+' Stand-in for the trading server that the program connects to (it cannot be had here). A console
+' program: TelnedorServer.exe <port> [data folder]. It listens on 127.0.0.1 only, speaks the
+' program's protocol with the program's own classes (framing, QuickCompression, BinaryFormatter
+' objects, BufferFactory, TelnedorMessage), answers from its data file TelnedorServer.txt, and
+' prints the number of each message it receives (<-) and sends (->). A line typed on its console
+' in the data file's form (e.g. an order) is taken into its data and the depth it changes is sent
+' to the logged-in users.
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Runtime.Serialization.Formatters.Binary
+Imports TelnedorClient
+
+Public Class Program
+    Public Shared Market As Market
+    Private Shared ReadOnly Sessions As New List(Of Session)
+
+    Public Shared Sub Main(ByVal args() As String)
+        Dim folder As String = If(args.Length > 1, args(1), AppDomain.CurrentDomain.BaseDirectory)
+        Market = Market.Load(Path.Combine(folder, "TelnedorServer.txt"))
+        BufferFactory.SetMemberKeys(Market.Members)
+        Dim listener As New TcpListener(IPAddress.Loopback, CInt(args(0)))
+        listener.Start()
+        Console.WriteLine("listening on 127.0.0.1:" & args(0))
+        Dim accept As New Threading.Thread(Sub()
+                                               Do
+                                                   Dim s As New Session(listener.AcceptTcpClient())
+                                                   SyncLock Sessions
+                                                       Sessions.Add(s)
+                                                   End SyncLock
+                                                   Dim t As New Threading.Thread(AddressOf s.Run)
+                                                   t.IsBackground = True
+                                                   t.Start()
+                                               Loop
+                                           End Sub)
+        accept.IsBackground = True
+        accept.Start()
+        Do
+            Dim line As String = Console.ReadLine()
+            If line Is Nothing Then Threading.Thread.Sleep(Threading.Timeout.Infinite)
+            SyncLock Market
+                Dim changed As String = Market.Apply(line)
+                If changed IsNot Nothing Then Broadcast(Session.Fast(BufferFactory.GetBuffer(Market.GetDepth(changed))))
+            End SyncLock
+        Loop
+    End Sub
+
+    ''' <summary>Sends a frame to every logged-in user.</summary>
+    Public Shared Sub Broadcast(ByVal frame() As Byte)
+        SyncLock Sessions
+            For Each s As Session In Sessions
+                If s.User IsNot Nothing Then s.Send(frame)
+            Next
+        End SyncLock
+    End Sub
+
+    Public Shared Sub Closed(ByVal s As Session)
+        SyncLock Sessions
+            Sessions.Remove(s)
+        End SyncLock
+    End Sub
+End Class
+
+''' <summary>One connected program.</summary>
+Public Class Session
+    Private ReadOnly _client As TcpClient
+    Private ReadOnly _stream As NetworkStream
+    Public User As String
+
+    Public Sub New(ByVal client As TcpClient)
+        _client = client
+        _stream = client.GetStream()
+    End Sub
+
+    ''' <summary>The frame: id, length, payload and the five trailer bytes the program skips.</summary>
+    Public Shared Function Frame(ByVal id As Byte, ByVal payload() As Byte) As Byte()
+        Dim ms As New MemoryStream
+        Dim w As New BinaryWriter(ms)
+        w.Write(id) : w.Write(payload.Length) : w.Write(payload) : w.Write(Text.Encoding.ASCII.GetBytes("#EOF#"))
+        Return ms.ToArray()
+    End Function
+
+    ''' <summary>A BufferFactory message (id, length, payload) with the trailer added.</summary>
+    Public Shared Function Fast(ByVal buffer() As Byte) As Byte()
+        Return buffer.Concat(Text.Encoding.ASCII.GetBytes("#EOF#")).ToArray()
+    End Function
+
+    ''' <summary>An object as the program reads it: BinaryFormatter, then QuickCompression.</summary>
+    Public Shared Function Packed(ByVal id As Byte, ByVal obj As Object) As Byte()
+        Dim ms As New MemoryStream
+        Dim formatter As New BinaryFormatter()
+        formatter.TypeFormat = Runtime.Serialization.Formatters.FormatterTypeStyle.TypesWhenNeeded
+        formatter.AssemblyFormat = Runtime.Serialization.Formatters.FormatterAssemblyStyle.Simple
+        formatter.Serialize(ms, obj)
+        Return Frame(id, QuickCompression.Compress(ms.ToArray()))
+    End Function
+
+    Public Sub Send(ByVal frame() As Byte)
+        SyncLock _stream
+            Console.WriteLine("-> " & frame(0))
+            Try
+                _stream.Write(frame, 0, frame.Length)
+            Catch ex As IOException
+            End Try
+        End SyncLock
+        ' The program hands each frame to its own thread, so frames that depend on each other are spaced.
+        Threading.Thread.Sleep(50)
+    End Sub
+
+    Public Sub Run()
+        Dim reader As New BinaryReader(_stream)
+        Try
+            Do
+                Dim id As Byte = reader.ReadByte()
+                Dim payload() As Byte = reader.ReadBytes(reader.ReadInt32())
+                reader.ReadBytes(5)
+                Console.WriteLine("<- " & id)
+                SyncLock Program.Market
+                    Handle(id, payload)
+                End SyncLock
+            Loop
+        Catch ex As IOException
+        Finally
+            Program.Closed(Me)
+            _client.Close()
+        End Try
+    End Sub
+
+    Private Sub Handle(ByVal id As Byte, ByVal payload() As Byte)
+        Dim market As Market = Program.Market
+        Select Case id
+            Case Ralmedex.Telnedor.Constants.commsLogin
+                Dim r As New BinaryReader(New MemoryStream(QuickCompression.Decompress(payload)))
+                Dim name As String = r.ReadString()
+                Dim password As String = r.ReadString()
+                If Not market.Passwords.ContainsKey(name) OrElse market.Passwords(name) <> password Then
+                    Send(Frame(TelnedorMessage.LoginDeniedTelnedorMessageType, New Byte() {}))
+                    Return
+                End If
+                Dim reply As LoginReplyNew = market.Replies(name)
+                Send(Packed(TelnedorMessage.LoginReplyNewTelnedorMessageType, reply))
+                Send(Frame(TelnedorMessage.StartInitTelnedorMessageType, New Byte() {}))
+                ' A dealer sees every user, a client only himself.
+                Dim users As New Users
+                For Each u As User In market.Users
+                    If reply.IsDealer OrElse u.UserName = reply.UserName Then users.Add(u)
+                Next
+                Send(Packed(TelnedorMessage.UpdateUsersTelnedorMessageType, users))
+                Send(Fast(BufferFactory.GetBuffer(market.Members)))
+                Send(Fast(BufferFactory.GetBuffer(market.Contracts)))
+                Send(Fast(BufferFactory.GetBuffer(market.GetDepths())))
+                Send(Frame(TelnedorMessage.EndInitTelnedorMessageType, New Byte() {}))
+                User = reply.UserName
+        End Select
+    End Sub
+End Class
