@@ -244,6 +244,20 @@ Partial Public Class frmMain
         mnuStoplossOrders.Enabled = True
     End Sub
 
+    ''' <summary>Orders › Suspended Orders and Completed Orders, beside Active Orders.</summary>
+    Friend WithEvents mnuSuspendedOrders As New MenuItem("&Suspended Orders")
+    Friend WithEvents mnuCompletedOrders As New MenuItem("&Completed Orders")
+
+    Private Sub m_SuspendedOrders_CloseForm() Handles m_SuspendedOrders.CloseForm
+        m_SuspendedOrders = Nothing
+        mnuSuspendedOrders.Enabled = True
+    End Sub
+
+    Private Sub m_CompletedOrders_CloseForm() Handles m_CompletedOrders.CloseForm
+        m_CompletedOrders = Nothing
+        mnuCompletedOrders.Enabled = True
+    End Sub
+
 #End Region
 
 #Region " Chart requests "

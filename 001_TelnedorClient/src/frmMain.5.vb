@@ -420,10 +420,10 @@ Partial Public Class frmMain
     Private Sub mnuActiveOrders_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuActiveOrders.Click
         ShowActiveOrdersForm()
     End Sub
-    Private Sub mnuSuspendedOrders_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuSuspendedOrders_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSuspendedOrders.Click
         ShowSuspendedOrdersForm()
     End Sub
-    Private Sub mnuCompletedOrders_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuCompletedOrders_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCompletedOrders.Click
         ShowCompletedOrdersForm()
     End Sub
     Private Sub mnuStoplossOrders_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuStoplossOrders.Click
@@ -448,6 +448,10 @@ Partial Public Class frmMain
             Select Case pType
                 Case WindowSettings.eOrderFormTypes.Active
                     lMenuItem = mnuActiveOrders : lCaption = "Active Orders" : lDataType = "A"
+                Case WindowSettings.eOrderFormTypes.Suspended
+                    lMenuItem = mnuSuspendedOrders : lCaption = "Suspended Orders" : lDataType = "S"
+                Case WindowSettings.eOrderFormTypes.Completed
+                    lMenuItem = mnuCompletedOrders : lCaption = "Completed Orders" : lDataType = "D"
             End Select
 
             Dim lForm As frmOrders

@@ -1,15 +1,6 @@
 ' Part of the stand-in for the trading server (which cannot be had here): the market it keeps,
 ' read from its plain data file (TelnedorServer.txt), and the depth it builds from that.
 
-''' <summary>An order resting on the market, as its data file or a typed line gives it.</summary>
-Public Class RestingOrder
-    Public Contract As String
-    Public Side As String
-    Public Account As String
-    Public Qty As Integer
-    Public Price As Decimal
-End Class
-
 ''' <summary>The users, contracts and resting orders of the stand-in server.</summary>
 Public Class Market
     Public ReadOnly Users As New Users
@@ -19,7 +10,11 @@ Public Class Market
     Public ReadOnly ContractTypes As New Dictionary(Of String, ContractTypes)
     Public ReadOnly DecimalPlaces As New Dictionary(Of String, Short)
     Public ReadOnly Members As New MemberKeys
-    Public ReadOnly Book As New List(Of RestingOrder)
+    ''' <summary>The active orders, resting on the market.</summary>
+    Public ReadOnly Book As New List(Of Order)
+    Public ReadOnly Deals As New List(Of Deal)
+    Public ReadOnly Positions As New List(Of Position)
+    Private _seq As Integer
 
     Public Shared Function Load(ByVal file As String) As Market
         Dim m As New Market
@@ -56,7 +51,10 @@ Public Class Market
                 ContractTypes(c.ContractName) = CType(CByte(f(4)), ContractTypes)
                 DecimalPlaces(c.ContractName) = CShort(f(5))
             Case "order"
-                Book.Add(New RestingOrder With {.Contract = f(1), .Side = f(2), .Account = f(3), .Qty = CInt(f(4)), .Price = Decimal.Parse(f(5), Globalization.CultureInfo.InvariantCulture)})
+                Dim o As New Order With {.BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Double.Parse(f(5), Globalization.CultureInfo.InvariantCulture)}
+                o.Contract = f(1)
+                Accept(o)
+                Match(o)
                 Return f(1)
         End Select
         Return Nothing
@@ -69,13 +67,13 @@ Public Class Market
         d.Contract = contract
         d.DecimalPlaces = DecimalPlaces(contract)
         d.LastTime = "00:00"
-        Dim bids = Book.Where(Function(o) o.Contract = contract AndAlso o.Side = "B").OrderByDescending(Function(o) o.Price)
-        Dim offers = Book.Where(Function(o) o.Contract = contract AndAlso o.Side = "S").OrderBy(Function(o) o.Price)
-        For Each o As RestingOrder In bids
-            d.BidPrices.Add(CDbl(o.Price)) : d.BidQtys.Add(o.Qty) : d.BidPrinciples.Add(o.Account)
+        Dim bids = Book.Where(Function(o) o.Contract = contract AndAlso o.BuySell = "B"c).OrderByDescending(Function(o) o.Price)
+        Dim offers = Book.Where(Function(o) o.Contract = contract AndAlso o.BuySell = "S"c).OrderBy(Function(o) o.Price)
+        For Each o As Order In bids
+            d.BidPrices.Add(o.Price) : d.BidQtys.Add(o.Qty) : d.BidPrinciples.Add(o.Principle)
         Next
-        For Each o As RestingOrder In offers
-            d.OfferPrices.Add(CDbl(o.Price)) : d.OfferQtys.Add(o.Qty) : d.OfferPrinciples.Add(o.Account)
+        For Each o As Order In offers
+            d.OfferPrices.Add(o.Price) : d.OfferQtys.Add(o.Qty) : d.OfferPrinciples.Add(o.Principle)
         Next
         If bids.Any() Then
             d.Bid = CSng(bids.First().Price)
@@ -86,6 +84,59 @@ Public Class Market
             d.OfferQty = CShort(offers.Where(Function(o) o.Price = offers.First().Price).Sum(Function(o) o.Qty))
         End If
         Return d
+    End Function
+
+    ''' <summary>Numbers a new order and makes it active, with its reference the number.</summary>
+    Public Sub Accept(ByVal o As Order)
+        _seq += 1
+        o.ContractType = ContractTypes(o.Contract)
+        o.Seq = _seq : o.ReferenceCode = CStr(_seq) : o.State = "A"c
+        o.OrigQty = o.Qty : o.OrderPrice = o.Price
+        o.OrderDate = Date.Today.ToString("yyyy-MM-dd") : o.OrderTime = Date.Now.ToString("HH:mm:ss")
+    End Sub
+
+    ''' <summary>
+    ''' Trades an accepted order against the opposite orders its price meets, best price first, at
+    ''' their prices; what is left of it rests. Each trade gives a deal to both sides.
+    ''' </summary>
+    Public Function Match(ByVal o As Order) As List(Of Deal)
+        Dim done As New List(Of Deal)
+        Dim opposite = Book.Where(Function(r) r.Contract = o.Contract AndAlso r.BuySell <> o.BuySell AndAlso If(o.BuySell = "B"c, r.Price <= o.Price, r.Price >= o.Price))
+        For Each r As Order In If(o.BuySell = "B"c, opposite.OrderBy(Function(x) x.Price), opposite.OrderByDescending(Function(x) x.Price)).ToList()
+            If o.Qty = 0 Then Exit For
+            Dim qty As Integer = Math.Min(o.Qty, r.Qty)
+            done.Add(Trade(o, qty, r.Price))
+            done.Add(Trade(r, qty, r.Price))
+            If r.Qty = 0 Then Book.Remove(r) : r.State = "D"c
+        Next
+        If o.Qty > 0 Then Book.Add(o) Else o.State = "D"c
+        Return done
+    End Function
+
+    Private Function Trade(ByVal o As Order, ByVal qty As Integer, ByVal price As Double) As Deal
+        o.Qty -= qty
+        Dim d As New Deal With {.Seq = o.Seq, .DealSeq = Deals.Count + 1, .Principle = o.Principle, .Member = o.Member, .BuySell = o.BuySell, .Qty = qty, .Price = price, .Time = Date.Now, .ReferenceCode = o.ReferenceCode}
+        d.ContractType = o.ContractType : d.Contract = o.Contract
+        Deals.Add(d)
+        Dim p As Position = GetPosition(o.Principle, o.Contract)
+        If o.BuySell = "B"c Then p.Bought += qty Else p.Sold += qty
+        p.ClosePos = p.OpenPos + p.Bought - p.Sold
+        Return d
+    End Function
+
+    Public Function GetPosition(ByVal principle As String, ByVal contract As String) As Position
+        Dim p As Position = Positions.FirstOrDefault(Function(x) x.Principle = principle AndAlso x.Contract = contract)
+        If p Is Nothing Then
+            p = New Position With {.Principle = principle}
+            p.ContractType = ContractTypes(contract) : p.Contract = contract
+            Positions.Add(p)
+        End If
+        Return p
+    End Function
+
+    ''' <summary>Whether a user sees an account: his own, or any for a dealer.</summary>
+    Public Function Sees(ByVal user As String, ByVal account As String) As Boolean
+        Return Replies(user).IsDealer OrElse Users.GetUserForSAFEX(account) Is Users(user)
     End Function
 
     Public Function GetDepths() As Dictionary(Of String, Depth)

@@ -44,13 +44,25 @@ Public Class Program
         Loop
     End Sub
 
-    ''' <summary>Sends a frame to every logged-in user.</summary>
-    Public Shared Sub Broadcast(ByVal frame() As Byte)
+    ''' <summary>Sends a frame to every logged-in user, or to those who see the account given.</summary>
+    Public Shared Sub Broadcast(ByVal frame() As Byte, Optional ByVal account As String = Nothing)
         SyncLock Sessions
             For Each s As Session In Sessions
-                If s.User IsNot Nothing Then s.Send(frame)
+                If s.User IsNot Nothing AndAlso (account Is Nothing OrElse Market.Sees(s.User, account)) Then s.Send(frame)
             Next
         End SyncLock
+    End Sub
+
+    ''' <summary>The deals of a trade and the positions they change, to those who see them.</summary>
+    Public Shared Sub SendDeals(ByVal deals As List(Of Deal))
+        For Each d As Deal In deals
+            Broadcast(Session.Packed(TelnedorMessage.DealCompressedTelnedorMessageType, d), d.Principle)
+            Broadcast(Session.Packed(TelnedorMessage.PositionCompressedTelnedorMessageType, Market.GetPosition(d.Principle, d.Contract)), d.Principle)
+        Next
+    End Sub
+
+    Public Shared Sub SendOrder(ByVal action As Ralmedex.Telnedor.Action, ByVal o As Order)
+        Broadcast(Session.Packed(TelnedorMessage.OrderActionTelnedorMessageType, New OrderAction With {.MyAction = action, .OrderData = o}), o.Principle)
     End Sub
 
     Public Shared Sub Closed(ByVal s As Session)
@@ -148,8 +160,46 @@ Public Class Session
                 Send(Fast(BufferFactory.GetBuffer(market.Members)))
                 Send(Fast(BufferFactory.GetBuffer(market.Contracts)))
                 Send(Fast(BufferFactory.GetBuffer(market.GetDepths())))
+                For Each o As Order In market.Book.Where(Function(x) market.Sees(name, x.Principle))
+                    Send(Packed(TelnedorMessage.OrderCompressedTelnedorMessageType, o))
+                Next
+                For Each d As Deal In market.Deals.Where(Function(x) market.Sees(name, x.Principle))
+                    Send(Packed(TelnedorMessage.DealCompressedTelnedorMessageType, d))
+                Next
+                For Each p As Position In market.Positions.Where(Function(x) market.Sees(name, x.Principle))
+                    Send(Packed(TelnedorMessage.PositionCompressedTelnedorMessageType, p))
+                Next
                 Send(Frame(TelnedorMessage.EndInitTelnedorMessageType, New Byte() {}))
                 User = reply.UserName
+
+            Case Ralmedex.Telnedor.Constants.commsTelnedorOrder
+                Dim t As New Alvero.YieldX.Data.TelnedorOrder
+                t.Decode(QuickCompression.Decompress(payload))
+                Dim o As New Order With {.Principle = t.Account, .BuySell = If(t.Side = Alvero.YieldX.Data.Side.Buy, "B"c, "S"c), .Qty = t.Qty, .Price = t.Price, .User = User, .Dealer = t.UserCode}
+                o.Contract = t.Symbol
+                market.Accept(o)
+                Program.SendOrder(Ralmedex.Telnedor.Action.Insert, o)
+                Dim deals As List(Of Deal) = market.Match(o)
+                Program.SendDeals(deals)
+                Program.Broadcast(Fast(BufferFactory.GetBuffer(market.GetDepth(o.Contract))))
+
+            Case Ralmedex.Telnedor.Constants.commsSuspendOrder
+                Dim seq As Integer = BitConverter.ToInt32(QuickCompression.Decompress(payload), 0)
+                Dim o As Order = market.Book.FirstOrDefault(Function(x) x.Seq = seq AndAlso market.Sees(User, x.Principle))
+                If o Is Nothing Then Return
+                market.Book.Remove(o)
+                o.State = "S"c
+                Program.SendOrder(Ralmedex.Telnedor.Action.Update, o)
+                Program.Broadcast(Fast(BufferFactory.GetBuffer(market.GetDepth(o.Contract))))
+
+            Case Ralmedex.Telnedor.Constants.commsCancelReplaceOrder
+                Dim c As New Alvero.YieldX.Data.CancelReplaceOrder
+                c.Decode(QuickCompression.Decompress(payload))
+                Dim o As Order = market.Book.FirstOrDefault(Function(x) x.ReferenceCode = c.OrderId AndAlso market.Sees(User, x.Principle))
+                If o Is Nothing OrElse c.OrderQuantity <= 0 Then Return
+                o.Qty = c.OrderQuantity
+                Program.SendOrder(Ralmedex.Telnedor.Action.Update, o)
+                Program.Broadcast(Fast(BufferFactory.GetBuffer(market.GetDepth(o.Contract))))
         End Select
     End Sub
 End Class

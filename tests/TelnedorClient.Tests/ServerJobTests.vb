@@ -15,7 +15,6 @@ Public Class ServerJobTests
             Assert.Equal(11, depths.Count)
             Assert.Equal("ANN02", depths("MAR27 ALSI").BidPrinciples(1))
             Assert.False(StandInServer.Menu(main, "mnuClients").Visible)
-            main.Close()
         End Using
     End Sub
 
@@ -28,7 +27,6 @@ Public Class ServerJobTests
             answers.Add("Connection Closed", Sub(f) f.Close())
             Assert.True(StandInServer.WaitFor(Function() answers.Titles.Contains("Login Error")))
             Assert.DoesNotContain("Welcome", main.Text)
-            main.Close()
         End Using
     End Sub
 
@@ -48,7 +46,6 @@ Public Class ServerJobTests
             server.Type("order|MAR27 ALSI|B|ANN01|4|71275")
             Assert.True(StandInServer.WaitFor(Function() CSng(mar(2)) = 71275.0F))
             Assert.Equal(4S, CShort(mar(1)))
-            main.Close()
         End Using
     End Sub
 

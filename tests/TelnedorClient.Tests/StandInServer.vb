@@ -12,6 +12,7 @@ Public Class StandInServer
     Private ReadOnly _process As Process
     ''' <summary>The message numbers the server printed, as "&lt;- 1" (received) and "-&gt; 240" (sent).</summary>
     Public ReadOnly Log As New List(Of String)
+    Private ReadOnly _programs As New List(Of frmMain)
 
     Public Sub New()
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
@@ -54,6 +55,7 @@ Public Class StandInServer
     ''' </summary>
     Public Function Connect(ByVal user As String, ByVal password As String, ByVal answers As TestDialogs.DialogAnswers) As frmMain
         Dim main As New frmMain
+        _programs.Add(main)
         answers.Add("Login", Sub(f) f.Close())
         answers.Add("Connection Closed", Sub(f) f.Close())
         answers.Add("Connection failed", Sub(f) f.Close())
@@ -76,8 +78,11 @@ Public Class StandInServer
         Return CType(GetType(frmMain).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), MenuItem)
     End Function
 
+    ''' <summary>A private field of a form, or a control it declares WithEvents.</summary>
     Public Shared Function Field(ByVal form As Object, ByVal name As String) As Object
-        Return form.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
+        Dim f As FieldInfo = form.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+        If f IsNot Nothing Then Return f.GetValue(form)
+        Return form.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(form)
     End Function
 
     ''' <summary>Lets the program handle what arrives until the condition holds (or 20 s pass).</summary>
@@ -90,7 +95,12 @@ Public Class StandInServer
         Return condition()
     End Function
 
+    ''' <summary>Closes the programs' windows, then stops the server.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        For Each main As frmMain In _programs
+            main.Dispose()
+        Next
+        Application.DoEvents()
         _process.Kill()
     End Sub
 

@@ -1,0 +1,99 @@
+Imports System.Reflection
+Imports TelnedorClient
+
+''' <summary>Trading jobs against the stand-in server: orders, their windows, deals and positions.</summary>
+Public Class TradingJobTests
+
+    Private Shared Function Logged(ByVal server As StandInServer, ByVal answers As TestDialogs.DialogAnswers) As frmMain
+        Dim main As frmMain = server.Connect("bob", "pw", answers)
+        Assert.True(StandInServer.WaitFor(Function() Not CBool(StandInServer.Field(main, "m_InInit"))))
+        Return main
+    End Function
+
+    Private Shared Function Screen(ByVal main As frmMain, ByVal title As String) As Form
+        Return main.MdiChildren.Single(Function(f) f.Text = title)
+    End Function
+
+    ''' <summary>A left click on a cell of a market screen's grid.</summary>
+    Private Shared Sub ClickCell(ByVal screen As Form, ByVal contract As String, ByVal field As String)
+        Dim grid As DataGridView = screen.Controls.Find("GridControl1", True)(0).Controls.OfType(Of DataGridView)().Single()
+        Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(0).Value) = contract)
+        Dim column As DataGridViewColumn = grid.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) CType(c.Tag, DevExpress.XtraGrid.Columns.GridColumn).FieldName = field)
+        Dim cell As System.Drawing.Rectangle = grid.GetCellDisplayRectangle(column.Index, row.Index, False)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0)})
+    End Sub
+
+    ''' <summary>Bid on the Futures screen, then the ticket's quantity and price, and Place.</summary>
+    Private Shared Sub Buy(ByVal main As frmMain, ByVal qty As Integer, ByVal price As Decimal)
+        ClickCell(Screen(main, "Futures"), "MAR27 ALSI", "Bid")
+        Dim ticket As Form = Screen(main, "Buy MAR27 ALSI")
+        TestDialogs.Find(Of NumericUpDown)(ticket, "txtQty").Value = qty
+        TestDialogs.Find(Of NumericUpDown)(ticket, "txtPrice").Value = price
+        TestDialogs.Find(Of Button)(ticket, "Button1").PerformClick()
+        ticket.Close()
+    End Sub
+
+    Private Shared Function Rows(ByVal main As frmMain, ByVal title As String) As List(Of String)
+        Dim lv As ListView = CType(StandInServer.Field(Screen(main, title), "lv"), ListView)
+        Return lv.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join(" ", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text).Where(Function(t, n) n <> 4))).ToList()
+    End Function
+
+    <Fact>
+    Public Sub AnOrderRestsAsActiveAndACrossingOneBecomesADealAndAPosition()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = Logged(server, answers)
+            StandInServer.Menu(main, "mnuFutures").PerformClick()
+            StandInServer.Menu(main, "mnuActiveOrders").PerformClick()
+
+            Buy(main, 2, 71260D)
+            Assert.True(StandInServer.WaitFor(Function() Rows(main, "Active Orders").Count = 1))
+            Assert.Equal("MAR27 ALSI B 2 71260 7 BOB01", Rows(main, "Active Orders").Single())
+            ' The resting order is the best bid now.
+            Assert.True(StandInServer.WaitFor(Function() CSng(CType(StandInServer.Field(Screen(main, "Futures"), "data"), DataTable).Rows.Find("MAR27 ALSI")(2)) = 71260.0F))
+
+            ' Buying 3 at the offer takes the 3 offered at 71300: a deal, and a position of 3 bought.
+            answers.Add("Acme Information", Sub(f) f.Close())
+            Buy(main, 3, 71300D)
+            Dim account As Ralmedex.Telnedor.Account = CType(StandInServer.Field(main, "m_Users"), Ralmedex.Telnedor.Users).GetAccountForSAFEX("BOB01")
+            Assert.True(StandInServer.WaitFor(Function() account.TodaysPositions.Count = 1 AndAlso account.TodaysDeals.Count = 1))
+            Dim position As Ralmedex.Telnedor.Position = account.TodaysPositions("BOB01", "MAR27 ALSI")
+            Assert.Equal({"MAR27 ALSI", "3", "3"}, {position.Contract, CStr(position.Bought), CStr(position.ClosePos)})
+            Assert.Equal(71300.0, CType(account.TodaysDeals(0), Ralmedex.Telnedor.Deal).Price)
+            ' The filled order went to the completed orders; the resting one is still active.
+            Assert.Equal(1, account.TodaysCompletedOrders.Count)
+            Assert.Single(Rows(main, "Active Orders"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnActiveOrderIsEditedAndSuspended()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = Logged(server, answers)
+            StandInServer.Menu(main, "mnuFutures").PerformClick()
+            StandInServer.Menu(main, "mnuActiveOrders").PerformClick()
+            StandInServer.Menu(main, "mnuSuspendedOrders").PerformClick()
+            Buy(main, 2, 71000D)
+            Assert.True(StandInServer.WaitFor(Function() Rows(main, "Active Orders").Count = 1))
+            Dim active As Form = Screen(main, "Active Orders")
+            Dim lv As ListView = CType(StandInServer.Field(active, "lv"), ListView)
+            lv.Items(0).Selected = True
+
+            answers.Add("Edit Order", Sub(f)
+                                          f.Controls.OfType(Of TextBox)().Single().Text = "5"
+                                          f.AcceptButton.PerformClick()
+                                      End Sub)
+            CType(StandInServer.Field(active, "mnuEditOrder"), MenuItem).PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() Rows(main, "Active Orders").Single() = "MAR27 ALSI B 5 71000 7 BOB01"))
+
+            answers.Add("Acme Information", Sub(f) f.Close())
+            lv.Items(0).Selected = True
+            CType(StandInServer.Field(active, "mnuSuspendOrder"), MenuItem).PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() Rows(main, "Active Orders").Count = 0 AndAlso Rows(main, "Suspended Orders").Count = 1))
+            Assert.Equal("MAR27 ALSI B 5 71000 7 BOB01", Rows(main, "Suspended Orders").Single())
+            Assert.Contains("Acme Information", answers.Titles)
+        End Using
+    End Sub
+
+End Class
