@@ -14,6 +14,9 @@ Public Class Market
     Public ReadOnly Book As New List(Of Order)
     Public ReadOnly Deals As New List(Of Deal)
     Public ReadOnly Positions As New List(Of Position)
+    Public ReadOnly MarkToMarkets As New MarkToMarkets
+    ''' <summary>Each contract's number, by name, as BufferFactory writes contract keys.</summary>
+    Public ReadOnly ContractKeys As New Hashtable
     Private _seq As Integer
 
     Public Shared Function Load(ByVal file As String) As Market
@@ -49,7 +52,10 @@ Public Class Market
                 c.SettlementDate = Date.Parse(f(14), Globalization.CultureInfo.InvariantCulture)
                 Contracts.Add(c)
                 ContractTypes(c.ContractName) = CType(CByte(f(4)), ContractTypes)
+                ContractKeys(c.ContractName) = CInt(c.DivContracts)
                 DecimalPlaces(c.ContractName) = CShort(f(5))
+            Case "mtm"
+                MarkToMarkets.Add(New MarkToMarket With {.Contract = f(1), .MarkTo = Val(f(2)), .PreviousClose = Val(f(3)), .Volatility = Val(f(4)), .OpenInterest = Val(f(5))})
             Case "order"
                 Dim o As New Order With {.BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Double.Parse(f(5), Globalization.CultureInfo.InvariantCulture)}
                 o.Contract = f(1)
@@ -137,6 +143,16 @@ Public Class Market
     ''' <summary>Whether a user sees an account: his own, or any for a dealer.</summary>
     Public Function Sees(ByVal user As String, ByVal account As String) As Boolean
         Return Replies(user).IsDealer OrElse Users.GetUserForSAFEX(account) Is Users(user)
+    End Function
+
+    ''' <summary>The mark-to-market prices, with today's best bid and offer and the volume traded.</summary>
+    Public Function GetMarkToMarkets() As MarkToMarkets
+        For Each m As MarkToMarket In MarkToMarkets
+            Dim d As Depth = GetDepth(m.Contract)
+            m.LastBid = d.Bid : m.LastOffer = d.Offer
+            m.DaysVolume = Deals.Where(Function(x) x.Contract = m.Contract AndAlso x.BuySell = "B"c).Sum(Function(x) x.Qty)
+        Next
+        Return MarkToMarkets
     End Function
 
     Public Function GetDepths() As Dictionary(Of String, Depth)

@@ -18,6 +18,7 @@ Public Class Program
         Dim folder As String = If(args.Length > 1, args(1), AppDomain.CurrentDomain.BaseDirectory)
         Market = Market.Load(Path.Combine(folder, "TelnedorServer.txt"))
         BufferFactory.SetMemberKeys(Market.Members)
+        BufferFactory.SetContractKeys(Market.ContractKeys)
         Dim listener As New TcpListener(IPAddress.Loopback, CInt(args(0)))
         listener.Start()
         Console.WriteLine("listening on 127.0.0.1:" & args(0))
@@ -160,6 +161,7 @@ Public Class Session
                 Send(Fast(BufferFactory.GetBuffer(market.Members)))
                 Send(Fast(BufferFactory.GetBuffer(market.Contracts)))
                 Send(Fast(BufferFactory.GetBuffer(market.GetDepths())))
+                Send(Fast(BufferFactory.GetBuffer(market.GetMarkToMarkets())))
                 For Each o As Order In market.Book.Where(Function(x) market.Sees(name, x.Principle))
                     Send(Packed(TelnedorMessage.OrderCompressedTelnedorMessageType, o))
                 Next

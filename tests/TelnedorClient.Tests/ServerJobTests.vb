@@ -14,6 +14,8 @@ Public Class ServerJobTests
             Dim depths As Ralmedex.Telnedor.Depths = CType(StandInServer.Field(main, "m_Depths"), Ralmedex.Telnedor.Depths)
             Assert.Equal(11, depths.Count)
             Assert.Equal("ANN02", depths("MAR27 ALSI").BidPrinciples(1))
+            Dim marks As Ralmedex.Telnedor.MarkToMarkets = CType(StandInServer.Field(main, "m_MarkToMarkets"), Ralmedex.Telnedor.MarkToMarkets)
+            Assert.Equal({"MAR27 ALSI 71280 71250 71300"}, marks.Cast(Of Ralmedex.Telnedor.MarkToMarket)().Where(Function(m) m.Contract = "MAR27 ALSI").Select(Function(m) m.Contract & " " & m.MarkTo & " " & m.LastBid & " " & m.LastOffer))
             Assert.False(StandInServer.Menu(main, "mnuClients").Visible)
         End Using
     End Sub
@@ -31,9 +33,10 @@ Public Class ServerJobTests
     End Sub
 
     <Fact>
-    Public Sub TheFuturesScreenShowsTheFuturesWithTheirDepthAndItsChanges()
+    Public Sub TheFuturesScreenShowsTheFuturesWithTheirDepthAndItsChangesAndFiltersThem()
         Using server As New StandInServer()
-            Dim main As frmMain = server.Connect("bob", "pw", New TestDialogs.DialogAnswers())
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = server.Connect("bob", "pw", answers)
             Assert.True(StandInServer.WaitFor(Function() Not CBool(StandInServer.Field(main, "m_InInit"))))
             StandInServer.Menu(main, "mnuFutures").PerformClick()
             Dim screen As Form = main.MdiChildren.Single()
@@ -46,6 +49,20 @@ Public Class ServerJobTests
             server.Type("order|MAR27 ALSI|B|ANN01|4|71275")
             Assert.True(StandInServer.WaitFor(Function() CSng(mar(2)) = 71275.0F))
             Assert.Equal(4S, CShort(mar(1)))
+
+            ' The contract filter, with ALSI ticked and its month MAR27 chosen, shows that contract alone.
+            answers.Add(Sub(f)
+                            f.Controls.Find("pnlMonths", True)(0).Controls.OfType(Of CheckBox)().Single(Function(c) c.Text = "ALSI").Checked = True
+                            TestDialogs.Find(Of Button)(f, "btnOK").PerformClick()
+                        End Sub)
+            answers.Add(Sub(f)
+                            Dim months As CheckedListBox = TestDialogs.Find(Of CheckedListBox)(f, "clbMonths")
+                            months.SetItemChecked(months.Items.IndexOf("MAR27"), True)
+                            TestDialogs.Find(Of Button)(f, "btnOK").PerformClick()
+                        End Sub)
+            CType(StandInServer.Field(screen, "mnuCustomFilter"), MenuItem).PerformClick()
+            Dim grid As DataGridView = screen.Controls.Find("GridControl1", True)(0).Controls.OfType(Of DataGridView)().Single()
+            Assert.Equal({"MAR27 ALSI"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
         End Using
     End Sub
 
