@@ -22,13 +22,16 @@ Public Class Market
     Public Shared Function Load(ByVal file As String) As Market
         Dim m As New Market
         For Each line As String In IO.File.ReadAllLines(file)
-            If line.Trim() <> "" AndAlso Not line.StartsWith("#") Then m.Apply(line)
+            If line.Trim() <> "" AndAlso Not line.StartsWith("#") Then
+                Dim o As Order = m.Apply(line)
+                If o IsNot Nothing Then m.Accept(o) : m.Match(o)
+            End If
         Next
         Return m
     End Function
 
-    ''' <summary>Takes one record of the data file; returns the contract whose depth it changed.</summary>
-    Public Function Apply(ByVal line As String) As String
+    ''' <summary>Takes one record of the data file; an order it returns, still to be accepted and matched.</summary>
+    Public Function Apply(ByVal line As String) As Order
         Dim f() As String = line.Split("|"c)
         Select Case f(0)
             Case "user"
@@ -59,9 +62,7 @@ Public Class Market
             Case "order"
                 Dim o As New Order With {.BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Double.Parse(f(5), Globalization.CultureInfo.InvariantCulture)}
                 o.Contract = f(1)
-                Accept(o)
-                Match(o)
-                Return f(1)
+                Return o
         End Select
         Return Nothing
     End Function

@@ -39,8 +39,8 @@ Public Class Program
             Dim line As String = Console.ReadLine()
             If line Is Nothing Then Threading.Thread.Sleep(Threading.Timeout.Infinite)
             SyncLock Market
-                Dim changed As String = Market.Apply(line)
-                If changed IsNot Nothing Then Broadcast(Session.Fast(BufferFactory.GetBuffer(Market.GetDepth(changed))))
+                Dim o As Order = Market.Apply(line)
+                If o IsNot Nothing Then Place(o)
             End SyncLock
         Loop
     End Sub
@@ -60,6 +60,14 @@ Public Class Program
             Broadcast(Session.Packed(TelnedorMessage.DealCompressedTelnedorMessageType, d), d.Principle)
             Broadcast(Session.Packed(TelnedorMessage.PositionCompressedTelnedorMessageType, Market.GetPosition(d.Principle, d.Contract)), d.Principle)
         Next
+    End Sub
+
+    ''' <summary>A new order: active for its users, traded against the market, and the changed depth to all.</summary>
+    Public Shared Sub Place(ByVal o As Order)
+        Market.Accept(o)
+        SendOrder(Ralmedex.Telnedor.Action.Insert, o)
+        SendDeals(Market.Match(o))
+        Broadcast(Session.Fast(BufferFactory.GetBuffer(Market.GetDepth(o.Contract))))
     End Sub
 
     Public Shared Sub SendOrder(ByVal action As Ralmedex.Telnedor.Action, ByVal o As Order)
@@ -179,11 +187,7 @@ Public Class Session
                 t.Decode(QuickCompression.Decompress(payload))
                 Dim o As New Order With {.Principle = t.Account, .BuySell = If(t.Side = Alvero.YieldX.Data.Side.Buy, "B"c, "S"c), .Qty = t.Qty, .Price = t.Price, .User = User, .Dealer = t.UserCode}
                 o.Contract = t.Symbol
-                market.Accept(o)
-                Program.SendOrder(Ralmedex.Telnedor.Action.Insert, o)
-                Dim deals As List(Of Deal) = market.Match(o)
-                Program.SendDeals(deals)
-                Program.Broadcast(Fast(BufferFactory.GetBuffer(market.GetDepth(o.Contract))))
+                Program.Place(o)
 
             Case Ralmedex.Telnedor.Constants.commsSuspendOrder
                 Dim seq As Integer = BitConverter.ToInt32(QuickCompression.Decompress(payload), 0)

@@ -85,6 +85,23 @@ Public Class StandInServer
         Return form.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(form)
     End Function
 
+    ''' <summary>What a window shows: its list and grid rows (cells split by |) and its labels.</summary>
+    Public Shared Function Shown(ByVal c As Control) As List(Of String)
+        Dim lines As New List(Of String)
+        For Each x As Control In c.Controls
+            If TypeOf x Is ListView Then
+                lines.AddRange(CType(x, ListView).Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(q) q.Text))))
+            ElseIf TypeOf x Is DataGridView Then
+                lines.AddRange(CType(x, DataGridView).Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(q) Convert.ToString(q.Value)))))
+            ElseIf TypeOf x Is Label Then
+                lines.Add(x.Text)
+            Else
+                lines.AddRange(Shown(x))
+            End If
+        Next
+        Return lines
+    End Function
+
     ''' <summary>Lets the program handle what arrives until the condition holds (or 20 s pass).</summary>
     Public Shared Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
         Dim deadline As Date = Now.AddSeconds(20)

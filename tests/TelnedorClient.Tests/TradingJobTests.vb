@@ -96,4 +96,54 @@ Public Class TradingJobTests
         End Using
     End Sub
 
+    ''' <summary>Bob logged in with these windows open, then buying 3 MAR27 ALSI at 71300 on the server's market.</summary>
+    Private Shared Function Traded(ByVal server As StandInServer, ByVal ParamArray windows() As String) As frmMain
+        Dim answers As New TestDialogs.DialogAnswers()
+        Dim main As frmMain = Logged(server, answers)
+        answers.Add("Acme Information", Sub(f) f.Close())
+        For Each m As String In windows
+            StandInServer.Menu(main, m).PerformClick()
+        Next
+        server.Type("order|MAR27 ALSI|B|BOB01|3|71300")
+        Dim account As Ralmedex.Telnedor.Account = CType(StandInServer.Field(main, "m_Users"), Ralmedex.Telnedor.Users).GetAccountForSAFEX("BOB01")
+        Assert.True(StandInServer.WaitFor(Function() account.TodaysPositions.Count = 1 AndAlso answers.Titles.Contains("Acme Information")))
+        Return main
+    End Function
+
+    <Fact>
+    Public Sub ThePositionsWindowShowsTheTradedPosition()
+        Using server As New StandInServer()
+            Dim main As frmMain = Traded(server, "mnuPositions")
+            Assert.True(StandInServer.WaitFor(Function() StandInServer.Shown(Screen(main, "Positions")).Contains("MAR27 ALSI|0|3|0|3|BOB01")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheBalancesWindowHoldsTheMarginOfThePosition()
+        Using server As New StandInServer()
+            Dim main As frmMain = Traded(server, "mnuBalances")
+            ' 3 contracts at an initial margin (IMR) of 40000 each.
+            Assert.True(StandInServer.WaitFor(Function() CType(StandInServer.Field(Screen(main, "Account"), "lbCurrentMargin"), Label).Text = "120000.00"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheMtmWindowListsTheServersPrices()
+        Using server As New StandInServer()
+            Dim main As frmMain = Logged(server, New TestDialogs.DialogAnswers())
+            StandInServer.Menu(main, "mnuMTM").PerformClick()
+            Assert.Contains("MAR27 ALSI|71280.00|18.50|0|12000|71250.00|71300.00|71100.00", StandInServer.Shown(Screen(main, "Mark to Market Data")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheTickersShowTheDealAndTheNewBid()
+        Using server As New StandInServer()
+            Dim main As frmMain = Traded(server, "mnuDealTicker", "mnuMarketTicker")
+            Assert.True(StandInServer.WaitFor(Function() StandInServer.Shown(Screen(main, "Deal Ticker")).Any(Function(l) l.EndsWith("BOB01  B 3 MAR27 ALSI 71300.00"))))
+            server.Type("order|MAR27 ALSI|B|ANN02|1|71260")
+            Assert.True(StandInServer.WaitFor(Function() StandInServer.Shown(Screen(main, "Market Ticker")).Contains("Bid: MAR27 ALSI 1 71260")))
+        End Using
+    End Sub
+
 End Class
