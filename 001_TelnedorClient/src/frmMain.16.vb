@@ -253,6 +253,11 @@ Partial Public Class frmMain
         mnuSuspendedOrders.Enabled = True
     End Sub
 
+    Private Sub m_UnmatchedDealForm_CloseForm() Handles m_UnmatchedDealForm.CloseForm
+        m_UnmatchedDealForm = Nothing
+        mnuUnmatchedDeals.Enabled = True
+    End Sub
+
     Private Sub m_CompletedOrders_CloseForm() Handles m_CompletedOrders.CloseForm
         m_CompletedOrders = Nothing
         mnuCompletedOrders.Enabled = True

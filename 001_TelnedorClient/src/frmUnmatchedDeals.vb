@@ -177,4 +177,9 @@ Public Class frmUnmatchedDeals
     Public Sub DeleteAllDeals()
         data.Rows.Clear()
     End Sub
+
+    Private Sub frmUnmatchedDeals_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        RaiseEvent CloseForm()
+    End Sub
+
 End Class

@@ -73,9 +73,13 @@ namespace DevExpress.XtraEditors.Repository
 {
     using System.ComponentModel;
 
-    public class RepositoryItem
+    public class RepositoryItem : ISupportInitialize
     {
         public string Name { get; set; }
+
+        public void BeginInit() { }
+
+        public void EndInit() { }
     }
 
     public class RepositoryItemTextEdit : RepositoryItem

@@ -15,6 +15,8 @@ Public Class Market
     Public ReadOnly Deals As New List(Of Deal)
     Public ReadOnly Positions As New List(Of Position)
     Public ReadOnly MarkToMarkets As New MarkToMarkets
+    ''' <summary>Deals reported by one member that the other has not confirmed, by number.</summary>
+    Public ReadOnly UnmatchedDeals As New Hashtable
     ''' <summary>Each contract's number, by name, as BufferFactory writes contract keys.</summary>
     Public ReadOnly ContractKeys As New Hashtable
     Private _seq As Integer
@@ -59,6 +61,10 @@ Public Class Market
                 DecimalPlaces(c.ContractName) = CShort(f(5))
             Case "mtm"
                 MarkToMarkets.Add(New MarkToMarket With {.Contract = f(1), .MarkTo = Val(f(2)), .PreviousClose = Val(f(3)), .Volatility = Val(f(4)), .OpenInterest = Val(f(5))})
+            Case "unmatched"
+                Dim u As New UnmatchedDeal With {.Seq = UnmatchedDeals.Count + 1, .BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Val(f(5)), .ReportingMember = f(6), .CounterMember = f(7), .Time = Date.Now}
+                u.ContractType = ContractTypes(f(1)) : u.Contract = f(1)
+                UnmatchedDeals(u.Seq) = u
             Case "order"
                 Dim o As New Order With {.BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Double.Parse(f(5), Globalization.CultureInfo.InvariantCulture)}
                 o.Contract = f(1)

@@ -179,6 +179,11 @@ Public Class Session
                 For Each p As Position In market.Positions.Where(Function(x) market.Sees(name, x.Principle))
                     Send(Packed(TelnedorMessage.PositionCompressedTelnedorMessageType, p))
                 Next
+                Dim unmatched As New Hashtable
+                For Each u As UnmatchedDeal In market.UnmatchedDeals.Values
+                    If market.Sees(name, u.Principle) Then unmatched(u.Seq) = u
+                Next
+                If unmatched.Count > 0 Then Send(Packed(TelnedorMessage.UnmatchedDealFileTelnedorMessageType, unmatched))
                 Send(Frame(TelnedorMessage.EndInitTelnedorMessageType, New Byte() {}))
                 User = reply.UserName
 

@@ -146,4 +146,18 @@ Public Class TradingJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheUnmatchedDealsWindowShowsTheServersAndOpensAgainOnceClosed()
+        Using server As New StandInServer()
+            Dim main As frmMain = Logged(server, New TestDialogs.DialogAnswers())
+            Dim menu As MenuItem = StandInServer.Menu(main, "mnuUnmatchedDeals")
+            Assert.True(menu.Visible)
+            menu.PerformClick()
+            Assert.Contains(StandInServer.Shown(Screen(main, "Unmatched Deals")), Function(l) l.StartsWith("JUN27 ALSI|B|2|72000|"))
+            Screen(main, "Unmatched Deals").Close()
+            menu.PerformClick()
+            Assert.Single(main.MdiChildren, Function(f) f.Text = "Unmatched Deals" AndAlso f.Visible)
+        End Using
+    End Sub
+
 End Class
