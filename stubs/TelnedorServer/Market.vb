@@ -15,6 +15,7 @@ Public Class Market
     Public ReadOnly Deals As New List(Of Deal)
     Public ReadOnly Positions As New List(Of Position)
     Public ReadOnly MarkToMarkets As New MarkToMarkets
+    Public ReadOnly StoplossOrders As New List(Of StoplossOrder)
     ''' <summary>Deals reported by one member that the other has not confirmed, by number.</summary>
     Public ReadOnly UnmatchedDeals As New Hashtable
     ''' <summary>Each contract's number, by name, as BufferFactory writes contract keys.</summary>
@@ -61,6 +62,10 @@ Public Class Market
                 DecimalPlaces(c.ContractName) = CShort(f(5))
             Case "mtm"
                 MarkToMarkets.Add(New MarkToMarket With {.Contract = f(1), .MarkTo = Val(f(2)), .PreviousClose = Val(f(3)), .Volatility = Val(f(4)), .OpenInterest = Val(f(5))})
+            Case "stoploss"
+                Dim o As New StoplossOrder With {.BuySell = f(2), .SAFEXCode = f(3), .Qty = CInt(f(4)), .Price = CSng(Val(f(5))), .SlipPoints = CSng(Val(f(6))), .ReferenceCode = "SL" & (StoplossOrders.Count + 1), .EntryDateTime = Date.Now, .ExpiryDateTime = Date.Today.AddDays(1)}
+                o.ContractType = ContractTypes(f(1)) : o.Contract = f(1)
+                StoplossOrders.Add(o)
             Case "unmatched"
                 Dim u As New UnmatchedDeal With {.Seq = UnmatchedDeals.Count + 1, .BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Val(f(5)), .ReportingMember = f(6), .CounterMember = f(7), .Time = Date.Now}
                 u.ContractType = ContractTypes(f(1)) : u.Contract = f(1)

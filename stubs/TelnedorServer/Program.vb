@@ -179,6 +179,9 @@ Public Class Session
                 For Each p As Position In market.Positions.Where(Function(x) market.Sees(name, x.Principle))
                     Send(Packed(TelnedorMessage.PositionCompressedTelnedorMessageType, p))
                 Next
+                For Each o As StoplossOrder In market.StoplossOrders.Where(Function(x) market.Sees(name, x.SAFEXCode))
+                    Send(Packed(TelnedorMessage.StoplossOrderCompressedTelnedorMessageType, o))
+                Next
                 Dim unmatched As New Hashtable
                 For Each u As UnmatchedDeal In market.UnmatchedDeals.Values
                     If market.Sees(name, u.Principle) Then unmatched(u.Seq) = u
@@ -202,6 +205,16 @@ Public Class Session
                 o.State = "S"c
                 Program.SendOrder(Ralmedex.Telnedor.Action.Update, o)
                 Program.Broadcast(Fast(BufferFactory.GetBuffer(market.GetDepth(o.Contract))))
+
+            Case Ralmedex.Telnedor.Constants.commsSuspendStoplossOrder
+                Dim reference As String = New BinaryReader(New MemoryStream(QuickCompression.Decompress(payload))).ReadString()
+                Dim o As StoplossOrder = market.StoplossOrders.FirstOrDefault(Function(x) x.ReferenceCode = reference AndAlso market.Sees(User, x.SAFEXCode))
+                If o Is Nothing Then Return
+                market.StoplossOrders.Remove(o)
+                Dim ms As New MemoryStream
+                Dim w As New BinaryWriter(ms)
+                w.Write(o.ReferenceCode) : w.Write(o.SAFEXCode)
+                Program.Broadcast(Frame(TelnedorMessage.SuspendStoplossOrderCompressedTelnedorMessageType, QuickCompression.Compress(ms.ToArray())), o.SAFEXCode)
 
             Case Ralmedex.Telnedor.Constants.commsCancelReplaceOrder
                 Dim c As New Alvero.YieldX.Data.CancelReplaceOrder

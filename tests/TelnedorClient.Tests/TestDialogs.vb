@@ -37,12 +37,12 @@ Public Class TestDialogs
             End While
         End Sub
 
-        ''' <summary>Answers the newest dialog first: a box that opens over another must close before it.</summary>
+        ''' <summary>Answers the newest modal dialog first (a box that opens over another must close before it); other windows are left alone.</summary>
         Private Sub Answer()
             For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToArray()
                 SyncLock _answers
                     Dim i As Integer = _answers.FindIndex(Function(a) a.Key Is Nothing OrElse a.Key = f.Text)
-                    If Not _seen.Contains(f) AndAlso f.Visible AndAlso i >= 0 Then
+                    If Not _seen.Contains(f) AndAlso f.Visible AndAlso f.Modal AndAlso i >= 0 Then
                         _seen.Add(f)
                         Titles.Add(f.Text)
                         Dim answer As Action(Of Form) = _answers(i).Value

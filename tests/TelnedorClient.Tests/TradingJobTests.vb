@@ -160,4 +160,18 @@ Public Class TradingJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AStoplossOrderOfTheServerIsShownAndSuspended()
+        Using server As New StandInServer()
+            Dim main As frmMain = Logged(server, New TestDialogs.DialogAnswers())
+            StandInServer.Menu(main, "mnuStoplossOrders").PerformClick()
+            Dim window As Form = Screen(main, "Stoploss Orders")
+            Dim lv As ListView = CType(StandInServer.Field(window, "lv"), ListView)
+            Assert.Contains(StandInServer.Shown(window), Function(l) l.StartsWith("MAR27 ALSI|S|1|70500"))
+            lv.Items(0).Selected = True
+            CType(StandInServer.Field(window, "mnuSuspendOrder"), MenuItem).PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() lv.Items.Count = 0))
+        End Using
+    End Sub
+
 End Class
