@@ -133,13 +133,29 @@ Public Class Market
 
     Private Function Trade(ByVal o As Order, ByVal qty As Integer, ByVal price As Double) As Deal
         o.Qty -= qty
-        Dim d As New Deal With {.Seq = o.Seq, .DealSeq = Deals.Count + 1, .Principle = o.Principle, .Member = o.Member, .BuySell = o.BuySell, .Qty = qty, .Price = price, .Time = Date.Now, .ReferenceCode = o.ReferenceCode}
+        Dim d As New Deal With {.Seq = o.Seq, .DealSeq = Deals.Count + 1, .SubAcc = "", .Dealer = "", .Principle = o.Principle, .Member = o.Member, .BuySell = o.BuySell, .Qty = qty, .Price = price, .Time = Date.Now, .ReferenceCode = o.ReferenceCode}
         d.ContractType = o.ContractType : d.Contract = o.Contract
         Deals.Add(d)
         Dim p As Position = GetPosition(o.Principle, o.Contract)
         If o.BuySell = "B"c Then p.Bought += qty Else p.Sold += qty
         p.ClosePos = p.OpenPos + p.Bought - p.Sold
         Return d
+    End Function
+
+    ''' <summary>
+    ''' Adds deals of one account into the first: it takes their whole quantity at their average
+    ''' price and the others go. Nothing when fewer than two are given.
+    ''' </summary>
+    Public Function Add(ByVal added As List(Of Deal)) As AddDeals
+        If added.Count < 2 Then Return Nothing
+        Dim total As Integer = added.Sum(Function(d) d.Qty)
+        Dim reply As New AddDeals With {.Price = added.Sum(Function(d) d.Qty * d.Price) / total}
+        reply.SeqNrs.AddRange(added.Select(Function(d) d.DealSeq))
+        added(0).Qty = total : added(0).Price = reply.Price
+        For Each d As Deal In added.Skip(1)
+            Deals.Remove(d)
+        Next
+        Return reply
     End Function
 
     Public Function GetPosition(ByVal principle As String, ByVal contract As String) As Position

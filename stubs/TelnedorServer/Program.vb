@@ -146,6 +146,10 @@ Public Class Session
         End Try
     End Sub
 
+    Private Sub SendAdded(ByVal added As AddDeals, ByVal account As String)
+        If added IsNot Nothing Then Program.Broadcast(Packed(TelnedorMessage.AddDealsTelnedorMessageType, added), account)
+    End Sub
+
     Private Sub Handle(ByVal id As Byte, ByVal payload() As Byte)
         Dim market As Market = Program.Market
         Select Case id
@@ -205,6 +209,21 @@ Public Class Session
                 o.State = "S"c
                 Program.SendOrder(Ralmedex.Telnedor.Action.Update, o)
                 Program.Broadcast(Fast(BufferFactory.GetBuffer(market.GetDepth(o.Contract))))
+
+            Case Ralmedex.Telnedor.Constants.commsCDD
+                ' Add selected deals: the deal numbers, in the order chosen.
+                Dim numbers As ArrayList = CType(New BinaryFormatter().Deserialize(New MemoryStream(QuickCompression.Decompress(payload))), ArrayList)
+                Dim chosen As List(Of Deal) = numbers.Cast(Of Integer)().Select(Function(n) market.Deals.FirstOrDefault(Function(d) d.DealSeq = n AndAlso market.Sees(User, d.Principle))).ToList()
+                If chosen.Contains(Nothing) Then Return
+                SendAdded(market.Add(chosen), chosen(0).Principle)
+
+            Case Ralmedex.Telnedor.Constants.commsAddDeals
+                ' Add deals for a client: his deals of each contract and side become one.
+                Dim account As String = New BinaryReader(New MemoryStream(QuickCompression.Decompress(payload))).ReadString()
+                If Not market.Sees(User, account) Then Return
+                For Each same In market.Deals.Where(Function(d) d.Principle = account).GroupBy(Function(d) d.Contract & d.BuySell).ToList()
+                    SendAdded(market.Add(same.ToList()), account)
+                Next
 
             Case Ralmedex.Telnedor.Constants.commsSuspendStoplossOrder
                 Dim reference As String = New BinaryReader(New MemoryStream(QuickCompression.Decompress(payload))).ReadString()

@@ -174,4 +174,33 @@ Public Class TradingJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SelectedDealsAreAddedIntoOneAtTheirAveragePrice()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = Logged(server, answers)
+            For i As Integer = 1 To 3
+                answers.Add("Acme Information", Sub(f) f.Close())
+            Next
+            StandInServer.Menu(main, "mnuDeals").PerformClick()
+            ' Offers: 3 at 71300 and 2 at 71400. Bob buys 1, then 3: deals of 1 and 2 at 71300 and 1 at 71400.
+            server.Type("order|MAR27 ALSI|S|ANN02|2|71400")
+            server.Type("order|MAR27 ALSI|B|BOB01|1|71300")
+            server.Type("order|MAR27 ALSI|B|BOB01|3|71400")
+            Dim account As Ralmedex.Telnedor.Account = CType(StandInServer.Field(main, "m_Users"), Ralmedex.Telnedor.Users).GetAccountForSAFEX("BOB01")
+            Assert.True(StandInServer.WaitFor(Function() account.TodaysDeals.Count = 3))
+
+            Dim window As Form = Screen(main, "Deals")
+            Dim grid As DataGridView = window.Controls.Find("GridControl1", True)(0).Controls.OfType(Of DataGridView)().Single()
+            For Each row As DataGridViewRow In grid.Rows
+                row.Selected = True
+            Next
+            CType(StandInServer.Field(window, "mnuAddSelectedDeals"), MenuItem).PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() account.TodaysDeals.Count = 1))
+            Dim deal As Ralmedex.Telnedor.Deal = CType(account.TodaysDeals(0), Ralmedex.Telnedor.Deal)
+            ' (1 x 71300 + 2 x 71300 + 1 x 71400) / 4
+            Assert.Equal({4.0, 71325.0}, {CDbl(deal.Qty), deal.Price})
+        End Using
+    End Sub
+
 End Class
