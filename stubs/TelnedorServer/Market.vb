@@ -85,8 +85,8 @@ Public Class Market
         d.Contract = contract
         d.DecimalPlaces = DecimalPlaces(contract)
         d.LastTime = "00:00"
-        Dim bids = Book.Where(Function(o) o.Contract = contract AndAlso o.BuySell = "B"c).OrderByDescending(Function(o) o.Price)
-        Dim offers = Book.Where(Function(o) o.Contract = contract AndAlso o.BuySell = "S"c).OrderBy(Function(o) o.Price)
+        Dim bids = Book.Where(Function(o) o.Contract = contract AndAlso o.BuySell = "B"c).OrderByDescending(Function(o) o.Price).ToList()
+        Dim offers = Book.Where(Function(o) o.Contract = contract AndAlso o.BuySell = "S"c).OrderBy(Function(o) o.Price).ToList()
         For Each o As Order In bids
             d.BidPrices.Add(o.Price) : d.BidQtys.Add(o.Qty) : d.BidPrinciples.Add(o.Principle)
         Next
@@ -94,12 +94,12 @@ Public Class Market
             d.OfferPrices.Add(o.Price) : d.OfferQtys.Add(o.Qty) : d.OfferPrinciples.Add(o.Principle)
         Next
         If bids.Any() Then
-            d.Bid = CSng(bids.First().Price)
-            d.BidQty = CShort(bids.Where(Function(o) o.Price = bids.First().Price).Sum(Function(o) o.Qty))
+            d.Bid = CSng(bids(0).Price)
+            d.BidQty = CShort(bids.Where(Function(o) o.Price = bids(0).Price).Sum(Function(o) o.Qty))
         End If
         If offers.Any() Then
-            d.Offer = CSng(offers.First().Price)
-            d.OfferQty = CShort(offers.Where(Function(o) o.Price = offers.First().Price).Sum(Function(o) o.Qty))
+            d.Offer = CSng(offers(0).Price)
+            d.OfferQty = CShort(offers.Where(Function(o) o.Price = offers(0).Price).Sum(Function(o) o.Qty))
         End If
         Return d
     End Function

@@ -67,7 +67,12 @@ Public Class Program
         Market.Accept(o)
         SendOrder(Ralmedex.Telnedor.Action.Insert, o)
         SendDeals(Market.Match(o))
-        Broadcast(Session.Fast(BufferFactory.GetBuffer(Market.GetDepth(o.Contract))))
+        SendDepth(o.Contract)
+    End Sub
+
+    ''' <summary>A contract's depth, to every logged-in user.</summary>
+    Public Shared Sub SendDepth(ByVal contract As String)
+        Broadcast(Session.Fast(BufferFactory.GetBuffer(Market.GetDepth(contract))))
     End Sub
 
     Public Shared Sub SendOrder(ByVal action As Ralmedex.Telnedor.Action, ByVal o As Order)
@@ -208,7 +213,7 @@ Public Class Session
                 market.Book.Remove(o)
                 o.State = "S"c
                 Program.SendOrder(Ralmedex.Telnedor.Action.Update, o)
-                Program.Broadcast(Fast(BufferFactory.GetBuffer(market.GetDepth(o.Contract))))
+                Program.SendDepth(o.Contract)
 
             Case Ralmedex.Telnedor.Constants.commsCDD
                 ' Add selected deals: the deal numbers, in the order chosen.
@@ -242,7 +247,7 @@ Public Class Session
                 If o Is Nothing OrElse c.OrderQuantity <= 0 Then Return
                 o.Qty = c.OrderQuantity
                 Program.SendOrder(Ralmedex.Telnedor.Action.Update, o)
-                Program.Broadcast(Fast(BufferFactory.GetBuffer(market.GetDepth(o.Contract))))
+                Program.SendDepth(o.Contract)
         End Select
     End Sub
 End Class

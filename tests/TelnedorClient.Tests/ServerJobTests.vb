@@ -61,7 +61,7 @@ Public Class ServerJobTests
                             TestDialogs.Find(Of Button)(f, "btnOK").PerformClick()
                         End Sub)
             CType(StandInServer.Field(screen, "mnuCustomFilter"), MenuItem).PerformClick()
-            Dim grid As DataGridView = screen.Controls.Find("GridControl1", True)(0).Controls.OfType(Of DataGridView)().Single()
+            Dim grid As DataGridView = StandInServer.Grid(screen)
             Assert.Equal({"MAR27 ALSI"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
         End Using
     End Sub

@@ -85,6 +85,16 @@ Public Class StandInServer
         Return form.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(form)
     End Function
 
+    ''' <summary>The grid of a window with the DevExpress grid (GridControl1).</summary>
+    Public Shared Function Grid(ByVal window As Form) As DataGridView
+        Return window.Controls.Find("GridControl1", True)(0).Controls.OfType(Of DataGridView)().Single()
+    End Function
+
+    ''' <summary>An account as the program holds it, with its orders, deals and positions.</summary>
+    Public Shared Function Account(ByVal main As frmMain, ByVal code As String) As Ralmedex.Telnedor.Account
+        Return CType(Field(main, "m_Users"), Ralmedex.Telnedor.Users).GetAccountForSAFEX(code)
+    End Function
+
     ''' <summary>What a window shows: its list and grid rows (cells split by |) and its labels.</summary>
     Public Shared Function Shown(ByVal c As Control) As List(Of String)
         Dim lines As New List(Of String)

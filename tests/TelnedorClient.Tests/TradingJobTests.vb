@@ -16,7 +16,7 @@ Public Class TradingJobTests
 
     ''' <summary>A left click on a cell of a market screen's grid.</summary>
     Private Shared Sub ClickCell(ByVal screen As Form, ByVal contract As String, ByVal field As String)
-        Dim grid As DataGridView = screen.Controls.Find("GridControl1", True)(0).Controls.OfType(Of DataGridView)().Single()
+        Dim grid As DataGridView = StandInServer.Grid(screen)
         Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(0).Value) = contract)
         Dim column As DataGridViewColumn = grid.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) CType(c.Tag, DevExpress.XtraGrid.Columns.GridColumn).FieldName = field)
         Dim cell As System.Drawing.Rectangle = grid.GetCellDisplayRectangle(column.Index, row.Index, False)
@@ -55,7 +55,7 @@ Public Class TradingJobTests
             ' Buying 3 at the offer takes the 3 offered at 71300: a deal, and a position of 3 bought.
             answers.Add("Acme Information", Sub(f) f.Close())
             Buy(main, 3, 71300D)
-            Dim account As Ralmedex.Telnedor.Account = CType(StandInServer.Field(main, "m_Users"), Ralmedex.Telnedor.Users).GetAccountForSAFEX("BOB01")
+            Dim account As Ralmedex.Telnedor.Account = StandInServer.Account(main, "BOB01")
             Assert.True(StandInServer.WaitFor(Function() account.TodaysPositions.Count = 1 AndAlso account.TodaysDeals.Count = 1))
             Dim position As Ralmedex.Telnedor.Position = account.TodaysPositions("BOB01", "MAR27 ALSI")
             Assert.Equal({"MAR27 ALSI", "3", "3"}, {position.Contract, CStr(position.Bought), CStr(position.ClosePos)})
@@ -105,7 +105,7 @@ Public Class TradingJobTests
             StandInServer.Menu(main, m).PerformClick()
         Next
         server.Type("order|MAR27 ALSI|B|BOB01|3|71300")
-        Dim account As Ralmedex.Telnedor.Account = CType(StandInServer.Field(main, "m_Users"), Ralmedex.Telnedor.Users).GetAccountForSAFEX("BOB01")
+        Dim account As Ralmedex.Telnedor.Account = StandInServer.Account(main, "BOB01")
         Assert.True(StandInServer.WaitFor(Function() account.TodaysPositions.Count = 1 AndAlso answers.Titles.Contains("Acme Information")))
         Return main
     End Function
@@ -187,11 +187,11 @@ Public Class TradingJobTests
             server.Type("order|MAR27 ALSI|S|ANN02|2|71400")
             server.Type("order|MAR27 ALSI|B|BOB01|1|71300")
             server.Type("order|MAR27 ALSI|B|BOB01|3|71400")
-            Dim account As Ralmedex.Telnedor.Account = CType(StandInServer.Field(main, "m_Users"), Ralmedex.Telnedor.Users).GetAccountForSAFEX("BOB01")
+            Dim account As Ralmedex.Telnedor.Account = StandInServer.Account(main, "BOB01")
             Assert.True(StandInServer.WaitFor(Function() account.TodaysDeals.Count = 3))
 
             Dim window As Form = Screen(main, "Deals")
-            Dim grid As DataGridView = window.Controls.Find("GridControl1", True)(0).Controls.OfType(Of DataGridView)().Single()
+            Dim grid As DataGridView = StandInServer.Grid(window)
             For Each row As DataGridViewRow In grid.Rows
                 row.Selected = True
             Next
