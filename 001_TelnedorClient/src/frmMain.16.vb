@@ -244,9 +244,15 @@ Partial Public Class frmMain
         mnuStoplossOrders.Enabled = True
     End Sub
 
-    ''' <summary>Orders › Suspended Orders and Completed Orders, beside Active Orders.</summary>
+    ''' <summary>Orders › Suspended Orders, Completed Orders and Limit, beside Active Orders and Stoploss.</summary>
     Friend WithEvents mnuSuspendedOrders As New MenuItem("&Suspended Orders")
     Friend WithEvents mnuCompletedOrders As New MenuItem("&Completed Orders")
+    Friend WithEvents mnuLimitOrders As New MenuItem("&Limit")
+
+    Private Sub m_LimitOrders_CloseForm() Handles m_LimitOrders.CloseForm
+        m_LimitOrders = Nothing
+        mnuLimitOrders.Enabled = True
+    End Sub
 
     Private Sub m_SuspendedOrders_CloseForm() Handles m_SuspendedOrders.CloseForm
         m_SuspendedOrders = Nothing

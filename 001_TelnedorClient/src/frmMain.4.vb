@@ -186,6 +186,11 @@ Partial Public Class frmMain
             End If
 
             ' The limit order goes to the view only after its SAFEX code matches an account.
+            If (acc.TodaysLimitOrders.Contains(pOrder.ReferenceCode)) Then
+                acc.TodaysLimitOrders(pOrder.ReferenceCode) = pOrder
+            Else
+                acc.TodaysLimitOrders.Add(pOrder)
+            End If
             If Not (m_LimitOrders Is Nothing) Then
                 m_LimitOrders.SetData(pOrder)
             End If
@@ -201,6 +206,10 @@ Partial Public Class frmMain
         Dim acc As Account = GetAccountForSAFEX(SAFEXCode)
         If acc Is Nothing Then
             Exit Sub
+        End If
+        acc.TodaysLimitOrders.Remove(pReferenceCode)
+        If Not (m_LimitOrders Is Nothing) Then
+            m_LimitOrders.DeleteData(pReferenceCode)
         End If
     End Sub
 

@@ -429,6 +429,21 @@ Partial Public Class frmMain
     Private Sub mnuStoplossOrders_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuStoplossOrders.Click
         ShowStoplossOrdersForm()
     End Sub
+    Private Sub mnuLimitOrders_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuLimitOrders.Click
+        mnuLimitOrders.Enabled = False
+        m_LimitOrders = New frmLimitOrders
+        AddHandler m_LimitOrders.SuspendLimitOrder, AddressOf SuspendLimitOrder
+        For Each lUser As Ralmedex.Telnedor.User In m_Users
+            For Each lAccount As Ralmedex.Telnedor.Account In lUser.Accounts
+                For Each lOrder As Ralmedex.Telnedor.LimitOrder In lAccount.TodaysLimitOrders
+                    m_LimitOrders.SetData(lOrder)
+                Next lOrder
+            Next lAccount
+        Next lUser
+        m_LimitOrders.MdiParent = Me
+        m_LimitOrders.Show()
+        m_LimitOrders.LoadLayoutAndSettings()
+    End Sub
 
     Private Sub ShowActiveOrdersForm(Optional ByVal pSettings As WindowSettings = Nothing)
         ShowOrdersForm(WindowSettings.eOrderFormTypes.Active)

@@ -236,7 +236,7 @@ Partial Public Class frmMain
     'mnuOrders
     '
     Me.mnuOrders.Index = 10
-    Me.mnuOrders.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuActiveOrders, Me.mnuSuspendedOrders, Me.mnuCompletedOrders, Me.mnuStoplossOrders})
+    Me.mnuOrders.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuActiveOrders, Me.mnuSuspendedOrders, Me.mnuCompletedOrders, Me.mnuStoplossOrders, Me.mnuLimitOrders})
     Me.mnuOrders.Text = "O&rders"
     '
     'mnuActiveOrders

@@ -44,6 +44,7 @@
     Private _TodaysSuspendedOrders As New Orders
     Private _TodaysCompletedOrders As New Orders
     Private _TodaysStoplossOrders As New StoplossOrders
+    Private _TodaysLimitOrders As New LimitOrders
 
     Private _TodaysPositions As New Positions
     Private _YesterdaysPositions As New Positions
@@ -1200,6 +1201,11 @@
         Set(ByVal Value As StoplossOrders)
             _TodaysStoplossOrders = Value
         End Set
+    End Property
+    Public ReadOnly Property TodaysLimitOrders() As LimitOrders
+        Get
+            Return _TodaysLimitOrders
+        End Get
     End Property
     ''' <value>
     ''' set/read positions

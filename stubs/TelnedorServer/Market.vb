@@ -16,6 +16,7 @@ Public Class Market
     Public ReadOnly Positions As New List(Of Position)
     Public ReadOnly MarkToMarkets As New MarkToMarkets
     Public ReadOnly StoplossOrders As New List(Of StoplossOrder)
+    Public ReadOnly LimitOrders As New List(Of LimitOrder)
     ''' <summary>Deals reported by one member that the other has not confirmed, by number.</summary>
     Public ReadOnly UnmatchedDeals As New Hashtable
     ''' <summary>Each contract's number, by name, as BufferFactory writes contract keys.</summary>
@@ -62,10 +63,14 @@ Public Class Market
                 DecimalPlaces(c.ContractName) = CShort(f(5))
             Case "mtm"
                 MarkToMarkets.Add(New MarkToMarket With {.Contract = f(1), .MarkTo = Val(f(2)), .PreviousClose = Val(f(3)), .Volatility = Val(f(4)), .OpenInterest = Val(f(5))})
-            Case "stoploss"
-                Dim o As New StoplossOrder With {.BuySell = f(2), .SAFEXCode = f(3), .Qty = CInt(f(4)), .Price = CSng(Val(f(5))), .SlipPoints = CSng(Val(f(6))), .ReferenceCode = "SL" & (StoplossOrders.Count + 1), .EntryDateTime = Date.Now, .ExpiryDateTime = Date.Today.AddDays(1)}
+            Case "stoploss", "limit"
+                ' The two kinds of order have the same fields, in classes of their own.
+                Dim list As IList = If(f(0) = "limit", CType(LimitOrders, IList), StoplossOrders)
+                Dim o As Object = If(f(0) = "limit", New LimitOrder, CObj(New StoplossOrder))
+                o.BuySell = f(2) : o.SAFEXCode = f(3) : o.Qty = CInt(f(4)) : o.Price = CSng(Val(f(5))) : o.SlipPoints = CSng(Val(f(6)))
+                o.ReferenceCode = If(f(0) = "limit", "LO", "SL") & (list.Count + 1) : o.EntryDateTime = Date.Now : o.ExpiryDateTime = Date.Today.AddDays(1)
                 o.ContractType = ContractTypes(f(1)) : o.Contract = f(1)
-                StoplossOrders.Add(o)
+                list.Add(o)
             Case "unmatched"
                 Dim u As New UnmatchedDeal With {.Seq = UnmatchedDeals.Count + 1, .BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Val(f(5)), .ReportingMember = f(6), .CounterMember = f(7), .Time = Date.Now}
                 u.ContractType = ContractTypes(f(1)) : u.Contract = f(1)

@@ -191,6 +191,9 @@ Public Class Session
                 For Each o As StoplossOrder In market.StoplossOrders.Where(Function(x) market.Sees(name, x.SAFEXCode))
                     Send(Packed(TelnedorMessage.StoplossOrderCompressedTelnedorMessageType, o))
                 Next
+                For Each o As LimitOrder In market.LimitOrders.Where(Function(x) market.Sees(name, x.SAFEXCode))
+                    Send(Packed(TelnedorMessage.LimitOrderCompressedTelnedorMessageType, o))
+                Next
                 Dim unmatched As New Hashtable
                 For Each u As UnmatchedDeal In market.UnmatchedDeals.Values
                     If market.Sees(name, u.Principle) Then unmatched(u.Seq) = u
@@ -230,15 +233,17 @@ Public Class Session
                     SendAdded(market.Add(same.ToList()), account)
                 Next
 
-            Case Ralmedex.Telnedor.Constants.commsSuspendStoplossOrder
+            Case Ralmedex.Telnedor.Constants.commsSuspendStoplossOrder, Ralmedex.Telnedor.Constants.commsSuspendLimitOrder
+                ' The reply has the request's number, with the reference and the account.
                 Dim reference As String = New BinaryReader(New MemoryStream(QuickCompression.Decompress(payload))).ReadString()
-                Dim o As StoplossOrder = market.StoplossOrders.FirstOrDefault(Function(x) x.ReferenceCode = reference AndAlso market.Sees(User, x.SAFEXCode))
+                Dim list As IList = If(id = Ralmedex.Telnedor.Constants.commsSuspendLimitOrder, CType(market.LimitOrders, IList), market.StoplossOrders)
+                Dim o As Object = list.Cast(Of Object).FirstOrDefault(Function(x) x.ReferenceCode = reference AndAlso market.Sees(User, x.SAFEXCode))
                 If o Is Nothing Then Return
-                market.StoplossOrders.Remove(o)
+                list.Remove(o)
                 Dim ms As New MemoryStream
                 Dim w As New BinaryWriter(ms)
-                w.Write(o.ReferenceCode) : w.Write(o.SAFEXCode)
-                Program.Broadcast(Frame(TelnedorMessage.SuspendStoplossOrderCompressedTelnedorMessageType, QuickCompression.Compress(ms.ToArray())), o.SAFEXCode)
+                w.Write(CStr(o.ReferenceCode)) : w.Write(CStr(o.SAFEXCode))
+                Program.Broadcast(Frame(id, QuickCompression.Compress(ms.ToArray())), o.SAFEXCode)
 
             Case Ralmedex.Telnedor.Constants.commsCancelReplaceOrder
                 Dim c As New Alvero.YieldX.Data.CancelReplaceOrder

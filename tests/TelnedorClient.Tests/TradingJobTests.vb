@@ -160,14 +160,16 @@ Public Class TradingJobTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub AStoplossOrderOfTheServerIsShownAndSuspended()
+    <Theory>
+    <InlineData("mnuStoplossOrders", "Stoploss Orders", "MAR27 ALSI|S|1|70500")>
+    <InlineData("mnuLimitOrders", "Limit Orders", "JUN27 ALSI|B|2|71900")>
+    Public Sub StoplossAndLimitOrdersOfTheServerAreShownAndSuspended(ByVal menu As String, ByVal caption As String, ByVal order As String)
         Using server As New StandInServer()
             Dim main As frmMain = Logged(server, New TestDialogs.DialogAnswers())
-            StandInServer.Menu(main, "mnuStoplossOrders").PerformClick()
-            Dim window As Form = Screen(main, "Stoploss Orders")
+            StandInServer.Menu(main, menu).PerformClick()
+            Dim window As Form = Screen(main, caption)
             Dim lv As ListView = CType(StandInServer.Field(window, "lv"), ListView)
-            Assert.Contains(StandInServer.Shown(window), Function(l) l.StartsWith("MAR27 ALSI|S|1|70500"))
+            Assert.Contains(StandInServer.Shown(window), Function(l) l.StartsWith(order))
             lv.Items(0).Selected = True
             CType(StandInServer.Field(window, "mnuSuspendOrder"), MenuItem).PerformClick()
             Assert.True(StandInServer.WaitFor(Function() lv.Items.Count = 0))
