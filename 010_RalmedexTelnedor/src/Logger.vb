@@ -716,7 +716,7 @@ Public Class Deals
     ''' The getter returns Nothing when no deal dated today matches. The setter replaces only the
     ''' first match and does nothing when none matches.
     ''' </summary>
-    Public Overloads Property Item(ByVal DealSeq As Long) As Deal
+    Default Public Overloads Property Item(ByVal DealSeq As Long) As Deal
         Get
             Dim d As Deal
             For i As Integer = 0 To MyBase.Count - 1
@@ -743,7 +743,7 @@ Public Class Deals
     ''' Matches on any date. The setter replaces only the first match and does nothing when none
     ''' matches.
     ''' </summary>
-    Public Overloads Property Item(ByVal ExchangeRef As String) As Deal
+    Default Public Overloads Property Item(ByVal ExchangeRef As String) As Deal
         Get
             Dim d As Deal
             For i As Integer = 0 To MyBase.Count - 1
@@ -766,7 +766,7 @@ Public Class Deals
         End Set
     End Property
 
-    Overloads Property Item(ByVal index As Integer) As Deal
+    Default Overloads Property Item(ByVal index As Integer) As Deal
         Get
             Return MyBase.Item(index)
         End Get

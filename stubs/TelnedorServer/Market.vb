@@ -22,6 +22,7 @@ Public Class Market
     ''' <summary>Each contract's number, by name, as BufferFactory writes contract keys.</summary>
     Public ReadOnly ContractKeys As New Hashtable
     Private _seq As Integer
+    Private _dealSeq As Integer
 
     Public Shared Function Load(ByVal file As String) As Market
         Dim m As New Market
@@ -109,10 +110,11 @@ Public Class Market
         Return d
     End Function
 
-    ''' <summary>Numbers a new order and makes it active, with its reference the number.</summary>
+    ''' <summary>Numbers a new order and makes it active, with its reference the number and its member the account's broker.</summary>
     Public Sub Accept(ByVal o As Order)
         _seq += 1
         o.ContractType = ContractTypes(o.Contract)
+        o.Member = Replies(Users.GetUserForSAFEX(o.Principle).UserName).Broker
         o.Seq = _seq : o.ReferenceCode = CStr(_seq) : o.State = "A"c
         o.OrigQty = o.Qty : o.OrderPrice = o.Price
         o.OrderDate = Date.Today.ToString("yyyy-MM-dd") : o.OrderTime = Date.Now.ToString("HH:mm:ss")
@@ -138,13 +140,54 @@ Public Class Market
 
     Private Function Trade(ByVal o As Order, ByVal qty As Integer, ByVal price As Double) As Deal
         o.Qty -= qty
-        Dim d As New Deal With {.Seq = o.Seq, .DealSeq = Deals.Count + 1, .SubAcc = "", .Dealer = "", .Principle = o.Principle, .Member = o.Member, .BuySell = o.BuySell, .Qty = qty, .Price = price, .Time = Date.Now, .ReferenceCode = o.ReferenceCode}
+        Dim d As New Deal With {.Seq = o.Seq, .SubAcc = "", .Dealer = "", .Principle = o.Principle, .Member = o.Member, .BuySell = o.BuySell, .Qty = qty, .Price = price, .Time = Date.Now, .ReferenceCode = o.ReferenceCode}
         d.ContractType = o.ContractType : d.Contract = o.Contract
-        Deals.Add(d)
-        Dim p As Position = GetPosition(o.Principle, o.Contract)
-        If o.BuySell = "B"c Then p.Bought += qty Else p.Sold += qty
-        p.ClosePos = p.OpenPos + p.Bought - p.Sold
+        Record(d)
         Return d
+    End Function
+
+    ''' <summary>Numbers a new deal, keeps it and counts it in its account's position.</summary>
+    Private Sub Record(ByVal d As Deal)
+        _dealSeq += 1
+        d.DealSeq = _dealSeq
+        Deals.Add(d)
+        Count(d, d.Qty)
+    End Sub
+
+    ''' <summary>Counts a quantity of a deal (less when negative) as bought or sold in its account's position.</summary>
+    Private Sub Count(ByVal d As Deal, ByVal qty As Integer)
+        Count(GetPosition(d.Principle, d.Contract), d.BuySell, qty)
+    End Sub
+
+    Private Sub Count(ByVal p As Position, ByVal buySell As Char, ByVal qty As Integer)
+        If buySell = "B"c Then p.Bought += qty Else p.Sold += qty
+        p.ClosePos = p.OpenPos + p.Bought - p.Sold
+    End Sub
+
+    ''' <summary>Exercises options of a position: they leave it as if sold (bought back when short). Nothing for more than it holds.</summary>
+    Public Function Exercise(ByVal principle As String, ByVal contract As String, ByVal qty As Integer) As Position
+        Dim p As Position = GetPosition(principle, contract)
+        If qty <= 0 OrElse qty > Math.Abs(p.ClosePos) Then Return Nothing
+        Count(p, If(p.ClosePos > 0, "S"c, "B"c), qty)
+        Return p
+    End Function
+
+    ''' <summary>
+    ''' Assigns a deal to the account, sub-account and price asked for. Less than its quantity is
+    ''' split off into a new deal; the whole of it changes in place. Returns the deal assigned.
+    ''' </summary>
+    Public Function Assign(ByVal d As Deal, ByVal a As AssignDeal) As Deal
+        Count(d, -a.Qty)
+        If a.Qty = d.Qty Then
+            d.Principle = a.Principle : d.SubAcc = a.SubAccount : d.Price = a.Price
+            Count(d, a.Qty)
+            Return d
+        End If
+        d.Qty -= a.Qty
+        Dim part As New Deal With {.Seq = d.Seq, .Dealer = d.Dealer, .Member = d.Member, .BuySell = d.BuySell, .Time = Date.Now, .ReferenceCode = d.ReferenceCode, .ExchangeRef = d.ExchangeRef, .Principle = a.Principle, .SubAcc = a.SubAccount, .Qty = a.Qty, .Price = a.Price}
+        part.ContractType = d.ContractType : part.Contract = d.Contract
+        Record(part)
+        Return part
     End Function
 
     ''' <summary>

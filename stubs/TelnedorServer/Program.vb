@@ -151,6 +151,11 @@ Public Class Session
         End Try
     End Sub
 
+    ''' <summary>An object the program sent: QuickCompression, then BinaryFormatter.</summary>
+    Private Shared Function Unpack(ByVal payload() As Byte) As Object
+        Return New BinaryFormatter().Deserialize(New MemoryStream(QuickCompression.Decompress(payload)))
+    End Function
+
     Private Sub SendAdded(ByVal added As AddDeals, ByVal account As String)
         If added IsNot Nothing Then Program.Broadcast(Packed(TelnedorMessage.AddDealsTelnedorMessageType, added), account)
     End Sub
@@ -220,7 +225,7 @@ Public Class Session
 
             Case Ralmedex.Telnedor.Constants.commsCDD
                 ' Add selected deals: the deal numbers, in the order chosen.
-                Dim numbers As ArrayList = CType(New BinaryFormatter().Deserialize(New MemoryStream(QuickCompression.Decompress(payload))), ArrayList)
+                Dim numbers As ArrayList = CType(Unpack(payload), ArrayList)
                 Dim chosen As List(Of Deal) = numbers.Cast(Of Integer)().Select(Function(n) market.Deals.FirstOrDefault(Function(d) d.DealSeq = n AndAlso market.Sees(User, d.Principle))).ToList()
                 If chosen.Contains(Nothing) Then Return
                 SendAdded(market.Add(chosen), chosen(0).Principle)
@@ -244,6 +249,37 @@ Public Class Session
                 Dim w As New BinaryWriter(ms)
                 w.Write(CStr(o.ReferenceCode)) : w.Write(CStr(o.SAFEXCode))
                 Program.Broadcast(Frame(id, QuickCompression.Compress(ms.ToArray())), o.SAFEXCode)
+
+            Case Ralmedex.Telnedor.Constants.commsAssignDeal
+                ' Assign or split a deal: the reply names the deal and the one assigned, which follows with the positions.
+                Dim a As AssignDeal = CType(Unpack(payload), AssignDeal)
+                Dim d As Deal = market.Deals.FirstOrDefault(Function(x) x.DealSeq = a.DealSeq AndAlso market.Sees(User, x.Principle))
+                If d Is Nothing OrElse a.Qty <= 0 OrElse a.Qty > d.Qty OrElse Not market.Sees(User, a.Principle) Then Return
+                Dim from As String = d.Principle
+                Dim assigned As Deal = market.Assign(d, a)
+                a.NewSeq = assigned.DealSeq
+                Program.Broadcast(Packed(TelnedorMessage.AssignDealCompressedTelnedorMessageType, a), from)
+                Program.Broadcast(Packed(TelnedorMessage.PositionCompressedTelnedorMessageType, market.GetPosition(from, d.Contract)), from)
+                Program.SendDeals(New List(Of Deal) From {assigned})
+
+            Case Ralmedex.Telnedor.Constants.commsAssignDealMember
+                ' The deal, or the part asked for, goes to the other member and out of this one's books.
+                Dim a As AssignDealMember = CType(Unpack(payload), AssignDealMember)
+                Dim d As Deal = market.Deals.FirstOrDefault(Function(x) x.DealSeq = a.DealSeq AndAlso market.Sees(User, x.Principle))
+                If d Is Nothing OrElse a.Qty <= 0 OrElse a.Qty > d.Qty Then Return
+                Dim from As String = d.Principle
+                Dim removed() As Byte = Packed(TelnedorMessage.RemoveDealCompressedTelnedorMessageType, d)
+                Dim whole As Boolean = a.Qty = d.Qty
+                market.Assign(d, New AssignDeal With {.Principle = a.NewMember, .SubAccount = "", .Qty = a.Qty, .Price = a.Price})
+                Program.Broadcast(If(whole, removed, Packed(TelnedorMessage.DealCompressedTelnedorMessageType, d)), from)
+                Program.Broadcast(Packed(TelnedorMessage.PositionCompressedTelnedorMessageType, market.GetPosition(from, d.Contract)), from)
+
+            Case Ralmedex.Telnedor.Constants.commsExcerciseOption
+                ' The position with the quantity to exercise in ClosePos.
+                Dim asked As Position = CType(Unpack(payload), Position)
+                If Not market.Sees(User, asked.Principle) Then Return
+                Dim p As Position = market.Exercise(asked.Principle, asked.Contract, asked.ClosePos)
+                If p IsNot Nothing Then Program.Broadcast(Packed(TelnedorMessage.PositionCompressedTelnedorMessageType, p), p.Principle)
 
             Case Ralmedex.Telnedor.Constants.commsCancelReplaceOrder
                 Dim c As New Alvero.YieldX.Data.CancelReplaceOrder

@@ -4,8 +4,8 @@ Imports TelnedorClient
 ''' <summary>Trading jobs against the stand-in server: orders, their windows, deals and positions.</summary>
 Public Class TradingJobTests
 
-    Private Shared Function Logged(ByVal server As StandInServer, ByVal answers As TestDialogs.DialogAnswers) As frmMain
-        Dim main As frmMain = server.Connect("bob", "pw", answers)
+    Private Shared Function Logged(ByVal server As StandInServer, ByVal answers As TestDialogs.DialogAnswers, Optional ByVal user As String = "bob", Optional ByVal password As String = "pw") As frmMain
+        Dim main As frmMain = server.Connect(user, password, answers)
         Assert.True(StandInServer.WaitFor(Function() Not CBool(StandInServer.Field(main, "m_InInit"))))
         Return main
     End Function
@@ -202,6 +202,80 @@ Public Class TradingJobTests
             Dim deal As Ralmedex.Telnedor.Deal = CType(account.TodaysDeals(0), Ralmedex.Telnedor.Deal)
             ' (1 x 71300 + 2 x 71300 + 1 x 71400) / 4
             Assert.Equal({4.0, 71325.0}, {CDbl(deal.Qty), deal.Price})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ADealIsSplitToAnotherAccount()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = Logged(server, answers, "ann", "secret")
+            answers.Add("Acme Information", Sub(f) f.Close())
+            answers.Add("Acme Information", Sub(f) f.Close())
+            StandInServer.Menu(main, "mnuDeals").PerformClick()
+            ' Bob takes 2 of Ann's 3 offered at 71300 on ANN01.
+            server.Type("order|MAR27 ALSI|B|BOB01|2|71300")
+            Dim ann01 As Ralmedex.Telnedor.Account = StandInServer.Account(main, "ANN01")
+            Dim ann02 As Ralmedex.Telnedor.Account = StandInServer.Account(main, "ANN02")
+            Assert.True(StandInServer.WaitFor(Function() ann01.TodaysDeals.Count = 1))
+
+            CType(StandInServer.Field(Screen(main, "Deals"), "mnuAssignSplitDeals"), MenuItem).PerformClick()
+            Dim split As Form = Screen(main, "Assign/Split Deal")
+            TestDialogs.Find(Of ComboBox)(split, "cbPrinciple").Text = "ANN02"
+            TestDialogs.Find(Of TextBox)(split, "tbQty").Text = "1"
+            TestDialogs.Find(Of Button)(split, "btnOK").PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() ann02.TodaysDeals.Count = 1 AndAlso ann02.TodaysPositions.Count = 1))
+            Assert.Equal(1, CType(ann01.TodaysDeals(0), Ralmedex.Telnedor.Deal).Qty)
+            Assert.Equal({1, 71300.0}, {CType(ann02.TodaysDeals(0), Ralmedex.Telnedor.Deal).Qty, CType(ann02.TodaysDeals(0), Ralmedex.Telnedor.Deal).Price})
+            Assert.True(StandInServer.WaitFor(Function() ann01.TodaysPositions("ANN01", "MAR27 ALSI").ClosePos = -1))
+            Assert.Equal(-1, ann02.TodaysPositions("ANN02", "MAR27 ALSI").ClosePos)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheMembersOwnDealIsAssignedToAnotherMember()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = Logged(server, answers, "dee", "dealer")
+            answers.Add("Acme Information", Sub(f) f.Close())
+            answers.Add("Acme Information", Sub(f) f.Close())
+            StandInServer.Menu(main, "mnuDeals").PerformClick()
+            server.Type("order|MAR27 ALSI|B|BRK|1|71300")
+            Dim member As Ralmedex.Telnedor.Account = StandInServer.Account(main, "BRK")
+            Assert.True(StandInServer.WaitFor(Function() member.TodaysDeals.Count = 1))
+
+            Dim window As Form = Screen(main, "Deals")
+            Dim grid As DataGridView = StandInServer.Grid(window)
+            Dim principle As Integer = grid.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) CType(c.Tag, DevExpress.XtraGrid.Columns.GridColumn).FieldName = "Principle").Index
+            For Each row As DataGridViewRow In grid.Rows
+                row.Selected = CStr(row.Cells(principle).Value) = "BRK"
+            Next
+            CType(StandInServer.Field(window, "mnuAssingDealMember"), MenuItem).PerformClick()
+            Dim assign As Form = Screen(main, "Assign Deal to Member")
+            TestDialogs.Find(Of TextBox)(assign, "tbMember").Text = "OTH"
+            TestDialogs.Find(Of Button)(assign, "btnOK").PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() member.TodaysDeals.Count = 0 AndAlso member.TodaysPositions("BRK", "MAR27 ALSI").ClosePos = 0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PartOfAnOptionPositionIsExercised()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = Logged(server, answers)
+            answers.Add("Acme Information", Sub(f) f.Close())
+            answers.Add("Excercise Option", Sub(f) f.DialogResult = DialogResult.Yes)
+            StandInServer.Menu(main, "mnuPositions").PerformClick()
+            server.Type("order|MAR27 ALSI 72000 C|S|ANN01|5|1200")
+            server.Type("order|MAR27 ALSI 72000 C|B|BOB01|2|1200")
+            Dim window As Form = Screen(main, "Positions")
+            Assert.True(StandInServer.WaitFor(Function() StandInServer.Shown(window).Contains("MAR27 ALSI 72000 C|0|2|0|2|BOB01")))
+
+            CType(StandInServer.Field(window, "mnuExcerciseOption"), MenuItem).PerformClick()
+            Dim exercise As Form = Screen(main, "Excercise an Option")
+            TestDialogs.Find(Of TextBox)(exercise, "tbQty").Text = "1"
+            TestDialogs.Find(Of Button)(exercise, "btnOK").PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() StandInServer.Shown(window).Contains("MAR27 ALSI 72000 C|0|2|1|1|BOB01")))
         End Using
     End Sub
 
