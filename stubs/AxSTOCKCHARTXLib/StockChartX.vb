@@ -425,15 +425,11 @@ Namespace AxSTOCKCHARTXLib
 
 #Region " Templates and view "
 
-        ''' <summary>The series and their values, saved to a file and read back.</summary>
+        ''' <summary>The layout: the indicators, saved to a file and added back over the data the chart holds then.</summary>
         Public Sub SaveGeneralTemplate(ByVal file As String)
             Using fs As New FileStream(file, FileMode.Create)
-                Dim list As New List(Of Object)
-                For Each s As SeriesData In _series
-                    list.Add(s)
-                Next
                 Dim bf As New BinaryFormatter
-                bf.Serialize(fs, New Object() {Symbol, list, _records})
+                bf.Serialize(fs, _series.FindAll(Function(s) s.Indicator >= 0))
             End Using
         End Sub
 
@@ -441,14 +437,12 @@ Namespace AxSTOCKCHARTXLib
             If Not IO.File.Exists(file) Then Exit Sub
             Using fs As New FileStream(file, FileMode.Open)
                 Dim bf As New BinaryFormatter
-                Dim o() As Object = CType(bf.Deserialize(fs), Object())
-                Symbol = CStr(o(0))
-                _series.Clear()
-                For Each s As Object In CType(o(1), List(Of Object))
-                    _series.Add(CType(s, SeriesData))
+                For Each s As SeriesData In CType(bf.Deserialize(fs), List(Of SeriesData))
+                    If Not _series.Exists(Function(x) x.Name = s.Name) Then
+                        s.Values.Clear()
+                        _series.Add(s)
+                    End If
                 Next
-                _records.Clear()
-                _records.AddRange(CType(o(2), List(Of Double)))
             End Using
         End Sub
 

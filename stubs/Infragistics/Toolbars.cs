@@ -191,17 +191,23 @@ namespace Infragistics.Win.UltraWinToolbars
             {
                 var root = (ComboBoxTool)Root;
                 root._valueList = value;
-                value.SelectionChanged += (s, e) =>
-                {
-                    root.Refresh();
-                    if (root.Manager != null)
-                        root.Manager.OnToolValueChanged(root);
-                };
+                // A value list's own selection only shows; choosing through the tool is a change of its value.
+                value.SelectionChanged += (s, e) => root.Refresh();
                 value.ItemsChanged += (s, e) => root.Refresh();
             }
         }
 
-        public int SelectedIndex { get { return ValueList.SelectedIndex; } set { ValueList.SelectedIndex = value; } }
+        public int SelectedIndex
+        {
+            get { return ValueList.SelectedIndex; }
+            set
+            {
+                ValueList.SelectedIndex = value;
+                var root = (ComboBoxTool)Root;
+                if (root.Manager != null)
+                    root.Manager.OnToolValueChanged(root);
+            }
+        }
 
         public ValueListItem SelectedItem { get { return ValueList.SelectedItem; } }
 

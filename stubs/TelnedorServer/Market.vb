@@ -13,6 +13,10 @@ Public Class Market
     ''' <summary>The active orders, resting on the market.</summary>
     Public ReadOnly Book As New List(Of Order)
     Public ReadOnly Deals As New List(Of Deal)
+    ''' <summary>The deals of earlier days, for reports only.</summary>
+    Public ReadOnly History As New List(Of Deal)
+    ''' <summary>The bars of the contracts' price graphs.</summary>
+    Public ReadOnly Graphs As New Graphs
     Public ReadOnly Positions As New List(Of Position)
     Public ReadOnly MarkToMarkets As New MarkToMarkets
     Public ReadOnly StoplossOrders As New List(Of StoplossOrder)
@@ -76,6 +80,16 @@ Public Class Market
                 Dim u As New UnmatchedDeal With {.Seq = UnmatchedDeals.Count + 1, .BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Val(f(5)), .ReportingMember = f(6), .CounterMember = f(7), .Time = Date.Now}
                 u.ContractType = ContractTypes(f(1)) : u.Contract = f(1)
                 UnmatchedDeals(u.Seq) = u
+            Case "deal"
+                Dim d As New Deal With {.BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Val(f(5)), .Time = Date.Parse(f(6), Globalization.CultureInfo.InvariantCulture), .SubAcc = "", .Dealer = "", .ReferenceCode = ""}
+                d.ContractType = ContractTypes(f(1)) : d.Contract = f(1)
+                d.Member = Replies(Users.GetUserForSAFEX(d.Principle).UserName).Broker
+                _dealSeq += 1
+                d.DealSeq = _dealSeq
+                History.Add(d)
+            Case "graph"
+                Dim g As New Graph With {.Contract = f(1), .Interval = CShort(f(2)), .GraphDate = Date.Parse(f(3), Globalization.CultureInfo.InvariantCulture), .Open = CSng(Val(f(4))), .High = CSng(Val(f(5))), .Low = CSng(Val(f(6))), .Close = CSng(Val(f(7))), .Volume = CInt(f(8))}
+                Graphs.Add(g)
             Case "order"
                 Dim o As New Order With {.BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Double.Parse(f(5), Globalization.CultureInfo.InvariantCulture)}
                 o.Contract = f(1)
@@ -91,6 +105,11 @@ Public Class Market
         d.Contract = contract
         d.DecimalPlaces = DecimalPlaces(contract)
         d.LastTime = "00:00"
+        ' The last trade and the day's volume (each trade counted once, on its buying side).
+        Dim traded As List(Of Deal) = Deals.Where(Function(x) x.Contract = contract AndAlso x.BuySell = "B"c).ToList()
+        If traded.Any() Then
+            d.Last = CSng(traded.Last().Price) : d.LastTime = traded.Last().Time.ToString("HH:mm") : d.Volume = traded.Sum(Function(x) x.Qty)
+        End If
         Dim bids = Book.Where(Function(o) o.Contract = contract AndAlso o.BuySell = "B"c).OrderByDescending(Function(o) o.Price).ToList()
         Dim offers = Book.Where(Function(o) o.Contract = contract AndAlso o.BuySell = "S"c).OrderBy(Function(o) o.Price).ToList()
         For Each o As Order In bids

@@ -204,6 +204,7 @@ Public Class Session
                     If market.Sees(name, u.Principle) Then unmatched(u.Seq) = u
                 Next
                 If unmatched.Count > 0 Then Send(Packed(TelnedorMessage.UnmatchedDealFileTelnedorMessageType, unmatched))
+                Send(Packed(TelnedorMessage.GraphsCompressedTelnedorMessageType, market.Graphs))
                 Send(Frame(TelnedorMessage.EndInitTelnedorMessageType, New Byte() {}))
                 User = reply.UserName
 
@@ -280,6 +281,35 @@ Public Class Session
                 If Not market.Sees(User, asked.Principle) Then Return
                 Dim p As Position = market.Exercise(asked.Principle, asked.Contract, asked.ClosePos)
                 If p IsNot Nothing Then Program.Broadcast(Packed(TelnedorMessage.PositionCompressedTelnedorMessageType, p), p.Principle)
+
+            Case Ralmedex.Telnedor.Constants.commsGraphRequest
+                ' More bars of a contract and interval, between two dates.
+                Dim p As ReportParams = CType(Unpack(payload), ReportParams)
+                Dim chosen As New Graphs
+                For Each g As Graph In market.Graphs
+                    If g.Contract = CStr(p.Item("Contract").Value) AndAlso g.Interval = CShort(p.Item("Interval").Value) AndAlso g.GraphDate.Date >= CDate(p.Item("StartDate").Value).Date AndAlso g.GraphDate.Date <= CDate(p.Item("EndDate").Value).Date Then chosen.Add(g)
+                Next
+                Send(Packed(TelnedorMessage.GraphsSelectionCompressedTelnedorMessageType, chosen))
+
+            Case Ralmedex.Telnedor.Constants.commsRequestReport
+                ' The deals of the accounts chosen (and the dealer, when given) from the start date to the end date, or on.
+                Dim p As ReportParams = CType(Unpack(payload), ReportParams)
+                Dim accounts As ArrayList = CType(p.Item("Account").Value, ArrayList)
+                Dim chosen As New Deals
+                For Each d As Deal In market.History.Concat(market.Deals)
+                    If market.Sees(User, d.Principle) AndAlso accounts.Contains(d.Principle) AndAlso (p.Item("Dealer") Is Nothing OrElse d.Dealer = CStr(p.Item("Dealer").Value)) _
+                        AndAlso d.Time.Date >= CDate(p.Item("StartDate").Value).Date AndAlso (p.Item("EndDate") Is Nothing OrElse d.Time.Date <= CDate(p.Item("EndDate").Value).Date) Then chosen.Add(d)
+                Next
+                Send(Packed(TelnedorMessage.DealsCompressedTelnedorMessageType, chosen))
+
+            Case Ralmedex.Telnedor.Constants.commsDealSaves
+                ' The deals from the date asked for on, as deal saves.
+                Dim r As RequestDealSaves = CType(Unpack(payload), RequestDealSaves)
+                Dim saves As New DealSaves
+                For Each d As Deal In market.History.Concat(market.Deals).Where(Function(x) market.Sees(User, x.Principle) AndAlso x.Time.Date >= New Date(r.Year, r.Month, r.Day))
+                    saves.Add(New DealSave With {.Member = d.Member, .Contract = d.Contract, .Price = d.Price, .Qty = d.Qty, .Year = d.Time.Year, .Month = d.Time.Month, .Day = d.Time.Day})
+                Next
+                Send(Packed(TelnedorMessage.DealSavesTelnedorMessageType, saves))
 
             Case Ralmedex.Telnedor.Constants.commsCancelReplaceOrder
                 Dim c As New Alvero.YieldX.Data.CancelReplaceOrder

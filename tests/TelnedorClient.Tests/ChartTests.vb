@@ -40,7 +40,9 @@ Public Class ChartTests
         Try
             chart.LoadSettings(Nothing)
             Dim sx As AxSTOCKCHARTXLib.AxStockChartX = FindChart(chart)
-            ' The first contract and the default 10 minute interval are loaded.
+            ' The first contract is chosen, but nothing is drawn until an interval is.
+            Assert.Equal(0, sx.RecordCount)
+            StandInServer.Field(chart, "UltraToolbarsManager1").Tools("Interval").SelectedIndex = 2
             Assert.Equal("Chart MAR26 ALSI 10", caption)
             Assert.Equal(3, sx.RecordCount)
             Assert.Equal(104.0, sx.GetValue("MAR26 ALSI.close", 3))

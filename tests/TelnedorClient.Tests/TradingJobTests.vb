@@ -4,13 +4,13 @@ Imports TelnedorClient
 ''' <summary>Trading jobs against the stand-in server: orders, their windows, deals and positions.</summary>
 Public Class TradingJobTests
 
-    Private Shared Function Logged(ByVal server As StandInServer, ByVal answers As TestDialogs.DialogAnswers, Optional ByVal user As String = "bob", Optional ByVal password As String = "pw") As frmMain
+    Friend Shared Function Logged(ByVal server As StandInServer, ByVal answers As TestDialogs.DialogAnswers, Optional ByVal user As String = "bob", Optional ByVal password As String = "pw") As frmMain
         Dim main As frmMain = server.Connect(user, password, answers)
         Assert.True(StandInServer.WaitFor(Function() Not CBool(StandInServer.Field(main, "m_InInit"))))
         Return main
     End Function
 
-    Private Shared Function Screen(ByVal main As frmMain, ByVal title As String) As Form
+    Friend Shared Function Screen(ByVal main As frmMain, ByVal title As String) As Form
         Return main.MdiChildren.Single(Function(f) f.Text = title)
     End Function
 
