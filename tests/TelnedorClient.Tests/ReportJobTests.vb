@@ -33,4 +33,89 @@ Public Class ReportJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SelectedDealsOfADateRangeAreWrittenToTheCsvFile()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = TradingJobTests.Logged(server, answers)
+            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "Selected deals " & Guid.NewGuid().ToString() & ".csv")
+            CType(StandInServer.Field(main, "SaveFileDialog1"), SaveFileDialog).FileName = file
+            answers.Add(Sub(f)
+                            Dim save As Button = AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save")
+                            save.PerformClick()
+                        End Sub)
+            answers.Add("Deals Saved", Sub(f) f.Close())
+            StandInServer.Menu(main, "mnuSelectDeals").PerformClick()
+            Dim report As Form = TradingJobTests.Screen(main, "Deals Report")
+            ' Bob's deals of 1 and 8 December; the first week holds only the first.
+            TestDialogs.Find(Of TextBox)(report, "tbStartDate").Text = New Date(2026, 12, 1).ToShortDateString()
+            TestDialogs.Find(Of TextBox)(report, "tbEndDate").Text = New Date(2026, 12, 7).ToShortDateString()
+            TestDialogs.Find(Of CheckBox)(report, "chbSaveToFile").Checked = True
+            TestDialogs.Find(Of Button)(report, "btnOK").PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() answers.Titles.Contains("Deals Saved")))
+            Dim lines() As String = IO.File.ReadAllLines(file)
+            IO.File.Delete(file)
+            Assert.Equal(2, lines.Length)
+            Assert.Contains(",MAR27 ALSI,B,2,70900,", lines(1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheDealsReportPreviewHasALinePerDealOfTheDay()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = TradingJobTests.Logged(server, answers)
+            answers.Add("Acme Information", Sub(f) f.Close())
+            answers.Add("Acme Information", Sub(f) f.Close())
+            server.Type("order|MAR27 ALSI|B|BOB01|1|71300")
+            server.Type("order|MAR27 ALSI|B|BOB01|1|71300")
+            Assert.True(StandInServer.WaitFor(Function() StandInServer.Account(main, "BOB01").TodaysDeals.Count = 2))
+
+            Dim lines As New List(Of String)
+            answers.Add("Deals Report Preview", Sub(f)
+                                                    ' The report the preview's pages are printed from.
+                                                    Dim document As Drawing.Printing.PrintDocument = CType(f, PrintPreviewDialog).Document
+                                                    Dim report As Object = GetType(Drawing.Printing.PrintDocument).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                                                        .Select(Function(x) TryCast(x.GetValue(document), [Delegate])).Where(Function(d) d IsNot Nothing) _
+                                                        .SelectMany(Function(d) d.GetInvocationList()).Select(Function(d) d.Target).First(Function(t) TypeName(t) = "Report")
+                                                    For Each item As Object In report.Items
+                                                        If TypeName(item) = "ReportGroup" Then lines.Add(String.Join("|", CType(item.Items, IEnumerable).Cast(Of Object)().Where(Function(t) TypeName(t) = "ReportText").Select(Function(t) CStr(t.Text))))
+                                                    Next
+                                                    f.Close()
+                                                End Sub)
+            ' Without a printer the program reports that it can show no report (CI sets up a PDF printer).
+            answers.Add("Report Error", Sub(f) f.Close())
+            StandInServer.Menu(main, "mnuViewDeals").PerformClick()
+            Assert.Equal(2, lines.Where(Function(l) l.StartsWith("MAR27 ALSI|B|1|71300")).Count())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MaintenanceWritesTheDealSavesFromTheDateAskedFor()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = TradingJobTests.Logged(server, answers)
+            ' c:\Deals is, under Mono, the folder c: / Deals of the current folder.
+            Dim folder As String = IO.Path.Combine(Environment.CurrentDirectory, "c:", "Deals")
+            IO.Directory.CreateDirectory(folder)
+            Dim before() As String = IO.Directory.GetFiles(folder)
+            answers.Add("Maintenance", Sub(f)
+                                           TestDialogs.Find(Of TextBox)(f, "UserName").Text = "jdoe68"
+                                           TestDialogs.Find(Of TextBox)(f, "tbStartDate").Text = New Date(2026, 12, 5).ToShortDateString()
+                                           TestDialogs.Find(Of Button)(f, "btnOK").PerformClick()
+                                       End Sub)
+            StandInServer.Menu(main, "mnuMaintenance").PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() IO.Directory.GetFiles(folder).Length > before.Length))
+            Dim written As String = IO.Directory.GetFiles(folder).Except(before).Single()
+            ' Bob's deal of 8 December; that of 1 December is before the date.
+            Assert.True(StandInServer.WaitFor(Function() IO.File.ReadAllText(written).Length > 0))
+            Assert.Equal({"BRK,MAR27 ALSI,2026/12/8,1,71050"}, IO.File.ReadAllLines(written))
+            IO.File.Delete(written)
+        End Using
+    End Sub
+
+    Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
 End Class
