@@ -6,6 +6,9 @@ Public Class Market
     Public ReadOnly Users As New Users
     Public ReadOnly Passwords As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
     Public ReadOnly Replies As New Dictionary(Of String, LoginReplyNew)(StringComparer.OrdinalIgnoreCase)
+    Public ReadOnly Dealers As New TelnedorDealers
+    ''' <summary>The key the program's user and dealer passwords are encrypted with.</summary>
+    Public Key As String
     Public ReadOnly Contracts As New Contracts
     Public ReadOnly ContractTypes As New Dictionary(Of String, ContractTypes)
     Public ReadOnly DecimalPlaces As New Dictionary(Of String, Short)
@@ -46,7 +49,7 @@ Public Class Market
             Case "user"
                 Dim u As New User
                 u.UserName = f(1) : u.FirstName = f(3) : u.LastName = f(4)
-                u.PasswordExpiryDate = Date.Today.AddDays(90)
+                u.PasswordExpiryDate = Date.Today.AddDays(If(f.Length > 9, CInt(f(9)), 90))
                 For Each code As String In f(8).Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                     Dim a As New Account
                     a.SAFEXCode = code : a.UserName = u.UserName
@@ -56,6 +59,10 @@ Public Class Market
                 Users.Add(u)
                 Passwords(u.UserName) = f(2)
                 Replies(u.UserName) = New LoginReplyNew With {.UserName = u.UserName, .FirstName = u.FirstName, .LastName = u.LastName, .IsDealer = f(5) = "1", .SystemType = CType(CInt(f(6)), SystemType), .Broker = f(7)}
+                If f(5) = "1" Then Dealers.Add(New TelnedorDealer With {.UserName = u.UserName, .PasswordExpiryDate = u.PasswordExpiryDate})
+                SetPassword(u.UserName, f(2))
+            Case "key"
+                Key = f(1)
             Case "contract"
                 Dim c As New Contract
                 c.ContractName = f(1) : c.Description = f(2) : c.DivContracts = CShort(f(3))
@@ -97,6 +104,14 @@ Public Class Market
         End Select
         Return Nothing
     End Function
+
+    ''' <summary>A user's or dealer's password, kept plain for the login and encrypted in his record as the program reads it.</summary>
+    Public Sub SetPassword(ByVal name As String, ByVal password As String)
+        Passwords(name) = password
+        Dim encrypted As String = New Ralmedex.Bases.Encryption64().Encrypt(password, Key)
+        Users(name).Password = encrypted
+        If Dealers.Contains(name) Then Dealers(name).Password = encrypted
+    End Sub
 
     ''' <summary>The depth of a contract: its resting bids best first, then its offers best first.</summary>
     Public Function GetDepth(ByVal contract As String) As Depth

@@ -180,6 +180,12 @@ Public Class Session
                     If reply.IsDealer OrElse u.UserName = reply.UserName Then users.Add(u)
                 Next
                 Send(Packed(TelnedorMessage.UpdateUsersTelnedorMessageType, users))
+                ' His own record, with the password the program checks a change of password against.
+                If reply.IsDealer Then
+                    Send(Packed(TelnedorMessage.UpdateDealerTelnedorMessageType, market.Dealers(name)))
+                Else
+                    Send(Packed(TelnedorMessage.UpdateUserTelnedorMessageType, market.Users(name)))
+                End If
                 Send(Fast(BufferFactory.GetBuffer(market.Members)))
                 Send(Fast(BufferFactory.GetBuffer(market.Contracts)))
                 Send(Fast(BufferFactory.GetBuffer(market.GetDepths())))
@@ -310,6 +316,21 @@ Public Class Session
                     saves.Add(New DealSave With {.Member = d.Member, .Contract = d.Contract, .Price = d.Price, .Qty = d.Qty, .Year = d.Time.Year, .Month = d.Time.Month, .Day = d.Time.Day})
                 Next
                 Send(Packed(TelnedorMessage.DealSavesTelnedorMessageType, saves))
+
+            Case Ralmedex.Telnedor.Constants.commsMessage
+                ' A dealer's message, to every logged-in user.
+                If market.Replies(User).IsDealer Then Program.Broadcast(Packed(TelnedorMessage.ServerMessageTelnedorMessageType, CStr(Unpack(payload))))
+
+            Case Ralmedex.Telnedor.Constants.commsChangePassword
+                ' The new password, with the current one in PasswordError; the reply's PasswordError is empty when changed.
+                Dim p As Password = CType(Unpack(payload), Password)
+                If p.UserName <> User OrElse p.PasswordError <> market.Passwords(User) OrElse p.Password = "" Then
+                    p.PasswordError = "The current password is not correct!"
+                Else
+                    market.SetPassword(User, p.Password)
+                    p.PasswordError = ""
+                End If
+                Send(Packed(TelnedorMessage.ChangePasswordTelnedorMessageType, p))
 
             Case Ralmedex.Telnedor.Constants.commsCancelReplaceOrder
                 Dim c As New Alvero.YieldX.Data.CancelReplaceOrder
