@@ -260,6 +260,15 @@ Partial Public Class frmMain
         m_ClientConn = Nothing
     End Sub
 
+    ''' <summary>Asks the server to disconnect a user by his connection (159 [Int32], 0 for all).</summary>
+    Private Sub m_ClientConn_DisconnectUser(ByVal IsUser As Boolean, ByVal ConnectionId As Integer) Handles m_ClientConn.DisconnectUser
+        SendData(CompressBuffer(BitConverter.GetBytes(ConnectionId), Constants.commsUserDisConnect))
+    End Sub
+
+    Private Sub m_ClientConn_DsiconnectAllUsers(ByVal IsUser As Boolean) Handles m_ClientConn.DsiconnectAllUsers
+        m_ClientConn_DisconnectUser(IsUser, 0)
+    End Sub
+
 #End Region
 
 #Region "Positions"

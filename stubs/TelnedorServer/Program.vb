@@ -79,10 +79,34 @@ Public Class Program
         Broadcast(Session.Packed(TelnedorMessage.OrderActionTelnedorMessageType, New OrderAction With {.MyAction = action, .OrderData = o}), o.Principle)
     End Sub
 
+    ''' <summary>A user's connection or disconnection (158 or 159), to the dealers.</summary>
+    Public Shared Sub ToDealers(ByVal frame() As Byte)
+        SyncLock Sessions
+            For Each s As Session In Sessions
+                If s.User IsNot Nothing AndAlso Market.Replies(s.User).IsDealer Then s.Send(frame)
+            Next
+        End SyncLock
+    End Sub
+
+    ''' <summary>Closes the connection given, or every user's but the dealers' for 0.</summary>
+    Public Shared Sub Disconnect(ByVal id As Integer)
+        SyncLock Sessions
+            For Each s As Session In Sessions.ToList()
+                If s.User IsNot Nothing AndAlso (s.Id = id OrElse (id = 0 AndAlso Not Market.Replies(s.User).IsDealer)) Then s.Close()
+            Next
+        End SyncLock
+    End Sub
+
     Public Shared Sub Closed(ByVal s As Session)
         SyncLock Sessions
             Sessions.Remove(s)
         End SyncLock
+        If s.User Is Nothing Then Return
+        Market.Users(s.User).IsLoggedOn = False
+        Dim ms As New MemoryStream
+        Dim w As New BinaryWriter(ms)
+        w.Write(s.User) : w.Write(s.Id)
+        ToDealers(Session.Frame(TelnedorMessage.UserDisconnectionEventTelnedorMessageType, QuickCompression.Compress(ms.ToArray())))
     End Sub
 End Class
 
@@ -90,7 +114,10 @@ End Class
 Public Class Session
     Private ReadOnly _client As TcpClient
     Private ReadOnly _stream As NetworkStream
+    Private Shared _count As Integer
     Public User As String
+    ''' <summary>The connection's number, as the dealers' connections window shows it.</summary>
+    Public ReadOnly Id As Integer = Threading.Interlocked.Increment(_count)
 
     Public Sub New(ByVal client As TcpClient)
         _client = client
@@ -132,6 +159,10 @@ Public Class Session
         Threading.Thread.Sleep(50)
     End Sub
 
+    Public Sub Close()
+        _client.Close()
+    End Sub
+
     Public Sub Run()
         Dim reader As New BinaryReader(_stream)
         Try
@@ -145,6 +176,8 @@ Public Class Session
                 End SyncLock
             Loop
         Catch ex As IOException
+        Catch ex As ObjectDisposedException
+            ' A dealer disconnected this user.
         Finally
             Program.Closed(Me)
             _client.Close()
@@ -172,6 +205,8 @@ Public Class Session
                     Return
                 End If
                 Dim reply As LoginReplyNew = market.Replies(name)
+                Dim logged As User = market.Users(name)
+                logged.IsLoggedOn = True : logged.ConnectionID = Me.Id : logged.LastLogonDateTime = Date.Now : logged.SoftwareVersion = r.ReadString()
                 Send(Packed(TelnedorMessage.LoginReplyNewTelnedorMessageType, reply))
                 Send(Frame(TelnedorMessage.StartInitTelnedorMessageType, New Byte() {}))
                 ' A dealer sees every user, a client only himself.
@@ -212,6 +247,11 @@ Public Class Session
                 If unmatched.Count > 0 Then Send(Packed(TelnedorMessage.UnmatchedDealFileTelnedorMessageType, unmatched))
                 Send(Packed(TelnedorMessage.GraphsCompressedTelnedorMessageType, market.Graphs))
                 Send(Frame(TelnedorMessage.EndInitTelnedorMessageType, New Byte() {}))
+                ' The other dealers hear of the connection; his own list already holds it.
+                Dim ms As New MemoryStream
+                Dim w As New BinaryWriter(ms)
+                w.Write(name) : w.Write(Me.Id) : w.Write(logged.LastLogonDateTime.Hour) : w.Write(logged.LastLogonDateTime.Minute)
+                Program.ToDealers(Frame(TelnedorMessage.UserConnectionEventTelnedorMessageType, QuickCompression.Compress(ms.ToArray())))
                 User = reply.UserName
 
             Case Ralmedex.Telnedor.Constants.commsTelnedorOrder
@@ -331,6 +371,10 @@ Public Class Session
                     p.PasswordError = ""
                 End If
                 Send(Packed(TelnedorMessage.ChangePasswordTelnedorMessageType, p))
+
+            Case Ralmedex.Telnedor.Constants.commsUserDisConnect
+                ' A dealer disconnects a user by his connection number, or all users for 0.
+                If market.Replies(User).IsDealer Then Program.Disconnect(BitConverter.ToInt32(QuickCompression.Decompress(payload), 0))
 
             Case Ralmedex.Telnedor.Constants.commsCancelReplaceOrder
                 Dim c As New Alvero.YieldX.Data.CancelReplaceOrder

@@ -52,4 +52,37 @@ Public Class DealerJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub UserConnectionsListTheLoggedInUsersUntilTheDealerDisconnectsOne()
+        Using server As New StandInServer()
+            ' Bob logs in from another program: the login frame (id, length, payload, trailer).
+            Using bob As New Net.Sockets.TcpClient("127.0.0.1", server.Port)
+                Dim login As New IO.MemoryStream
+                Dim w As New IO.BinaryWriter(login)
+                w.Write("bob") : w.Write("pw") : w.Write("9.9.9.9")
+                Dim payload() As Byte = Alvero.Compression.QuickCompression.Compress(login.ToArray())
+                Dim frame As New IO.BinaryWriter(bob.GetStream())
+                frame.Write(CByte(1)) : frame.Write(payload.Length) : frame.Write(payload) : frame.Write(Text.Encoding.ASCII.GetBytes("#EOF#"))
+                Assert.True(StandInServer.WaitFor(Function() server.Log.Contains("-> 61")))
+
+                Dim main As frmMain = TradingJobTests.Logged(server, New TestDialogs.DialogAnswers(), "dee", "dealer")
+                StandInServer.Menu(main, "mnuConnections").PerformClick()
+                Dim window As Form = TradingJobTests.Screen(main, "User Connections")
+                Dim lv As ListView = CType(StandInServer.Field(window, "lv"), ListView)
+                Dim rows = Function() lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & " " & i.SubItems(2).Text).OrderBy(Function(t) t).ToList()
+                Assert.True(StandInServer.WaitFor(Function() rows().Count = 2))
+                Assert.Equal("bob 9.9.9.9", rows()(0))
+
+                lv.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "bob").Selected = True
+                CType(StandInServer.Field(window, "mnuDisconnectUser"), MenuItem).PerformClick()
+                Assert.True(StandInServer.WaitFor(Function() rows().Count = 1 AndAlso rows()(0).StartsWith("dee ")))
+                ' The server has closed his connection: his stream ends.
+                bob.GetStream().ReadTimeout = 10000
+                Dim buffer(4095) As Byte
+                Do While bob.GetStream().Read(buffer, 0, buffer.Length) > 0
+                Loop
+            End Using
+        End Using
+    End Sub
+
 End Class
