@@ -35,15 +35,15 @@ Public Class Market
         Dim m As New Market
         For Each line As String In IO.File.ReadAllLines(file)
             If line.Trim() <> "" AndAlso Not line.StartsWith("#") Then
-                Dim o As Order = m.Apply(line)
+                Dim o As Order = TryCast(m.Apply(line), Order)
                 If o IsNot Nothing Then m.Accept(o) : m.Match(o)
             End If
         Next
         Return m
     End Function
 
-    ''' <summary>Takes one record of the data file; an order it returns, still to be accepted and matched.</summary>
-    Public Function Apply(ByVal line As String) As Order
+    ''' <summary>Takes one record of the data file; an order it returns, still to be accepted and matched, or one routed to the dealers.</summary>
+    Public Function Apply(ByVal line As String) As Object
         Dim f() As String = line.Split("|"c)
         Select Case f(0)
             Case "user"
@@ -97,6 +97,11 @@ Public Class Market
             Case "graph"
                 Dim g As New Graph With {.Contract = f(1), .Interval = CShort(f(2)), .GraphDate = Date.Parse(f(3), Globalization.CultureInfo.InvariantCulture), .Open = CSng(Val(f(4))), .High = CSng(Val(f(5))), .Low = CSng(Val(f(6))), .Close = CSng(Val(f(7))), .Volume = CInt(f(8))}
                 Graphs.Add(g)
+            Case "route"
+                ' An order routed to the dealers for approval.
+                Dim p As New PlaceOrder With {.BS = CChar(f(2)), .SAFEXCode = f(3), .Qty = CInt(f(4)), .Price = CSng(Val(f(5)))}
+                p.ContractType = ContractTypes(f(1)) : p.Contract = f(1)
+                Return p
             Case "order"
                 Dim o As New Order With {.BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Double.Parse(f(5), Globalization.CultureInfo.InvariantCulture)}
                 o.Contract = f(1)

@@ -39,8 +39,9 @@ Public Class Program
             Dim line As String = Console.ReadLine()
             If line Is Nothing Then Threading.Thread.Sleep(Threading.Timeout.Infinite)
             SyncLock Market
-                Dim o As Order = Market.Apply(line)
-                If o IsNot Nothing Then Place(o)
+                Dim o As Object = Market.Apply(line)
+                If TypeOf o Is Order Then Place(CType(o, Order))
+                If TypeOf o Is PlaceOrder Then ToDealers(Session.Packed(TelnedorMessage.PlaceOrderActionTelnedorMessageType, o))
             End SyncLock
         Loop
     End Sub
@@ -375,6 +376,18 @@ Public Class Session
             Case Ralmedex.Telnedor.Constants.commsUserDisConnect
                 ' A dealer disconnects a user by his connection number, or all users for 0.
                 If market.Replies(User).IsDealer Then Program.Disconnect(BitConverter.ToInt32(QuickCompression.Decompress(payload), 0))
+
+            Case Ralmedex.Telnedor.Constants.commsOrderOK
+                ' A dealer approved a routed order: it is placed.
+                Dim p As PlaceOrder = CType(Unpack(payload), PlaceOrder)
+                Dim o As New Order With {.Principle = p.SAFEXCode, .BuySell = p.BS, .Qty = p.Qty, .Price = p.Price, .User = User, .Dealer = User}
+                o.Contract = p.Contract
+                Program.Place(o)
+
+            Case Ralmedex.Telnedor.Constants.commsOrderFail
+                ' A dealer failed a routed order: its account's users hear why.
+                Dim f As FailedOrder = CType(Unpack(payload), FailedOrder)
+                Program.Broadcast(Packed(TelnedorMessage.FailedOrderCompressedTelnedorMessageType, f), f.SAFEXCode)
 
             Case Ralmedex.Telnedor.Constants.commsCancelReplaceOrder
                 Dim c As New Alvero.YieldX.Data.CancelReplaceOrder

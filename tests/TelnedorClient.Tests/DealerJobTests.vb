@@ -85,4 +85,29 @@ Public Class DealerJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ARoutedOrderIsFailedWithAReasonOrApprovedAndPlaced()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = TradingJobTests.Logged(server, answers, "dee", "dealer")
+            Dim errors As ArrayList = CType(StandInServer.Field(main, "m_ErrorList"), ArrayList)
+            ' Failed: the reason comes back from the server to the users of the account.
+            answers.Add("Approve Order", Sub(f) TestDialogs.Find(Of Button)(f, "btnFail").PerformClick())
+            answers.Add("Fail Order", Sub(f)
+                                          f.Controls.OfType(Of TextBox)().Single().Text = "Over the client's limit"
+                                          f.AcceptButton.PerformClick()
+                                      End Sub)
+            answers.Add("Acme Information", Sub(f) f.Close())
+            server.Type("route|MAR27 ALSI|B|BOB01|2|71100")
+            Assert.True(StandInServer.WaitFor(Function() errors.ToArray().Any(Function(e) CStr(e).EndsWith("The order from BOB01 to buy 2 MAR27 ALSI has been failed!" & vbCrLf & "The reason is : Over the client's limit"))))
+
+            ' Approved: the server places it, and it rests as the account's active order.
+            answers.Add("Approve Order", Sub(f) TestDialogs.Find(Of Button)(f, "btnOK").PerformClick())
+            server.Type("route|MAR27 ALSI|B|BOB01|1|71000")
+            Dim account As Ralmedex.Telnedor.Account = StandInServer.Account(main, "BOB01")
+            Assert.True(StandInServer.WaitFor(Function() account.TodaysActiveOrders.Count = 1))
+            Assert.Equal(71000.0, account.TodaysActiveOrders.Cast(Of Ralmedex.Telnedor.Order)().Single().Price)
+        End Using
+    End Sub
+
 End Class
