@@ -114,8 +114,25 @@ Public Class Market
     Public Sub SetPassword(ByVal name As String, ByVal password As String)
         Passwords(name) = password
         Dim encrypted As String = New Ralmedex.Bases.Encryption64().Encrypt(password, Key)
-        Users(name).Password = encrypted
+        If Users.Contains(name) Then Users(name).Password = encrypted
         If Dealers.Contains(name) Then Dealers(name).Password = encrypted
+    End Sub
+
+    ''' <summary>A user a dealer saved: a new one logs in with the password he was given, through the dealer's broker.</summary>
+    Public Sub Save(ByVal u As User, ByVal dealer As String)
+        Dim earlier As User = Users(u.UserName)
+        If earlier IsNot Nothing Then Users.Remove(u.UserName)
+        Users.Add(u)
+        For Each a As Account In u.Accounts
+            If Not Members.ContainsKey(a.SAFEXCode) Then Members(a.SAFEXCode) = Members.Count + 1
+        Next
+        If earlier Is Nothing Then
+            Replies(u.UserName) = New LoginReplyNew With {.UserName = u.UserName, .FirstName = u.FirstName, .LastName = u.LastName, .SystemType = Replies(dealer).SystemType, .Broker = Replies(dealer).Broker}
+            u.PasswordExpiryDate = Date.Today.AddDays(90)
+            SetPassword(u.UserName, u.Password)
+        Else
+            u.Password = earlier.Password
+        End If
     End Sub
 
     ''' <summary>The depth of a contract: its resting bids best first, then its offers best first.</summary>

@@ -389,6 +389,33 @@ Public Class Session
                 Dim f As FailedOrder = CType(Unpack(payload), FailedOrder)
                 Program.Broadcast(Packed(TelnedorMessage.FailedOrderCompressedTelnedorMessageType, f), f.SAFEXCode)
 
+            Case Ralmedex.Telnedor.Constants.commsUserSave, Ralmedex.Telnedor.Constants.commsUserDelete, Ralmedex.Telnedor.Constants.commsDealerSave, Ralmedex.Telnedor.Constants.commsDealerDelete
+                ' A dealer's change to the users or the dealers; every dealer's lists follow the reply.
+                If Not market.Replies(User).IsDealer Then Return
+                Dim changed As Object = Unpack(payload)
+                Select Case id
+                    Case Ralmedex.Telnedor.Constants.commsUserSave
+                        market.Save(CType(changed, User), User)
+                        Program.ToDealers(Packed(TelnedorMessage.SaveUserSuccessTelnedorMessageType, changed))
+                    Case Ralmedex.Telnedor.Constants.commsUserDelete
+                        market.Users.Remove(CStr(changed.UserName))
+                        Program.ToDealers(Packed(TelnedorMessage.DeleteUserSuccessTelnedorMessageType, changed))
+                    Case Ralmedex.Telnedor.Constants.commsDealerSave
+                        If market.Dealers.Contains(changed.UserName) Then market.Dealers.Remove(market.Dealers(changed.UserName))
+                        market.Dealers.Add(CType(changed, TelnedorDealer))
+                        Program.ToDealers(Packed(TelnedorMessage.SaveDealerSuccessTelnedorMessageType, changed))
+                    Case Ralmedex.Telnedor.Constants.commsDealerDelete
+                        market.Dealers.Remove(market.Dealers(changed.UserName))
+                        Program.ToDealers(Packed(TelnedorMessage.DeleteDealerSuccessTelnedorMessageType, changed))
+                End Select
+
+            Case Ralmedex.Telnedor.Constants.commsResetUserPassword, Ralmedex.Telnedor.Constants.commsResetDealerPassword
+                Dim p As Password = CType(Unpack(payload), Password)
+                If Not market.Replies(User).IsDealer Then Return
+                market.SetPassword(p.UserName, p.Password)
+                p.PasswordError = ""
+                Send(Packed(TelnedorMessage.SaveResetPasswordSuccessTelnedorMessageType, p))
+
             Case Ralmedex.Telnedor.Constants.commsCancelReplaceOrder
                 Dim c As New Alvero.YieldX.Data.CancelReplaceOrder
                 c.Decode(QuickCompression.Decompress(payload))

@@ -110,4 +110,42 @@ Public Class DealerJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AUserIsAddedHisPasswordResetAndDeletedThroughTheServer()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = TradingJobTests.Logged(server, answers, "dee", "dealer")
+            StandInServer.Menu(main, "mnuViewClients").PerformClick()
+            Dim window As Form = TradingJobTests.Screen(main, "Users")
+            Dim lv As ListView = CType(StandInServer.Field(window, "lv"), ListView)
+            Dim eve = Function() lv.Items.Cast(Of ListViewItem)().SingleOrDefault(Function(i) i.Text = "eve")
+
+            answers.Add("Add New User", Sub(f)
+                                            TestDialogs.Find(Of TextBox)(f, "tbUserName").Text = "eve"
+                                            TestDialogs.Find(Of TextBox)(f, "tbPassword").Text = "first"
+                                            TestDialogs.Find(Of TextBox)(f, "tbFirst").Text = "Eve"
+                                            TestDialogs.Find(Of TextBox)(f, "tbLast").Text = "Ng"
+                                            TestDialogs.Find(Of Button)(f, "btnOK").PerformClick()
+                                        End Sub)
+            CType(StandInServer.Field(window, "mnuAdd"), MenuItem).PerformClick()
+            ' The row comes from the server's reply.
+            Assert.True(StandInServer.WaitFor(Function() eve() IsNot Nothing))
+            Assert.Equal("Eve Ng", eve().SubItems(1).Text)
+
+            eve().Selected = True
+            answers.Add("Reset Password", Sub(f)
+                                              f.Controls.OfType(Of TextBox)().Single().Text = "second"
+                                              f.AcceptButton.PerformClick()
+                                          End Sub)
+            answers.Add("Acme Message", Sub(f) f.Close())
+            CType(StandInServer.Field(window, "mnuResetPassword"), MenuItem).PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() CType(StandInServer.Field(main, "m_ErrorList"), ArrayList).ToArray().Any(Function(e) CStr(e).EndsWith("Password reset successfully!"))))
+
+            eve().Selected = True
+            answers.Add("Delete User", Sub(f) f.DialogResult = DialogResult.Yes)
+            CType(StandInServer.Field(window, "mnuDelete"), MenuItem).PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() eve() Is Nothing))
+        End Using
+    End Sub
+
 End Class
