@@ -416,6 +416,14 @@ Public Class Session
                 p.PasswordError = ""
                 Send(Packed(TelnedorMessage.SaveResetPasswordSuccessTelnedorMessageType, p))
 
+            Case Ralmedex.Telnedor.Constants.commsImportBalances
+                ' A dealer's bank balances become the accounts' latest, which the users get at their next login.
+                If Not market.Replies(User).IsDealer Then Return
+                For Each b As Balance In CType(Unpack(payload), Balances)
+                    Dim a As Account = market.Users.GetAccountForSAFEX(b.SAFEXCode)
+                    If a IsNot Nothing Then a.LatestBalance = b
+                Next
+
             Case Ralmedex.Telnedor.Constants.commsCancelReplaceOrder
                 Dim c As New Alvero.YieldX.Data.CancelReplaceOrder
                 c.Decode(QuickCompression.Decompress(payload))

@@ -148,4 +148,26 @@ Public Class DealerJobTests
         End Using
     End Sub
 
+    <Theory>
+    <InlineData("absa.xml", "ABSA")>
+    <InlineData("standard.xml", "SCMB")>
+    <InlineData("rmb.txt", "RMB TEXT")>
+    <InlineData("rmb.xml", "RMB XML")>
+    <InlineData("balances.csv", "CSV")>
+    Public Sub ABankFileIsImportedAndTheServerGivesItsBalancesAtTheNextLogin(ByVal file As String, ByVal type As String)
+        Using server As New StandInServer()
+            Dim main As frmMain = TradingJobTests.Logged(server, New TestDialogs.DialogAnswers(), "dee", "dealer")
+            StandInServer.Menu(main, "mnuImportBalances").PerformClick()
+            Dim import As Form = Application.OpenForms.Cast(Of Form)().Single(Function(f) TypeOf f Is frmImportBalances)
+            TestDialogs.Find(Of TextBox)(import, "tbFile").Text = IO.Path.Combine(StandInServer.Folder, "balances", file)
+            TestDialogs.Find(Of ComboBox)(import, "cbType").SelectedValue = type
+            TestDialogs.Find(Of Button)(import, "btnOK").PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() server.Log.Contains("<- 171")))
+
+            Dim bob As frmMain = TradingJobTests.Logged(server, New TestDialogs.DialogAnswers())
+            Dim balance As Ralmedex.Telnedor.Balance = StandInServer.Account(bob, "BOB01").LatestBalance
+            Assert.Equal({120000.0F, 50000.0F}, {balance.MarginBalance, balance.CashBalance})
+        End Using
+    End Sub
+
 End Class
