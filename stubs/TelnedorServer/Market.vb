@@ -97,6 +97,8 @@ Public Class Market
             Case "graph"
                 Dim g As New Graph With {.Contract = f(1), .Interval = CShort(f(2)), .GraphDate = Date.Parse(f(3), Globalization.CultureInfo.InvariantCulture), .Open = CSng(Val(f(4))), .High = CSng(Val(f(5))), .Low = CSng(Val(f(6))), .Close = CSng(Val(f(7))), .Volume = CInt(f(8))}
                 Graphs.Add(g)
+            Case "warning"
+                Return New MarketWarningData With {.Warning = f(1)}
             Case "route"
                 ' An order routed to the dealers for approval.
                 Dim p As New PlaceOrder With {.BS = CChar(f(2)), .SAFEXCode = f(3), .Qty = CInt(f(4)), .Price = CSng(Val(f(5)))}

@@ -42,6 +42,7 @@ Public Class Program
                 Dim o As Object = Market.Apply(line)
                 If TypeOf o Is Order Then Place(CType(o, Order))
                 If TypeOf o Is PlaceOrder Then ToDealers(Session.Packed(TelnedorMessage.PlaceOrderActionTelnedorMessageType, o))
+                If TypeOf o Is MarketWarningData Then Broadcast(Session.Packed(TelnedorMessage.MarketWarningTelnedorMessageType, o))
             End SyncLock
         Loop
     End Sub

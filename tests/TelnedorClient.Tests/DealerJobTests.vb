@@ -4,7 +4,7 @@ Imports TelnedorClient
 Public Class DealerJobTests
 
     <Fact>
-    Public Sub TheDealersMessageComesBackFromTheServerAndIsListedWithTheErrors()
+    Public Sub TheDealersMessageAndAMarketWarningPopUpAndAreListedWithTheErrors()
         Using server As New StandInServer()
             Dim answers As New TestDialogs.DialogAnswers()
             Dim main As frmMain = TradingJobTests.Logged(server, answers, "dee", "dealer")
@@ -14,9 +14,15 @@ Public Class DealerJobTests
             TestDialogs.Find(Of TextBox)(send, "tbMessage").Text = "The market closes at noon"
             TestDialogs.Find(Of Button)(send, "btnSend").PerformClick()
             Assert.True(StandInServer.WaitFor(Function() answers.Titles.Contains("Acme Message")))
+            ' A market warning typed on the server pops up too.
+            answers.Add("Acme Information", Sub(f) f.Close())
+            server.Type("warning|MAR27 ALSI trading is halted")
+            Assert.True(StandInServer.WaitFor(Function() answers.Titles.Contains("Acme Information")))
 
             StandInServer.Menu(main, "mnuErrors").PerformClick()
-            Assert.Contains(" The market closes at noon", TestDialogs.Find(Of RichTextBox)(TradingJobTests.Screen(main, "Errors"), "tbErrors").Text)
+            Dim listed As String = TestDialogs.Find(Of RichTextBox)(TradingJobTests.Screen(main, "Errors"), "tbErrors").Text
+            Assert.Contains(" The market closes at noon", listed)
+            Assert.Contains(" MAR27 ALSI trading is halted", listed)
         End Using
     End Sub
 
