@@ -154,6 +154,30 @@ Public Class DealerJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ADealerIsAddedAndDeletedThroughTheServer()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = TradingJobTests.Logged(server, answers, "dee", "dealer")
+            StandInServer.Menu(main, "mnuViewDealers").PerformClick()
+            Dim window As Form = TradingJobTests.Screen(main, "Dealers")
+            Dim lv As ListView = CType(StandInServer.Field(window, "lv"), ListView)
+            Dim dan = Function() lv.Items.Cast(Of ListViewItem)().SingleOrDefault(Function(i) i.Text = "dan")
+            CType(StandInServer.Field(window, "btnNew"), Button).PerformClick()
+            CType(StandInServer.Field(window, "tbUserName"), TextBox).Text = "dan"
+            CType(StandInServer.Field(window, "tbFirst"), TextBox).Text = "Dan"
+            CType(StandInServer.Field(window, "tbLast"), TextBox).Text = "Oak"
+            CType(StandInServer.Field(window, "tbPassword"), TextBox).Text = "oak"
+            CType(StandInServer.Field(window, "btnSave"), Button).PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() dan() IsNot Nothing))
+
+            dan().Selected = True
+            answers.Add("Delete Dealer", Sub(f) f.DialogResult = DialogResult.Yes)
+            CType(StandInServer.Field(window, "btnDelete"), Button).PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() dan() Is Nothing))
+        End Using
+    End Sub
+
     <Theory>
     <InlineData("absa.xml", "ABSA")>
     <InlineData("standard.xml", "SCMB")>
