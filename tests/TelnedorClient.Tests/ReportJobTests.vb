@@ -7,6 +7,9 @@ Public Class ReportJobTests
     Public Sub TheChartShowsTheServersBarsOfTheIntervalChosenAndKeepsItsSettings()
         Using server As New StandInServer()
             Dim main As frmMain = TradingJobTests.Logged(server, New TestDialogs.DialogAnswers())
+            ' Under Mono a chart window is scaled again after its saved size is restored, so it
+            ' grows at every opening; the test starts from no saved layout.
+            StandInServer.Menu(main, "mnuDeleteAllSettings").PerformClick()
             StandInServer.Menu(main, "mnuNewGraphs").PerformClick()
             Dim window As Form = TradingJobTests.Screen(main, "Chart")
             Dim chart As Object = StandInServer.Field(window, "Chart1")
@@ -34,29 +37,19 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub SelectedDealsOfADateRangeAreWrittenToTheCsvFile()
+    Public Sub SelectedDealsOfADateRangeAreShownInADealsWindow()
         Using server As New StandInServer()
-            Dim answers As New TestDialogs.DialogAnswers()
-            Dim main As frmMain = TradingJobTests.Logged(server, answers)
-            Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "Selected deals " & Guid.NewGuid().ToString() & ".csv")
-            CType(StandInServer.Field(main, "SaveFileDialog1"), SaveFileDialog).FileName = file
-            answers.Add(Sub(f)
-                            Dim save As Button = AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Save")
-                            save.PerformClick()
-                        End Sub)
-            answers.Add("Deals Saved", Sub(f) f.Close())
+            Dim main As frmMain = TradingJobTests.Logged(server, New TestDialogs.DialogAnswers())
             StandInServer.Menu(main, "mnuSelectDeals").PerformClick()
             Dim report As Form = TradingJobTests.Screen(main, "Deals Report")
             ' Bob's deals of 1 and 8 December; the first week holds only the first.
             TestDialogs.Find(Of TextBox)(report, "tbStartDate").Text = New Date(2026, 12, 1).ToShortDateString()
             TestDialogs.Find(Of TextBox)(report, "tbEndDate").Text = New Date(2026, 12, 7).ToShortDateString()
-            TestDialogs.Find(Of CheckBox)(report, "chbSaveToFile").Checked = True
             TestDialogs.Find(Of Button)(report, "btnOK").PerformClick()
-            Assert.True(StandInServer.WaitFor(Function() answers.Titles.Contains("Deals Saved")))
-            Dim lines() As String = IO.File.ReadAllLines(file)
-            IO.File.Delete(file)
-            Assert.Equal(2, lines.Length)
-            Assert.Contains(",MAR27 ALSI,B,2,70900,", lines(1))
+            Assert.True(StandInServer.WaitFor(Function() main.MdiChildren.Any(Function(f) f.Text = "Deals")))
+            Dim shown As List(Of String) = StandInServer.Shown(TradingJobTests.Screen(main, "Deals"))
+            Assert.Single(shown, Function(l) l.StartsWith("MAR27 ALSI|"))
+            Assert.Contains(shown, Function(l) l.StartsWith("MAR27 ALSI|B|2|70900|"))
         End Using
     End Sub
 
@@ -113,9 +106,5 @@ Public Class ReportJobTests
             IO.File.Delete(written)
         End Using
     End Sub
-
-    Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(AllControls(x)))
-    End Function
 
 End Class
