@@ -279,4 +279,21 @@ Public Class TradingJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub WindowTileStacksTheWindowsAndCascadeStaggersThem()
+        Using server As New StandInServer()
+            Dim main As frmMain = Logged(server, New TestDialogs.DialogAnswers())
+            StandInServer.Menu(main, "mnuMTM").PerformClick()
+            StandInServer.Menu(main, "mnuPositions").PerformClick()
+            Dim first As Form = Screen(main, "Mark to Market Data")
+            Dim second As Form = Screen(main, "Positions")
+            StandInServer.Menu(main, "mnuTile").PerformClick()
+            Assert.False(first.Bounds.IntersectsWith(second.Bounds))
+            Assert.Equal(first.Width, second.Width)
+            StandInServer.Menu(main, "mnuCascade").PerformClick()
+            Assert.True(first.Bounds.IntersectsWith(second.Bounds))
+            Assert.NotEqual(first.Location, second.Location)
+        End Using
+    End Sub
+
 End Class
