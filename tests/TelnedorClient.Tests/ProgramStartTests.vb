@@ -27,6 +27,8 @@ Public Class ProgramStartTests
         Dim exe As String = IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(ProgramStartTests).Assembly.CodeBase).LocalPath), "TelnedorClient.exe")
         Dim info As New ProcessStartInfo("mono", """" & exe & """ Acme 127.0.0.1 " & port & " bob") With {.UseShellExecute = False, .WorkingDirectory = IO.Path.GetDirectoryName(exe)}
         info.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' Windows the test host itself left on the display (its earlier tests) are not the program's.
+        Dim before As List(Of String) = TopWindows()
         Using program As Process = Process.Start(info)
             Try
                 Dim windows As New List(Of String)
@@ -38,7 +40,7 @@ Public Class ProgramStartTests
                 Assert.Contains("Acme Online Trading System", windows)
                 Assert.Contains("Connection failed", windows)
                 ' No other box: no error while loading, the add-ins found.
-                Assert.Empty(windows.Except(New String() {"Acme Online Trading System", "Connection failed", "mono"}))
+                Assert.Empty(windows.Except(before).Except(New String() {"Acme Online Trading System", "Connection failed", "mono"}))
             Finally
                 program.Kill()
             End Try
