@@ -79,6 +79,10 @@ Public Class ReportJobTests
             ' Without a printer the program reports that it can show no report (CI sets up a PDF printer).
             answers.Add("Report Error", Sub(f) f.Close())
             StandInServer.Menu(main, "mnuViewDeals").PerformClick()
+            ' Mono leaves the preview's hidden "Printing" status window behind; it goes with the test.
+            For Each leftover As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Printing").ToList()
+                leftover.Dispose()
+            Next
             Assert.Equal(2, lines.Where(Function(l) l.StartsWith("MAR27 ALSI|B|1|71300")).Count())
         End Using
     End Sub
