@@ -90,7 +90,7 @@ Public Class Market
             Case "deal"
                 Dim d As New Deal With {.BuySell = CChar(f(2)), .Principle = f(3), .Qty = CInt(f(4)), .Price = Val(f(5)), .Time = Date.Parse(f(6), Globalization.CultureInfo.InvariantCulture), .SubAcc = "", .Dealer = "", .ReferenceCode = ""}
                 d.ContractType = ContractTypes(f(1)) : d.Contract = f(1)
-                d.Member = Replies(Users.GetUserForSAFEX(d.Principle).UserName).Broker
+                d.Member = BrokerOf(d.Principle)
                 _dealSeq += 1
                 d.DealSeq = _dealSeq
                 History.Add(d)
@@ -172,7 +172,7 @@ Public Class Market
     Public Sub Accept(ByVal o As Order)
         _seq += 1
         o.ContractType = ContractTypes(o.Contract)
-        o.Member = Replies(Users.GetUserForSAFEX(o.Principle).UserName).Broker
+        o.Member = BrokerOf(o.Principle)
         o.Seq = _seq : o.ReferenceCode = CStr(_seq) : o.State = "A"c
         o.OrigQty = o.Qty : o.OrderPrice = o.Price
         o.OrderDate = Date.Today.ToString("yyyy-MM-dd") : o.OrderTime = Date.Now.ToString("HH:mm:ss")
@@ -274,6 +274,11 @@ Public Class Market
         Return p
     End Function
 
+    ''' <summary>The broker of the user who holds an account: the member of its orders and deals.</summary>
+    Private Function BrokerOf(ByVal account As String) As String
+        Return Replies(Users.GetUserForSAFEX(account).UserName).Broker
+    End Function
+
     ''' <summary>Whether a user sees an account: his own, or any for a dealer.</summary>
     Public Function Sees(ByVal user As String, ByVal account As String) As Boolean
         Return Replies(user).IsDealer OrElse Users.GetUserForSAFEX(account) Is Users(user)
@@ -284,7 +289,7 @@ Public Class Market
         For Each m As MarkToMarket In MarkToMarkets
             Dim d As Depth = GetDepth(m.Contract)
             m.LastBid = d.Bid : m.LastOffer = d.Offer
-            m.DaysVolume = Deals.Where(Function(x) x.Contract = m.Contract AndAlso x.BuySell = "B"c).Sum(Function(x) x.Qty)
+            m.DaysVolume = d.Volume
         Next
         Return MarkToMarkets
     End Function

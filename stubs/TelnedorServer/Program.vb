@@ -105,10 +105,7 @@ Public Class Program
         End SyncLock
         If s.User Is Nothing Then Return
         Market.Users(s.User).IsLoggedOn = False
-        Dim ms As New MemoryStream
-        Dim w As New BinaryWriter(ms)
-        w.Write(s.User) : w.Write(s.Id)
-        ToDealers(Session.Frame(TelnedorMessage.UserDisconnectionEventTelnedorMessageType, QuickCompression.Compress(ms.ToArray())))
+        ToDealers(Session.Written(TelnedorMessage.UserDisconnectionEventTelnedorMessageType, s.User, s.Id))
     End Sub
 End Class
 
@@ -132,6 +129,16 @@ Public Class Session
         Dim w As New BinaryWriter(ms)
         w.Write(id) : w.Write(payload.Length) : w.Write(payload) : w.Write(Text.Encoding.ASCII.GetBytes("#EOF#"))
         Return ms.ToArray()
+    End Function
+
+    ''' <summary>Values as BinaryWriter writes each (the overload of its own type), compressed, in a frame.</summary>
+    Public Shared Function Written(ByVal id As Byte, ByVal ParamArray values() As Object) As Byte()
+        Dim ms As New MemoryStream
+        Dim w As New BinaryWriter(ms)
+        For Each v As Object In values
+            w.Write(v)
+        Next
+        Return Frame(id, QuickCompression.Compress(ms.ToArray()))
     End Function
 
     ''' <summary>A BufferFactory message (id, length, payload) with the trailer added.</summary>
@@ -250,10 +257,7 @@ Public Class Session
                 Send(Packed(TelnedorMessage.GraphsCompressedTelnedorMessageType, market.Graphs))
                 Send(Frame(TelnedorMessage.EndInitTelnedorMessageType, New Byte() {}))
                 ' The other dealers hear of the connection; his own list already holds it.
-                Dim ms As New MemoryStream
-                Dim w As New BinaryWriter(ms)
-                w.Write(name) : w.Write(Me.Id) : w.Write(logged.LastLogonDateTime.Hour) : w.Write(logged.LastLogonDateTime.Minute)
-                Program.ToDealers(Frame(TelnedorMessage.UserConnectionEventTelnedorMessageType, QuickCompression.Compress(ms.ToArray())))
+                Program.ToDealers(Written(TelnedorMessage.UserConnectionEventTelnedorMessageType, name, Me.Id, logged.LastLogonDateTime.Hour, logged.LastLogonDateTime.Minute))
                 User = reply.UserName
 
             Case Ralmedex.Telnedor.Constants.commsTelnedorOrder
@@ -294,10 +298,7 @@ Public Class Session
                 Dim o As Object = list.Cast(Of Object).FirstOrDefault(Function(x) x.ReferenceCode = reference AndAlso market.Sees(User, x.SAFEXCode))
                 If o Is Nothing Then Return
                 list.Remove(o)
-                Dim ms As New MemoryStream
-                Dim w As New BinaryWriter(ms)
-                w.Write(CStr(o.ReferenceCode)) : w.Write(CStr(o.SAFEXCode))
-                Program.Broadcast(Frame(id, QuickCompression.Compress(ms.ToArray())), o.SAFEXCode)
+                Program.Broadcast(Written(id, CStr(o.ReferenceCode), CStr(o.SAFEXCode)), o.SAFEXCode)
 
             Case Ralmedex.Telnedor.Constants.commsAssignDeal
                 ' Assign or split a deal: the reply names the deal and the one assigned, which follows with the positions.
