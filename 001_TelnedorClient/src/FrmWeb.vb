@@ -4,7 +4,7 @@ Public Class frmWeb
     ''' A bad address shows a message box instead of failing the form load.
     ''' </summary>
     Private Sub frmWeb_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim l_uri As New System.Uri("http://www.fxboard.example/currencies/index.shtm")
+        Dim l_uri As New System.Uri(My.MySettings.Default.CurrenciesPage)
         Try
             WebBrowser1.Url = l_uri
         Catch ex As Exception

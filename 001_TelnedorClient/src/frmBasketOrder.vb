@@ -43,7 +43,7 @@ Public Class frmBasketOrder
 
 #Region " initialize grid "
     Private Sub InitGrid(ByVal dps As Ralmedex.Telnedor.Depths, ByVal accs As Ralmedex.Telnedor.Accounts)
-
+        UltraGrid3.DataSource = data
     End Sub
 #End Region
 

@@ -365,8 +365,9 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub NewBasketOrder(ByVal list As ArrayList)
-        Dim xbuff() As Byte
-        SendData(xbuff)
+        For Each pOrder As Telnedor.PlaceOrder In list
+            NewOrder(pOrder)
+        Next
     End Sub
 
     Public Sub NewStoplossOrder(ByVal pOrder As Telnedor.StoplossOrder)

@@ -116,10 +116,10 @@ Partial Public Class frmMain
             If quote.Name.Length > 6 And quote.Name.Length < 12 Then
                 Dim s As String = quote.Name
             End If
-            If quotes.ContainsKey(quote.Symbol) Then
-                quotes.Item(quote.Symbol) = quote
+            If quotes.ContainsKey(quote.Name) Then
+                quotes.Item(quote.Name) = quote
             Else
-                quotes.Add(quote.Symbol, quote)
+                quotes.Add(quote.Name, quote)
             End If
         Catch ex As Exception
             AddError("QuoteReceived : " & ex.ToString)

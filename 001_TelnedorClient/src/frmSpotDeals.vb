@@ -251,6 +251,7 @@ Public Class frmSpotDeals
             spotSplit.SubAccount = ""
             spotSplit.UserReference = obj.UserReference
             spotSplit.AdditionalReference = obj.AdditionalUserReference
+            RaiseEvent SplitAssignDeal(spotSplit)
 
         Catch ex As Exception
             RaiseEvent FormError(ex.ToString)

@@ -7,7 +7,7 @@ using System.Threading;
 namespace Bamboo.Prevalence.Collections
 {
     [Serializable]
-    public class ReaderWriterList : IEnumerable
+    public class ReaderWriterList : IList
     {
         private readonly ArrayList _list = new ArrayList();
 
@@ -59,6 +59,16 @@ namespace Bamboo.Prevalence.Collections
         public void Sort(IComparer comparer) { Write(() => { _list.Sort(comparer); return 0; }); }
 
         public object[] ToArray() { return Read(() => _list.ToArray()); }
+
+        // A combo box bound to the list (DataSource) takes it through IList.
+        int IList.IndexOf(object value) { return Read(() => _list.IndexOf(value)); }
+        void IList.Insert(int index, object value) { Write(() => { _list.Insert(index, value); return 0; }); }
+        void IList.RemoveAt(int index) { Write(() => { _list.RemoveAt(index); return 0; }); }
+        bool IList.IsReadOnly { get { return false; } }
+        bool IList.IsFixedSize { get { return false; } }
+        void ICollection.CopyTo(Array array, int index) { ToArray().CopyTo(array, index); }
+        object ICollection.SyncRoot { get { return this; } }
+        bool ICollection.IsSynchronized { get { return true; } }
 
         // Enumerates a snapshot, so the list may change while a caller walks it.
         public IEnumerator GetEnumerator() { return ToArray().GetEnumerator(); }

@@ -28,6 +28,12 @@ Public Class Market
     Public ReadOnly UnmatchedDeals As New Hashtable
     ''' <summary>Each contract's number, by name, as BufferFactory writes contract keys.</summary>
     Public ReadOnly ContractKeys As New Hashtable
+    ''' <summary>The news and the instrument quotes that the add-ins show (204, 202 and 203).</summary>
+    Public ReadOnly Feed As New List(Of Alvero.Broadcast.IBroadcast)
+    ''' <summary>The wholesale currency futures quotes, by name.</summary>
+    Public ReadOnly Quotes As New Alvero.YieldX.Data.CurrencyFutureQuotes
+    ''' <summary>The spot file: the active spot orders and the spot deals.</summary>
+    Public ReadOnly Spot As New Alvero.Safex.API.SpotFileMessage
     Private _seq As Integer
     Private _dealSeq As Integer
 
@@ -53,6 +59,8 @@ Public Class Market
                 For Each code As String In f(8).Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                     Dim a As New Account
                     a.SAFEXCode = code : a.UserName = u.UserName
+                    ' Each account may order up to 100 of a kind at once.
+                    a.FutureLimit = 100 : a.OptionLimit = 100 : a.DeltaLimit = 100 : a.SpreadLimit = 100
                     u.Accounts.Add(a)
                     Members(code) = Members.Count + 1
                 Next
@@ -97,6 +105,33 @@ Public Class Market
             Case "graph"
                 Dim g As New Graph With {.Contract = f(1), .Interval = CShort(f(2)), .GraphDate = Date.Parse(f(3), Globalization.CultureInfo.InvariantCulture), .Open = CSng(Val(f(4))), .High = CSng(Val(f(5))), .Low = CSng(Val(f(6))), .Close = CSng(Val(f(7))), .Volume = CInt(f(8))}
                 Graphs.Add(g)
+            Case "news"
+                Dim n As New Alvero.NewsData.ObjectModel.BridgeNews With {.Headline = f(1), .Abstract = f(2), .Body = f(3), .Date = Date.Parse(f(4), Globalization.CultureInfo.InvariantCulture), .ID = Feed.Count + 1}
+                Feed.Add(n)
+                Return n
+            Case "instrument"
+                Dim i As Alvero.InstrumentData.ObjectModel.Instrument = If(f(1) = "1", New Alvero.InstrumentData.ObjectModel.CBOTInstrument, CType(New Alvero.InstrumentData.ObjectModel.CurrencyInstrument, Alvero.InstrumentData.ObjectModel.Instrument))
+                i.InstrumentName = f(2) : i.Symbol = f(3) : i.Bid = CSng(Val(f(4))) : i.Offer = CSng(Val(f(5))) : i.Last = CSng(Val(f(6))) : i.Hi = CSng(Val(f(7))) : i.Low = CSng(Val(f(8)))
+                i.LastTradeTime = Date.Parse(f(9), Globalization.CultureInfo.InvariantCulture)
+                ' A quote of a symbol already listed updates it.
+                Dim earlier As Alvero.InstrumentData.ObjectModel.Instrument = Feed.OfType(Of Alvero.InstrumentData.ObjectModel.Instrument)().FirstOrDefault(Function(x) x.Symbol = i.Symbol)
+                i.ID = If(earlier Is Nothing, Feed.Count + 1, earlier.ID)
+                Feed.Remove(CType(earlier, Alvero.Broadcast.IBroadcast))
+                Feed.Add(CType(i, Alvero.Broadcast.IBroadcast))
+                Return i
+            Case "quote"
+                ' A wholesale currency future quote; one of a name already quoted replaces it.
+                Dim q As New Alvero.YieldX.Data.CurrencyFutureQuote With {.Name = f(1), .Symbol = f(2), .Exchange = "SAFEX", .CounterParty = f(3), .ExpiryDate = Date.Parse(f(4), Globalization.CultureInfo.InvariantCulture), .Time = Date.Now,
+                    .BuyQty = CInt(f(5)), .BuyPrice = Val(f(6)), .SellPrice = Val(f(7)), .SellQty = CInt(f(8)), .LastPrice = Val(f(9)), .Spot = Val(f(10))}
+                Quotes.Quotes(q.Name) = q
+                Return q
+            Case "spotorder"
+                Spot.ActiveSpotOrders.Add(New Alvero.Safex.API.SiloCertificateActiveSpotOrder With {.SequenceNumber = CInt(f(1)), .Principal = f(2)})
+            Case "spotdeal"
+                Spot.SpotDeals.Add(New Alvero.Safex.API.SiloCertificateSpotDeal With {.SequenceNumber = CInt(f(1)), .SpotContractName = f(2), .BuySell = f(3), .Principal = f(4), .Quantity = CInt(f(5)), .DealtPremium = Val(f(6)),
+                    .SiloReceiptNumber = f(7), .Symbol = f(8), .GradeCode = f(8).Split(" "c)(0), .SiloLocationCode = f(8).Split(" "c)(2), .CountryOfOrigin = f(8).Split(" "c)(3), .SubAccount = "", .Dealer = "", .ExchangeReference = f(1), .TradeDateTime = Date.Now})
+            Case "updates"
+                Updates.Folder = f(1)
             Case "warning"
                 Return New MarketWarningData With {.Warning = f(1)}
             Case "route"
@@ -110,6 +145,54 @@ Public Class Market
                 Return o
         End Select
         Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' The strike an order names that the market lacks (add strike): "future strike C|P" an option of that
+    ''' future, "future D strike C|P" a delta, with the future's terms. False when there is nothing to add.
+    ''' </summary>
+    Public Function AddStrike(ByVal name As String) As Boolean
+        Dim parts() As String = name.Split(" "c)
+        Dim delta As Boolean = parts.Contains("D")
+        Dim future As String = String.Join(" ", parts.Take(Math.Max(0, parts.Length - If(delta, 3, 2))))
+        If ContractTypes.ContainsKey(name) OrElse Not ContractTypes.ContainsKey(future) Then Return False
+        Dim f As Contract = Contracts.Cast(Of Contract)().First(Function(c) c.ContractName = future)
+        Apply(String.Join("|", "contract", name, f.Description, Contracts.Count + 1, CInt(ContractTypes(future)) + If(delta, 3, 1), DecimalPlaces(future), f.Nominal, f.BookingFee, f.IMR, f.CSMR, f.SSMR, f.VSR, f.NE, f.StrikeInterval, f.SettlementDate.ToString("yyyy-MM-dd")))
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' A wholesale order is filled at the quote of its name when its price meets the quote's price on the
+    ''' other side (a buy at the offer or above, a sell at the bid or below), and rejected otherwise.
+    ''' </summary>
+    Public Function Execute(ByVal o As Alvero.YieldX.Data.SingleOrder) As Alvero.YieldX.Data.ExecutionReport
+        Dim r As New Alvero.YieldX.Data.ExecutionReport With {.ID = o.ID, .OrderID = o.ID, .Account = o.Account, .Broker = BrokerOf(o.Account), .CounterParty = o.CounterParty, .Trader = o.Account, .Name = o.Name,
+            .Side = o.Side, .OrderPrice = o.Price, .OrderQuantity = o.Quantity, .TransactTime = Date.Now, .Status = Alvero.YieldX.Data.OrderStatus.Rejected}
+        Dim q As Alvero.YieldX.Data.CurrencyFutureQuote = Nothing
+        If Not Quotes.Quotes.TryGetValue(o.Name, q) Then
+            r.Text = "No quote for " & o.Name
+        ElseIf If(o.Side = Alvero.YieldX.Data.Side.Buy, o.Price < q.SellPrice, o.Price > q.BuyPrice) Then
+            r.Text = "The price is off the quote"
+        Else
+            r.Status = Alvero.YieldX.Data.OrderStatus.Filled
+            r.TradePrice = If(o.Side = Alvero.YieldX.Data.Side.Buy, q.SellPrice, q.BuyPrice) : r.TradeQuantity = o.Quantity
+        End If
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' A spot deal split: the quantity given goes to a new deal for the principal given (the same one
+    ''' when none is), and the deal keeps the rest. Both, as they are now.
+    ''' </summary>
+    Public Function Split(ByVal s As Alvero.Safex.API.SpotSplitDeal) As List(Of Alvero.Safex.API.SiloCertificateSpotDeal)
+        Dim d As Alvero.Safex.API.SiloCertificateSpotDeal = Spot.SpotDeals.First(Function(x) x.SequenceNumber = s.SequenceNumber)
+        Dim part As New Alvero.Safex.API.SiloCertificateSpotDeal With {.SequenceNumber = Spot.SpotDeals.Max(Function(x) x.SequenceNumber) + 1, .SpotContractName = d.SpotContractName, .BuySell = d.BuySell,
+            .DealtPremium = d.DealtPremium, .SiloReceiptNumber = d.SiloReceiptNumber, .Symbol = d.Symbol, .GradeCode = d.GradeCode, .SiloLocationCode = d.SiloLocationCode, .CountryOfOrigin = d.CountryOfOrigin, .TradeDateTime = d.TradeDateTime, .Quantity = s.Quantity, .Principal = If(s.Principal = "", d.Principal, s.Principal),
+            .SubAccount = s.SubAccount, .Dealer = s.Dealer, .UserReference = s.UserReference}
+        part.ExchangeReference = CStr(part.SequenceNumber)
+        d.Quantity -= s.Quantity
+        Spot.SpotDeals.Add(part)
+        Return New List(Of Alvero.Safex.API.SiloCertificateSpotDeal) From {d, part}
     End Function
 
     ''' <summary>A user's or dealer's password, kept plain for the login and encrypted in his record as the program reads it.</summary>

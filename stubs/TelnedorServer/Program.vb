@@ -21,6 +21,7 @@ Public Class Program
         BufferFactory.SetContractKeys(Market.ContractKeys)
         Dim listener As New TcpListener(IPAddress.Loopback, CInt(args(0)))
         listener.Start()
+        Updates.Listen(CInt(args(0)) + 1)
         Console.WriteLine("listening on 127.0.0.1:" & args(0))
         Dim accept As New Threading.Thread(Sub()
                                                Do
@@ -43,6 +44,8 @@ Public Class Program
                 If TypeOf o Is Order Then Place(CType(o, Order))
                 If TypeOf o Is PlaceOrder Then ToDealers(Session.Packed(TelnedorMessage.PlaceOrderActionTelnedorMessageType, o))
                 If TypeOf o Is MarketWarningData Then Broadcast(Session.Packed(TelnedorMessage.MarketWarningTelnedorMessageType, o))
+                If TypeOf o Is Alvero.YieldX.Data.CurrencyFutureQuote Then Broadcast(Session.Encoded(TelnedorMessage.CurrencyFutureQuoteCompressedTelnedorMessageType, CType(o, Alvero.YieldX.Data.YieldXMessage)))
+                If TypeOf o Is Alvero.Broadcast.IBroadcast Then Broadcast(Session.Fed(CType(o, Alvero.Broadcast.IBroadcast)))
             End SyncLock
         Loop
     End Sub
@@ -156,6 +159,36 @@ Public Class Session
         Return Frame(id, QuickCompression.Compress(ms.ToArray()))
     End Function
 
+    Private Shared ReadOnly SpotFormatter As New Alvero.Messaging.Compression.CompressFormatter(New Messaging.XmlMessageFormatter(New Type() {GetType(Alvero.Safex.API.SpotFileMessage),
+        GetType(Alvero.Safex.API.SiloCertificateActiveSpotOrdersList), GetType(Alvero.Safex.API.SiloCertificateSpotDealsList), GetType(Alvero.Safex.API.SpotSuspendActiveOrder), GetType(Alvero.Safex.API.SpotSplitDeal)}))
+
+    ''' <summary>A spot message: CompressFormatter's XML, not compressed again, in a frame.</summary>
+    Public Shared Function Formatted(ByVal id As Byte, ByVal obj As Object) As Byte()
+        Dim m As New Messaging.Message
+        SpotFormatter.Write(m, obj)
+        Return Frame(id, CType(m.BodyStream, MemoryStream).ToArray())
+    End Function
+
+    ''' <summary>A message of the YieldX format, compressed, in a frame.</summary>
+    Public Shared Function Encoded(ByVal id As Byte, ByVal msg As Alvero.YieldX.Data.YieldXMessage) As Byte()
+        Return Frame(id, QuickCompression.Compress(msg.Encode()))
+    End Function
+
+    ''' <summary>A news item or an instrument quote (204, 203, 202): the program takes its length as 2 short of its body.</summary>
+    Public Shared Function Fed(ByVal item As Alvero.Broadcast.IBroadcast) As Byte()
+        If TypeOf item Is Alvero.InstrumentData.ObjectModel.CBOTInstrument Then
+            ' The program reads a CBOT quote whole, header and all, from the body.
+            Dim body() As Byte = item.Serialize()
+            Return Fast(New Byte() {item.Code}.Concat(BitConverter.GetBytes(body.Length - 2)).Concat(body).ToArray())
+        End If
+        Return Fast(New NewsInstrumentsSerializer().Serialize(CObj(item)))
+    End Function
+
+    ''' <summary>A spot request the program sent.</summary>
+    Private Shared Function Unformat(ByVal payload() As Byte) As Object
+        Return SpotFormatter.Read(New Messaging.Message With {.BodyStream = New MemoryStream(payload), .BodyType = 0})
+    End Function
+
     Public Sub Send(ByVal frame() As Byte)
         SyncLock _stream
             Console.WriteLine("-> " & frame(0))
@@ -255,6 +288,14 @@ Public Class Session
                 Next
                 If unmatched.Count > 0 Then Send(Packed(TelnedorMessage.UnmatchedDealFileTelnedorMessageType, unmatched))
                 Send(Packed(TelnedorMessage.GraphsCompressedTelnedorMessageType, market.Graphs))
+                Send(Encoded(TelnedorMessage.CurrencyFutureQuotesCompressedTelnedorMessageType, market.Quotes))
+                Dim spot As New Alvero.Safex.API.SpotFileMessage
+                spot.ActiveSpotOrders.AddRange(market.Spot.ActiveSpotOrders.Where(Function(x) market.Sees(name, x.Principal)))
+                spot.SpotDeals.AddRange(market.Spot.SpotDeals.Where(Function(x) market.Sees(name, x.Principal)))
+                Send(Formatted(TelnedorMessage.SpotFileMessageTelnedorMessageType, spot))
+                For Each item As Alvero.Broadcast.IBroadcast In market.Feed
+                    Send(Fed(item))
+                Next
                 Send(Frame(TelnedorMessage.EndInitTelnedorMessageType, New Byte() {}))
                 ' The other dealers hear of the connection; his own list already holds it.
                 Program.ToDealers(Written(TelnedorMessage.UserConnectionEventTelnedorMessageType, name, Me.Id, logged.LastLogonDateTime.Hour, logged.LastLogonDateTime.Minute))
@@ -265,6 +306,37 @@ Public Class Session
                 t.Decode(QuickCompression.Decompress(payload))
                 Dim o As New Order With {.Principle = t.Account, .BuySell = If(t.Side = Alvero.YieldX.Data.Side.Buy, "B"c, "S"c), .Qty = t.Qty, .Price = t.Price, .User = User, .Dealer = t.UserCode}
                 o.Contract = t.Symbol
+                If market.AddStrike(t.Symbol) Then Program.Broadcast(Fast(BufferFactory.GetBuffer(market.Contracts)))
+                Program.Place(o)
+
+            Case Ralmedex.Telnedor.Constants.commsSingleOrder
+                ' A wholesale currency order: its execution report to the users of its account.
+                Dim w As New Alvero.YieldX.Data.SingleOrder
+                w.Decode(QuickCompression.Decompress(payload))
+                Program.Broadcast(Encoded(TelnedorMessage.ExecutionReportCompressedTelnedorMessageType, market.Execute(w)), w.Account)
+
+            Case Ralmedex.Telnedor.Constants.commsDeleteSpotOrder
+                ' A spot order cancelled: it leaves the lists of those who see it.
+                Dim seq As Integer = CType(Unformat(payload), Alvero.Safex.API.SpotSuspendActiveOrder).SequenceNumber
+                Dim o As Alvero.Safex.API.SiloCertificateActiveSpotOrder = market.Spot.ActiveSpotOrders.First(Function(x) x.SequenceNumber = seq)
+                market.Spot.ActiveSpotOrders.Remove(o)
+                Dim removed As New Alvero.Safex.API.SiloCertificateActiveSpotOrdersList With {.Action = Alvero.Safex.API.FileActions.Remove}
+                removed.Items.Add(o)
+                Program.Broadcast(Formatted(TelnedorMessage.SiloCertificateActiveOrdersListTelnedorMessageType, removed), o.Principal)
+
+            Case Ralmedex.Telnedor.Constants.commsSplitSpotDeal
+                ' A spot deal split or assigned: both parts to those who see each.
+                For Each d As Alvero.Safex.API.SiloCertificateSpotDeal In market.Split(CType(Unformat(payload), Alvero.Safex.API.SpotSplitDeal))
+                    Dim changed As New Alvero.Safex.API.SiloCertificateSpotDealsList With {.Action = Alvero.Safex.API.FileActions.Update}
+                    changed.Items.Add(d)
+                    Program.Broadcast(Formatted(TelnedorMessage.SiloCertificateSpotDealsListTelnedorMessageType, changed), d.Principal)
+                Next
+
+            Case Ralmedex.Telnedor.Constants.commsNewOrder
+                ' An order of a basket.
+                Dim p As PlaceOrder = CType(Unpack(payload), PlaceOrder)
+                Dim o As New Order With {.Principle = p.SAFEXCode, .BuySell = p.BS, .Qty = p.Qty, .Price = p.Price, .User = User, .ReferenceCode = p.ReferenceCode}
+                o.Contract = p.SAFEXName
                 Program.Place(o)
 
             Case Ralmedex.Telnedor.Constants.commsSuspendOrder

@@ -7,7 +7,7 @@ Public Class PluginTests
         Inherits MarshalByRefObject
 
         Public Function Run(ByVal folder As String) As String()
-            Return New Alvero.Plugins.Interfaces.PluginFinder().SearchPath(folder).Cast(Of Type)().Select(Function(t) t.FullName).ToArray()
+            Return New Alvero.Plugins.Interfaces.PluginFinder().SearchPath(folder).Cast(Of Type)().Select(Function(t) t.AssemblyQualifiedName).ToArray()
         End Function
     End Class
 
@@ -18,7 +18,7 @@ Public Class PluginTests
         Dim domain As AppDomain = AppDomain.CreateDomain("Plugins", Nothing, New AppDomainSetup With {.ApplicationBase = folder})
         Try
             Dim search As Search = CType(domain.CreateInstanceAndUnwrap(GetType(Search).Assembly.FullName, GetType(Search).FullName), Search)
-            Dim names = search.Run(folder).OrderBy(Function(n) n).ToArray()
+            Dim names = search.Run(folder).Select(Function(n) n.Split(","c)(0)).OrderBy(Function(n) n).ToArray()
             Assert.Equal(New String() {"Alvero.Control.InstrumentPlugin.InstrumentViewer1", "Alvero.Control.NewsPlugin.NewsViewer"}, names)
         Finally
             AppDomain.Unload(domain)

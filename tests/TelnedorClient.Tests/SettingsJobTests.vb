@@ -19,6 +19,7 @@ Public Class SettingsJobTests
 
             Dim again As frmMain = TradingJobTests.Logged(server, answers)
             Assert.Equal({"7", "BOB01", "http://127.0.0.1:1/updates", "True"}, {CStr(again.GetSetting("DefaultOrderQty")), CStr(again.GetSetting("DefaultAccount")), CStr(again.GetSetting("UpdateURL")), CStr(again.GetSetting("ShowConfirmPlaceOrder"))})
+            StandInServer.Menu(again, "mnuDeleteAllSettings").PerformClick()
         End Using
     End Sub
 
@@ -58,6 +59,58 @@ Public Class SettingsJobTests
             answers.Add(Nothing, Sub(f) ChooseFile(f, file))
             StandInServer.Menu(main, "mnuLoadTemplate").PerformClick()
             Assert.Equal({"Futures", "Positions"}, main.MdiChildren.Select(Function(f) f.Text).OrderBy(Function(t) t))
+            StandInServer.Menu(main, "mnuDeleteAllSettings").PerformClick()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The add-ins found beside the program, put on the Addins menu as frmMain_Load puts them. The test host's
+    ''' command line stops frmMain_Load before its own search, and the host runs from another folder.
+    ''' </summary>
+    Private Shared Sub AddAddins(ByVal main As frmMain)
+        Dim domain As AppDomain = AppDomain.CreateDomain("Plugins", Nothing, New AppDomainSetup With {.ApplicationBase = StandInServer.Folder})
+        Dim found() As String = CType(domain.CreateInstanceAndUnwrap(GetType(PluginTests.Search).Assembly.FullName, GetType(PluginTests.Search).FullName), PluginTests.Search).Run(StandInServer.Folder)
+        AppDomain.Unload(domain)
+        For Each name As String In found
+            Dim type As Type = Type.GetType(name)
+            Dim pm As Object = Activator.CreateInstance(GetType(frmMain).GetNestedType("PluginMenu", Reflection.BindingFlags.NonPublic))
+            pm.Asm = type.Assembly : pm.FullName = type.FullName
+            pm.Menu = StandInServer.Menu(main, "mnuPlugins").MenuItems.Add(CType(Activator.CreateInstance(type), Alvero.Plugins.Interfaces.Plugin).PluginName)
+            AddHandler CType(pm.Menu, MenuItem).Click, CType([Delegate].CreateDelegate(GetType(EventHandler), main, "PluginSelected"), EventHandler)
+            CType(StandInServer.Field(main, "_plugins"), ArrayList).Add(pm)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TheAddinsListTheServersNewsAndQuotesAndTakeNewNews()
+        Using server As New StandInServer()
+            Dim main As frmMain = TradingJobTests.Logged(server, New TestDialogs.DialogAnswers())
+            AddAddins(main)
+            StandInServer.Menu(main, "mnuPlugins").MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = "News").PerformClick()
+            Dim news As Form = TradingJobTests.Screen(main, "News")
+            Assert.Equal({"Maize crop estimate up", "Rand firms"}, StandInServer.Shown(news).Select(Function(l) l.Split("|"c)(0)))
+            server.Type("news|Gold steady|Gold held its level|Gold was steady at 2,650 dollars.|2026-12-14 11:00")
+            Assert.True(StandInServer.WaitFor(Function() StandInServer.Shown(news).Count = 3))
+            Assert.StartsWith("Gold steady", StandInServer.Shown(news)(0))
+            ' The Instruments add-in lists the currency and CBOT quotes.
+            StandInServer.Menu(main, "mnuPlugins").MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = "Instruments").PerformClick()
+            Dim quotes As List(Of String) = StandInServer.Shown(TradingJobTests.Screen(main, "Instruments"))
+            Assert.Equal({"USDZAR", "ZCH27"}, quotes.Select(Function(l) l.Split("|"c)(1)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheUpgradeCheckAsksTheUpdateServiceAndFindsTheVersionsEqual()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = TradingJobTests.Logged(server, answers)
+            main.SaveSetting("UpdateURL", "http://127.0.0.1:" & (server.Port + 1) & "/SeltevanSoftware.asmx")
+            ' The service offers the files of the program's own folder.
+            server.Type("updates|" & Application.StartupPath)
+            answers.Add("Version Check", Sub(f) f.Close())
+            StandInServer.Menu(main, "mnuCheckForUpgrades").PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() answers.Titles.Contains("Version Check")))
+            Assert.Contains("<- GetVersions", server.Log)
         End Using
     End Sub
 

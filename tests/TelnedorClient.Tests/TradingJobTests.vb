@@ -14,13 +14,13 @@ Public Class TradingJobTests
         Return main.MdiChildren.Single(Function(f) f.Text = title)
     End Function
 
-    ''' <summary>A left click on a cell of a market screen's grid.</summary>
-    Private Shared Sub ClickCell(ByVal screen As Form, ByVal contract As String, ByVal field As String)
+    ''' <summary>A click (left unless said) on a cell of a window's grid.</summary>
+    Private Shared Sub ClickCell(ByVal screen As Form, ByVal contract As String, ByVal field As String, Optional ByVal button As MouseButtons = MouseButtons.Left)
         Dim grid As DataGridView = StandInServer.Grid(screen)
         Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(0).Value) = contract)
         Dim column As DataGridViewColumn = grid.Columns.Cast(Of DataGridViewColumn)().Single(Function(c) CType(c.Tag, DevExpress.XtraGrid.Columns.GridColumn).FieldName = field)
         Dim cell As System.Drawing.Rectangle = grid.GetCellDisplayRectangle(column.Index, row.Index, False)
-        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0)})
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, New Object() {New MouseEventArgs(button, 1, cell.X + 2, cell.Y + 2, 0)})
     End Sub
 
     ''' <summary>Bid on the Futures screen, then the ticket's quantity and price, and Place.</summary>
@@ -276,6 +276,97 @@ Public Class TradingJobTests
             TestDialogs.Find(Of TextBox)(exercise, "tbQty").Text = "1"
             TestDialogs.Find(Of Button)(exercise, "btnOK").PerformClick()
             Assert.True(StandInServer.WaitFor(Function() StandInServer.Shown(window).Contains("MAR27 ALSI 72000 C|0|2|1|1|BOB01")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheOrdersOfABasketBecomeActiveOrders()
+        Using server As New StandInServer()
+            Dim main As frmMain = Logged(server, New TestDialogs.DialogAnswers())
+            StandInServer.Menu(main, "mnuFutures").PerformClick()
+            StandInServer.Menu(main, "mnuActiveOrders").PerformClick()
+            CType(StandInServer.Field(Screen(main, "Futures"), "mnuBasketOrder"), MenuItem).PerformClick()
+            Dim basket As Form = Screen(main, "New Basket Order")
+            Dim data As DataTable = CType(TestDialogs.Find(Of DataGridView)(basket, "UltraGrid3").DataSource, DataTable)
+            data.Rows.Add("MAR27 ALSI", "B", 1, 71000, "BOB01")
+            data.Rows.Add("JUN27 ALSI", "S", 2, 72500, "BOB01")
+            TestDialogs.Find(Of Button)(basket, "Button1").PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() Rows(main, "Active Orders").Count = 2))
+            Assert.Equal({"JUN27 ALSI S 2 72500", "MAR27 ALSI B 1 71000"}, Rows(main, "Active Orders").Select(Function(r) String.Join(" ", r.Split(" "c).Take(5))).OrderBy(Function(r) r))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnAddedStrikeIsOrderedAndTheOrderBecomesActive()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = Logged(server, answers)
+            StandInServer.Menu(main, "mnuOptions").PerformClick()
+            StandInServer.Menu(main, "mnuActiveOrders").PerformClick()
+            CType(StandInServer.Field(Screen(main, "Options"), "mnuAddStrike"), MenuItem).PerformClick()
+            Dim strike As Form = main.MdiChildren.Single(Function(f) TypeOf f Is frmAddStike)
+            Dim future As ComboBox = TestDialogs.Find(Of ComboBox)(strike, "cbContractMonth")
+            future.SelectedIndex = future.Items.Cast(Of Ralmedex.Telnedor.Contract)().ToList().FindIndex(Function(c) c.ContractName = "MAR27 AGLQ")
+            TestDialogs.Find(Of NumericUpDown)(strike, "nudStrike").Value = 520
+            TestDialogs.Find(Of RadioButton)(strike, "rbCall").Checked = True
+            TestDialogs.Find(Of RadioButton)(strike, "rbBuy").Checked = True
+            TestDialogs.Find(Of NumericUpDown)(strike, "txtQty").Value = 3
+            TestDialogs.Find(Of NumericUpDown)(strike, "txtPrice").Value = 15
+            answers.Add("Add Strike", Sub(f) f.DialogResult = DialogResult.Yes)
+            TestDialogs.Find(Of Button)(strike, "btnOK").PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() Rows(main, "Active Orders").Count = 1), String.Join(",", answers.Titles))
+            Assert.StartsWith("MAR27 AGLQ 520 C B 3 15", Rows(main, "Active Orders").Single())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AWholesaleOrderAtTheQuoteIsFilledAndOneOffItFails()
+        Using server As New StandInServer()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = Logged(server, answers)
+            StandInServer.Menu(main, "mnuCurrencyFuturesWholesale").PerformClick()
+            StandInServer.Menu(main, "mnuCurrencyFuturesWholesaleDeals").PerformClick()
+            Dim quotes As Form = Screen(main, "Currency Futures Wholesale")
+            Assert.Equal(2, StandInServer.Grid(quotes).Rows.Count)
+            ' A new quote replaces the row of its name.
+            server.Type("quote|MAR27 USDZAR|USDZAR|NEDB|2027-03-15|5|17.36|17.39|6|17.37|17.2")
+            Assert.True(StandInServer.WaitFor(Function() StandInServer.Shown(quotes).Any(Function(r) r.StartsWith("MAR27 USDZAR|5|17.36|17.39|6"))))
+            Dim wholesale = Sub(price As Decimal)
+                                ClickCell(quotes, "MAR27 USDZAR", "Bid")
+                                Dim ticket As Form = Screen(main, "Buy order for MAR27 USDZAR")
+                                TestDialogs.Find(Of NumericUpDown)(ticket, "txtPrice").Value = price
+                                TestDialogs.Find(Of Button)(ticket, "btnOK").PerformClick()
+                            End Sub
+            wholesale(17.39D)
+            Dim reports As DataGridView = StandInServer.Grid(Screen(main, "Currency Futures Wholesale Reports"))
+            Assert.True(StandInServer.WaitFor(Function() reports.Rows.Count = 1))
+            Assert.Equal({"MAR27 USDZAR", "Filled", "Buy", "6", "17.39"}, reports.Rows(0).Cells.Cast(Of DataGridViewCell)().Take(5).Select(Function(c) CStr(c.Value)))
+            ' Below the offer it is rejected, and shown as a failed order.
+            answers.Add("Acme Information", Sub(f) f.Close())
+            wholesale(17.3D)
+            Assert.True(StandInServer.WaitFor(Function() answers.Titles.Contains("Acme Information")))
+            Assert.Contains("The order from BOB01 to buy 6 MAR27 USDZAR has been failed!" & vbCrLf & "The reason is : The price is off the quote", CType(StandInServer.Field(main, "m_ErrorList"), ArrayList).Cast(Of String)().Last())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASpotOrderIsCancelledAndASpotDealSplitThroughTheServer()
+        Using server As New StandInServer()
+            Dim main As frmMain = Logged(server, New TestDialogs.DialogAnswers())
+            StandInServer.Menu(main, "mnuSpotOrders").PerformClick()
+            StandInServer.Menu(main, "mnuSpotDeals").PerformClick()
+            Dim orders As Form = Screen(main, "Spot Active Orders")
+            Assert.Equal(2, StandInServer.Grid(orders).Rows.Count)
+            ClickCell(orders, "1", "SequenceNumber", MouseButtons.Right)
+            CType(StandInServer.Field(orders, "mnuCancelOrder"), MenuItem).PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() StandInServer.Grid(orders).Rows.Count = 1))
+            Assert.Equal("2", CStr(StandInServer.Grid(orders).Rows(0).Cells(0).Value))
+            ' The deal's split comes back as the deal with what is left and a new one with the quantity split.
+            Dim deals As Form = Screen(main, "Spot Deals")
+            ClickCell(deals, "1", "SequenceNumber", MouseButtons.Right)
+            CType(StandInServer.Field(deals, "mnuSplitAssignDeal"), MenuItem).PerformClick()
+            Assert.True(StandInServer.WaitFor(Function() StandInServer.Grid(deals).Rows.Count = 2))
+            Assert.Equal({"1 0", "2 50"}, StandInServer.Grid(deals).Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value & " " & r.Cells(2).Value).OrderBy(Function(r) r))
         End Using
     End Sub
 

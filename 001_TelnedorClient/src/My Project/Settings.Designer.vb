@@ -1,7 +1,7 @@
 Namespace My
 
     ''' <summary>
-    ''' The application's settings: the address of the upgrade service.
+    ''' The application's settings: the addresses of the upgrade service and of the currencies page.
     ''' </summary>
     Partial Friend NotInheritable Class MySettings
         Inherits Global.System.Configuration.ApplicationSettingsBase
@@ -20,6 +20,14 @@ Namespace My
         Public ReadOnly Property TelnedorClient_seltevan_SeltevanSoftware() As String
             Get
                 Return CType(Me("TelnedorClient_seltevan_SeltevanSoftware"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:9101/currencies/index.shtm")> _
+        Public ReadOnly Property CurrenciesPage() As String
+            Get
+                Return CType(Me("CurrenciesPage"), String)
             End Get
         End Property
 
