@@ -42,14 +42,10 @@ Partial Class frmCurrencyFuturesWholesaleReports2
     Friend WithEvents mnuRemoveAllFilters As System.Windows.Forms.MenuItem
     Friend WithEvents mnuRemoveAllSorting As System.Windows.Forms.MenuItem
     Friend WithEvents mnuBestFitColumns As System.Windows.Forms.MenuItem
-    Private WithEvents GridControl1 As DevExpress.XtraGrid.GridControl
-    Private WithEvents GridView1 As DevExpress.XtraGrid.Views.Grid.GridView
     Friend WithEvents PersistentRepository1 As DevExpress.XtraEditors.Repository.PersistentRepository
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmCurrencyFuturesWholesaleReports2))
-        Me.GridControl1 = New DevExpress.XtraGrid.GridControl()
-        Me.GridView1 = New DevExpress.XtraGrid.Views.Grid.GridView()
         Me.PersistentRepository1 = New DevExpress.XtraEditors.Repository.PersistentRepository()
         Me.PersistentRepository2 = New DevExpress.XtraEditors.Repository.PersistentRepository()
         Me.cmDeals = New System.Windows.Forms.ContextMenu()

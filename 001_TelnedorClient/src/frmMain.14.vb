@@ -502,6 +502,41 @@ Partial Public Class frmMain
         End If
     End Sub
 
+    ''' <summary>Screens › Silo Auctions, Silo Auction Reports and Silo Auction Orders: the auctions and the member's auction orders.</summary>
+    Friend WithEvents mnuSiloAuctions As New MenuItem("Silo Auctions")
+    Friend WithEvents mnuSiloAuctionReports As New MenuItem("Silo Auction Reports")
+    Friend WithEvents mnuSiloAuctionOrders As New MenuItem("Silo Auction Orders")
+
+    Private Sub mnuSiloAuctions_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSiloAuctions.Click
+        ShowSiloAuctions()
+    End Sub
+
+    Private Sub m_SiloAuctionForm_CloseForm() Handles m_SiloAuctionForm.CloseForm
+        m_SiloAuctionForm = Nothing
+    End Sub
+
+    Private Sub mnuSiloAuctionReports_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSiloAuctionReports.Click
+        If m_CurrencyReportForm1 Is Nothing Then
+            m_CurrencyReportForm1 = New frmCurrencyFuturesWholesaleReports1
+            AddHandler m_CurrencyReportForm1.CloseForm, Sub() m_CurrencyReportForm1 = Nothing
+            m_CurrencyReportForm1.SetData(m_SiloAuctions)
+            m_CurrencyReportForm1.MdiParent = Me
+            m_CurrencyReportForm1.LoadLayoutAndSettings()
+            m_CurrencyReportForm1.Show()
+        End If
+    End Sub
+
+    Private Sub mnuSiloAuctionOrders_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSiloAuctionOrders.Click
+        If m_CurrencyReportForm2 Is Nothing Then
+            m_CurrencyReportForm2 = New frmCurrencyFuturesWholesaleReports2
+            AddHandler m_CurrencyReportForm2.CloseForm, Sub() m_CurrencyReportForm2 = Nothing
+            m_CurrencyReportForm2.SetData(m_SiloAuctionOrders)
+            m_CurrencyReportForm2.MdiParent = Me
+            m_CurrencyReportForm2.LoadLayoutAndSettings()
+            m_CurrencyReportForm2.Show()
+        End If
+    End Sub
+
     Private Sub SiloAuctionActionReceived(ByVal saa As Alvero.YieldX.Data.SiloAuctionAction)
         If saa.MyAction = Alvero.YieldX.Data.Action.Create Or _
             saa.MyAction = Alvero.YieldX.Data.Action.Read Or _
@@ -511,12 +546,14 @@ Partial Public Class frmMain
             If Not m_CurrencyReportForm1 Is Nothing Then
                 m_CurrencyReportForm1.SetData(saa.AuctionData)
             End If
+            If Not m_SiloAuctionForm Is Nothing Then m_SiloAuctionForm.SetData(saa.AuctionData)
 
         ElseIf saa.MyAction = Alvero.YieldX.Data.Action.Remove Then
             RemoveSiloAuction(saa.AuctionData)
             If Not m_CurrencyReportForm1 Is Nothing Then
-                m_CurrencyReportForm1.SetData(saa.AuctionData)
+                m_CurrencyReportForm1.DeleteData(saa.AuctionData.Id)
             End If
+            If Not m_SiloAuctionForm Is Nothing Then m_SiloAuctionForm.DeleteData(saa.AuctionData.Id)
         End If
     End Sub
 
@@ -555,7 +592,7 @@ Partial Public Class frmMain
         ElseIf saa.MyAction = Alvero.YieldX.Data.Action.Remove Then
             RemoveSiloAuctionOrder(saa.OrderData)
             If Not m_CurrencyReportForm2 Is Nothing Then
-                m_CurrencyReportForm2.SetData(saa.OrderData)
+                m_CurrencyReportForm2.DeleteData(saa.OrderData.OrderSequence)
             End If
         End If
     End Sub

@@ -143,7 +143,7 @@ Partial Public Class frmMain
     'mnuScreens
     '
     Me.mnuScreens.Index = 2
-    Me.mnuScreens.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFutures, Me.mnuOptions, Me.mnuSpreads, Me.mnuSplits, Me.mnuDeltas, Me.mnuEquity, Me.mnuCurrencyFuturesWholesale, Me.MenuItem7, Me.mnuSpotTrading, Me.mnuseps1, Me.mnuOrders, Me.mnuDeals, Me.mnuPositions, Me.mnuUnmatchedDeals, Me.mnuCurrencyFuturesWholesaleDeals, Me.mnuseps2, Me.mnuNewGraphs, Me.mnuBalances, Me.mnuMTM, Me.MenuItem5, Me.mnuMarketTicker, Me.mnuDealTicker})
+    Me.mnuScreens.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFutures, Me.mnuOptions, Me.mnuSpreads, Me.mnuSplits, Me.mnuDeltas, Me.mnuEquity, Me.mnuCurrencyFuturesWholesale, Me.MenuItem7, Me.mnuSpotTrading, Me.mnuseps1, Me.mnuOrders, Me.mnuDeals, Me.mnuPositions, Me.mnuUnmatchedDeals, Me.mnuCurrencyFuturesWholesaleDeals, Me.mnuSiloAuctions, Me.mnuSiloAuctionReports, Me.mnuSiloAuctionOrders, Me.mnuseps2, Me.mnuNewGraphs, Me.mnuBalances, Me.mnuMTM, Me.MenuItem5, Me.mnuMarketTicker, Me.mnuDealTicker})
     Me.mnuScreens.Text = "&Screens"
     '
     'mnuFutures

@@ -307,7 +307,7 @@ Partial Public Class frmMain
             Dim files1 As String() = Directory.GetFiles(Application.StartupPath & "\ZipFiles")
             Dim names(files1.Length - 1) As Object
             For i = 0 To files1.Length - 1
-                Dim tmp As String() = files1(i).Split("\")
+                Dim tmp As String() = files1(i).Split("\"c, "/"c)
                 names(i) = tmp(tmp.Length - 1)
             Next
             For i = 0 To names.Length - 1

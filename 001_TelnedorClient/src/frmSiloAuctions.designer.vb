@@ -32,8 +32,6 @@ Partial Class frmSiloAuctions
     Friend WithEvents mnuRemoveAllFilters As System.Windows.Forms.MenuItem
     Friend WithEvents mnuRemoveAllSorting As System.Windows.Forms.MenuItem
     Friend WithEvents mnuBestFitColumns As System.Windows.Forms.MenuItem
-    Private WithEvents GridControl1 As DevExpress.XtraGrid.GridControl
-    Private WithEvents GridView1 As DevExpress.XtraGrid.Views.Grid.GridView
     Friend WithEvents PersistentRepository1 As DevExpress.XtraEditors.Repository.PersistentRepository
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  

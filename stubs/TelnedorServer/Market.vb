@@ -34,6 +34,8 @@ Public Class Market
     Public ReadOnly Quotes As New Alvero.YieldX.Data.CurrencyFutureQuotes
     ''' <summary>The spot file: the active spot orders and the spot deals.</summary>
     Public ReadOnly Spot As New Alvero.Safex.API.SpotFileMessage
+    ''' <summary>The silo auctions and the members' auction orders.</summary>
+    Public ReadOnly Auctions As New Alvero.YieldX.Data.SiloAuctionFiles With {.SiloAuctionOrders = New List(Of Alvero.YieldX.Data.SiloAuctionOrder)}
     Private _seq As Integer
     Private _dealSeq As Integer
 
@@ -130,6 +132,19 @@ Public Class Market
             Case "spotdeal"
                 Spot.SpotDeals.Add(New Alvero.Safex.API.SiloCertificateSpotDeal With {.SequenceNumber = CInt(f(1)), .SpotContractName = f(2), .BuySell = f(3), .Principal = f(4), .Quantity = CInt(f(5)), .DealtPremium = Val(f(6)),
                     .SiloReceiptNumber = f(7), .Symbol = f(8), .GradeCode = f(8).Split(" "c)(0), .SiloLocationCode = f(8).Split(" "c)(2), .CountryOfOrigin = f(8).Split(" "c)(3), .SubAccount = "", .Dealer = "", .ExchangeReference = f(1), .TradeDateTime = Date.Now})
+            Case "auction"
+                ' A silo auction; one of an id already listed updates it.
+                Dim a As New Alvero.YieldX.Data.SiloAuction With {.Id = CInt(f(1)), .Symbol = f(2), .Grade = f(3), .GradeDescription = f(4), .Origin = f(5), .SiloLocation = f(6),
+                    .QuantityOnOffer = CInt(f(7)), .QuantityBid = CInt(f(8)), .BestPremium = Val(f(9)), .High = Val(f(10)), .Low = Val(f(11)), .VolumeTraded = Val(f(12))}
+                Dim known As Boolean = Auctions.SiloAuctions.RemoveAll(Function(x) x.Id = a.Id) > 0
+                Auctions.SiloAuctions.Add(a)
+                Return New Alvero.YieldX.Data.SiloAuctionAction With {.MyAction = If(known, Alvero.YieldX.Data.Action.Update, Alvero.YieldX.Data.Action.Create), .AuctionData = a}
+            Case "auctionorder"
+                Dim o As New Alvero.YieldX.Data.SiloAuctionOrder With {.OrderSequence = CInt(f(1)), .Symbol = f(2), .Grade = f(3), .GradeDescription = f(4), .Origin = f(5), .Location = f(6),
+                    .ClientCode = f(7), .SubAccount = "", .Quantity = CInt(f(8)), .AllocatedQuantity = CInt(f(9)), .Premium = Val(f(10)), .EnteredDate = Date.Now}
+                Dim known As Boolean = Auctions.SiloAuctionOrders.RemoveAll(Function(x) x.OrderSequence = o.OrderSequence) > 0
+                Auctions.SiloAuctionOrders.Add(o)
+                Return New Alvero.YieldX.Data.SiloAuctionOrderAction With {.MyAction = If(known, Alvero.YieldX.Data.Action.Update, Alvero.YieldX.Data.Action.Create), .OrderData = o}
             Case "updates"
                 Updates.Folder = f(1)
             Case "warning"

@@ -44,6 +44,8 @@ Public Class Program
                 If TypeOf o Is Order Then Place(CType(o, Order))
                 If TypeOf o Is PlaceOrder Then ToDealers(Session.Packed(TelnedorMessage.PlaceOrderActionTelnedorMessageType, o))
                 If TypeOf o Is MarketWarningData Then Broadcast(Session.Packed(TelnedorMessage.MarketWarningTelnedorMessageType, o))
+                If TypeOf o Is Alvero.YieldX.Data.SiloAuctionAction Then Broadcast(Session.Encoded(TelnedorMessage.SiloAuctionActionTelnedorMessageType, CType(o, Alvero.YieldX.Data.YieldXMessage)))
+                If TypeOf o Is Alvero.YieldX.Data.SiloAuctionOrderAction Then Broadcast(Session.Encoded(TelnedorMessage.SiloAuctionOrderActionTelnedorMessage, CType(o, Alvero.YieldX.Data.YieldXMessage)), CType(o, Alvero.YieldX.Data.SiloAuctionOrderAction).OrderData.ClientCode)
                 If TypeOf o Is Alvero.YieldX.Data.CurrencyFutureQuote Then Broadcast(Session.Encoded(TelnedorMessage.CurrencyFutureQuoteCompressedTelnedorMessageType, CType(o, Alvero.YieldX.Data.YieldXMessage)))
                 If TypeOf o Is Alvero.Broadcast.IBroadcast Then Broadcast(Session.Fed(CType(o, Alvero.Broadcast.IBroadcast)))
             End SyncLock
@@ -289,6 +291,9 @@ Public Class Session
                 If unmatched.Count > 0 Then Send(Packed(TelnedorMessage.UnmatchedDealFileTelnedorMessageType, unmatched))
                 Send(Packed(TelnedorMessage.GraphsCompressedTelnedorMessageType, market.Graphs))
                 Send(Encoded(TelnedorMessage.CurrencyFutureQuotesCompressedTelnedorMessageType, market.Quotes))
+                Dim auctions As New Alvero.YieldX.Data.SiloAuctionFiles With {.SiloAuctions = market.Auctions.SiloAuctions}
+                auctions.SiloAuctionOrders = market.Auctions.SiloAuctionOrders.Where(Function(x) market.Sees(name, x.ClientCode)).ToList()
+                Send(Encoded(TelnedorMessage.SiloAuctionFilesTelnedorMessageType, auctions))
                 Dim spot As New Alvero.Safex.API.SpotFileMessage
                 spot.ActiveSpotOrders.AddRange(market.Spot.ActiveSpotOrders.Where(Function(x) market.Sees(name, x.Principal)))
                 spot.SpotDeals.AddRange(market.Spot.SpotDeals.Where(Function(x) market.Sees(name, x.Principal)))

@@ -3,6 +3,12 @@ Imports TelnedorClient
 ''' <summary>Settings, templates, add-ins and upgrades, through frmMain logged in to the stand-in server.</summary>
 Public Class SettingsJobTests
 
+    ''' <summary>Closes the program, which saves its settings as it closes, then deletes them, so that later tests start from none.</summary>
+    Private Shared Sub Forget(ByVal main As frmMain)
+        main.Dispose()
+        Call New Ralmedex.Bases.IsolatedSettings("Main.dro").DeleteAllSettings()
+    End Sub
+
     <Fact>
     Public Sub SettingsChangedInTheSettingsWindowHoldAfterARestart()
         Using server As New StandInServer()
@@ -19,7 +25,7 @@ Public Class SettingsJobTests
 
             Dim again As frmMain = TradingJobTests.Logged(server, answers)
             Assert.Equal({"7", "BOB01", "http://127.0.0.1:1/updates", "True"}, {CStr(again.GetSetting("DefaultOrderQty")), CStr(again.GetSetting("DefaultAccount")), CStr(again.GetSetting("UpdateURL")), CStr(again.GetSetting("ShowConfirmPlaceOrder"))})
-            StandInServer.Menu(again, "mnuDeleteAllSettings").PerformClick()
+            Forget(again)
         End Using
     End Sub
 
@@ -59,7 +65,7 @@ Public Class SettingsJobTests
             answers.Add(Nothing, Sub(f) ChooseFile(f, file))
             StandInServer.Menu(main, "mnuLoadTemplate").PerformClick()
             Assert.Equal({"Futures", "Positions"}, main.MdiChildren.Select(Function(f) f.Text).OrderBy(Function(t) t))
-            StandInServer.Menu(main, "mnuDeleteAllSettings").PerformClick()
+            Forget(main)
         End Using
     End Sub
 

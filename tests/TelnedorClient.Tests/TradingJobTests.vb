@@ -371,6 +371,26 @@ Public Class TradingJobTests
     End Sub
 
     <Fact>
+    Public Sub TheSiloAuctionWindowsShowTheServersAuctionsAndOrdersAndTheirUpdates()
+        Using server As New StandInServer()
+            Dim main As frmMain = Logged(server, New TestDialogs.DialogAnswers())
+            StandInServer.Menu(main, "mnuSiloAuctions").PerformClick()
+            StandInServer.Menu(main, "mnuSiloAuctionReports").PerformClick()
+            StandInServer.Menu(main, "mnuSiloAuctionOrders").PerformClick()
+            Dim auctions As DataGridView = StandInServer.Grid(CType(StandInServer.Field(main, "m_SiloAuctionForm"), Form))
+            Dim reports As DataGridView = StandInServer.Grid(Screen(main, "Silo Auctions"))
+            Dim orders As DataGridView = StandInServer.Grid(Screen(main, "Silo Auction Orders"))
+            Assert.Equal({2, 2, 1}, {auctions.Rows.Count, reports.Rows.Count, orders.Rows.Count})
+            Dim shows = Function(grid As DataGridView, value As String) grid.Rows.Cast(Of DataGridViewRow)().Any(Function(r) r.Cells.Cast(Of DataGridViewCell)().Any(Function(c) CStr(c.Value) = value))
+            ' An auction's new bid reaches both auction windows; a new order the orders window.
+            server.Type("auction|2|YMAZ1 PARYS|YMAZ1|Yellow maize grade 1|RSA|PARYS|400|175|31|32|28|80")
+            server.Type("auctionorder|2|YMAZ1 PARYS|YMAZ1|Yellow maize grade 1|RSA|PARYS|BOB01|20|0|31")
+            Assert.True(StandInServer.WaitFor(Function() shows(auctions, "175") AndAlso shows(reports, "175") AndAlso orders.Rows.Count = 2))
+            Assert.Equal(2, reports.Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WindowTileStacksTheWindowsAndCascadeStaggersThem()
         Using server As New StandInServer()
             Dim main As frmMain = Logged(server, New TestDialogs.DialogAnswers())
