@@ -110,13 +110,17 @@ Public Class SettingsJobTests
         Using server As New StandInServer()
             Dim answers As New TestDialogs.DialogAnswers()
             Dim main As frmMain = TradingJobTests.Logged(server, answers)
+            ' The program reports versions ok after a failed call too, but logs the failure; the check at start comes first.
+            Dim failures = Function() CType(StandInServer.Field(main, "m_ErrorList"), ArrayList).Cast(Of String)().Count(Function(e) e.StartsWith("CheckMustUpgrade"))
+            Assert.True(StandInServer.WaitFor(Function() failures() > 0 OrElse server.Log.Contains("<- GetVersions")))
+            Dim before As Integer = failures()
             main.SaveSetting("UpdateURL", "http://127.0.0.1:" & (server.Port + 1) & "/SeltevanSoftware.asmx")
             ' The service offers the files of the program's own folder.
             server.Type("updates|" & Application.StartupPath)
             answers.Add("Version Check", Sub(f) f.Close())
             StandInServer.Menu(main, "mnuCheckForUpgrades").PerformClick()
             Assert.True(StandInServer.WaitFor(Function() answers.Titles.Contains("Version Check")))
-            Assert.Contains("<- GetVersions", server.Log)
+            Assert.Equal(before, failures())
         End Using
     End Sub
 

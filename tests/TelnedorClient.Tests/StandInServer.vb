@@ -54,6 +54,13 @@ Public Class StandInServer
     ''' cancelled or fails, its box is closed, and the settings then point the program at this server.
     ''' </summary>
     Public Function Connect(ByVal user As String, ByVal password As String, ByVal answers As TestDialogs.DialogAnswers) As frmMain
+        ' A first start points the upgrade check at this server, not at the address the program sets on a first run.
+        Dim stored As New Ralmedex.Bases.IsolatedSettings("Main.dro")
+        If stored.GetSetting("DoneUpgrade") Is Nothing Then
+            stored.SaveSetting("DoneUpgrade", True)
+            stored.SaveSetting("UpdateURL", "http://127.0.0.1:" & (Port + 1) & "/SeltevanSoftware.asmx")
+            stored.Save()
+        End If
         Dim main As New frmMain
         _programs.Add(main)
         answers.Add("Login", Sub(f) f.Close())
