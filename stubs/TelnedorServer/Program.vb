@@ -340,7 +340,7 @@ Public Class Session
             Case Ralmedex.Telnedor.Constants.commsNewOrder
                 ' An order of a basket.
                 Dim p As PlaceOrder = CType(Unpack(payload), PlaceOrder)
-                Dim o As New Order With {.Principle = p.SAFEXCode, .BuySell = p.BS, .Qty = p.Qty, .Price = p.Price, .User = User, .ReferenceCode = p.ReferenceCode}
+                Dim o As New Order With {.Principle = p.SAFEXCode, .BuySell = p.BS, .Qty = p.Qty, .Price = p.Price, .User = User}
                 o.Contract = p.SAFEXName
                 Program.Place(o)
 
