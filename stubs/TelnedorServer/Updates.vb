@@ -23,24 +23,30 @@ Public Class Updates
         t.Start()
     End Sub
 
+    ''' <summary>The program files (dll and exe) of the folder, by the internal name the program lists its own by.</summary>
+    Private Shared Function ProgramFiles() As Dictionary(Of String, FileVersionInfo)
+        Dim files As New Dictionary(Of String, FileVersionInfo)(StringComparer.OrdinalIgnoreCase)
+        If Directory.Exists(Folder) Then
+            For Each file As String In Directory.GetFiles(Folder)
+                Dim info As FileVersionInfo = FileVersionInfo.GetVersionInfo(file)
+                If info.InternalName <> "" AndAlso {"dll", "exe"}.Contains(info.InternalName.Split("."c).Last()) Then files(info.InternalName) = info
+            Next
+        End If
+        Return files
+    End Function
+
     ''' <summary>Each program file of the folder as "name:version", split by ";", as the program lists its own.</summary>
     Public Shared Function GetVersions() As String
-        If Not Directory.Exists(Folder) Then Return ""
-        Dim versions As New List(Of String)
-        For Each file As String In Directory.GetFiles(Folder)
-            Dim info As FileVersionInfo = FileVersionInfo.GetVersionInfo(file)
-            If info.InternalName <> "" AndAlso {"dll", "exe"}.Contains(info.InternalName.Split("."c).Last()) Then versions.Add(info.InternalName & ":" & info.FileVersion)
-        Next
-        Return String.Join(";", versions.Distinct())
+        Return String.Join(";", ProgramFiles().Values.Select(Function(i) i.InternalName & ":" & i.FileVersion))
     End Function
 
     ''' <summary>A zip of the folder's files of the names given, split by ";".</summary>
-    Public Shared Function GetNewVersionsZip(ByVal files As String) As Byte()
+    Public Shared Function GetNewVersionsZip(ByVal names As String) As Byte()
+        Dim files As Dictionary(Of String, FileVersionInfo) = ProgramFiles()
         Dim ms As New MemoryStream
         Using zip As New ZipArchive(ms, ZipArchiveMode.Create, True)
-            For Each name As String In files.Split(";"c)
-                Dim file As String = Directory.GetFiles(Folder).FirstOrDefault(Function(f) String.Equals(FileVersionInfo.GetVersionInfo(f).InternalName, name, StringComparison.OrdinalIgnoreCase))
-                If file IsNot Nothing Then zip.CreateEntryFromFile(file, Path.GetFileName(file))
+            For Each name As String In names.Split(";"c).Where(Function(n) files.ContainsKey(n))
+                zip.CreateEntryFromFile(files(name).FileName, Path.GetFileName(files(name).FileName))
             Next
         End Using
         Return ms.ToArray()
