@@ -561,8 +561,10 @@ Partial Public Class frmMain
         For Each sauct As Alvero.YieldX.Data.SiloAuction In m_SiloAuctions
             If sauct.Id = auction.Id Then
                 sauct.Update(auction)
+                Exit Sub
             End If
         Next
+        m_SiloAuctions.Add(auction)
     End Sub
 
     Private Sub RemoveSiloAuction(ByVal auction As Alvero.YieldX.Data.SiloAuction)
@@ -616,8 +618,10 @@ Partial Public Class frmMain
         For Each sauct_ As Alvero.YieldX.Data.SiloAuctionOrder In m_SiloAuctionOrders
             If sauct_.OrderSequence = order.OrderSequence Then
                 sauct_.Update(order)
+                Exit Sub
             End If
         Next
+        m_SiloAuctionOrders.Add(order)
 
     End Sub
 

@@ -145,9 +145,9 @@ Partial Public Class frmMain
 
                 Dim netCredential As Net.NetworkCredential
                 If Me.GetSetting("ProxyDomain") = "" Then
-                    netCredential = New Net.NetworkCredential(CStr(Me.GetSetting("ProxyUser")), CStr(Me.GetSetting("ProxyPassword")))
+                    netCredential = New Net.NetworkCredential(CStr(Me.GetSetting("ProxyUserName")), CStr(Me.GetSetting("ProxyPassword")))
                 Else
-                    netCredential = New Net.NetworkCredential(CStr(Me.GetSetting("ProxyUser")), CStr(Me.GetSetting("ProxyPassword")), CStr(Me.GetSetting("ProxyDomain")))
+                    netCredential = New Net.NetworkCredential(CStr(Me.GetSetting("ProxyUserName")), CStr(Me.GetSetting("ProxyPassword")), CStr(Me.GetSetting("ProxyDomain")))
                 End If
 
                 Dim uriB As New System.UriBuilder()
@@ -280,9 +280,9 @@ Partial Public Class frmMain
 
                 Dim netCredential As Net.NetworkCredential
                 If Me.GetSetting("ProxyDomain") = "" Then
-                    netCredential = New Net.NetworkCredential(CStr(Me.GetSetting("ProxyUser")), CStr(Me.GetSetting("ProxyPassword")))
+                    netCredential = New Net.NetworkCredential(CStr(Me.GetSetting("ProxyUserName")), CStr(Me.GetSetting("ProxyPassword")))
                 Else
-                    netCredential = New Net.NetworkCredential(CStr(Me.GetSetting("ProxyUser")), CStr(Me.GetSetting("ProxyPassword")), CStr(Me.GetSetting("ProxyDomain")))
+                    netCredential = New Net.NetworkCredential(CStr(Me.GetSetting("ProxyUserName")), CStr(Me.GetSetting("ProxyPassword")), CStr(Me.GetSetting("ProxyDomain")))
                 End If
 
                 Dim uriB As New System.UriBuilder()

@@ -47,6 +47,12 @@ Public Class Market
                 If o IsNot Nothing Then m.Accept(o) : m.Match(o)
             End If
         Next
+        ' Each dealer deals for the other users of his broker.
+        For Each d As TelnedorDealer In m.Dealers
+            For Each u As User In m.Users
+                If Not m.Replies(u.UserName).IsDealer AndAlso m.Replies(u.UserName).Broker = m.Replies(d.UserName).Broker Then d.DealerUsers.Add(New DealerUser With {.UserName = u.UserName})
+            Next
+        Next
         Return m
     End Function
 
@@ -69,7 +75,7 @@ Public Class Market
                 Users.Add(u)
                 Passwords(u.UserName) = f(2)
                 Replies(u.UserName) = New LoginReplyNew With {.UserName = u.UserName, .FirstName = u.FirstName, .LastName = u.LastName, .IsDealer = f(5) = "1", .SystemType = CType(CInt(f(6)), SystemType), .Broker = f(7)}
-                If f(5) = "1" Then Dealers.Add(New TelnedorDealer With {.UserName = u.UserName, .PasswordExpiryDate = u.PasswordExpiryDate})
+                If f(5) = "1" Then Dealers.Add(New TelnedorDealer With {.UserName = u.UserName, .FirstName = u.FirstName, .LastName = u.LastName, .PasswordExpiryDate = u.PasswordExpiryDate})
                 SetPassword(u.UserName, f(2))
             Case "key"
                 Key = f(1)

@@ -110,6 +110,7 @@ Public Class Program
         End SyncLock
         If s.User Is Nothing Then Return
         Market.Users(s.User).IsLoggedOn = False
+        If Market.Dealers.Contains(s.User) Then Market.Dealers(s.User).IsLoggedOn = False
         ToDealers(Session.Written(TelnedorMessage.UserDisconnectionEventTelnedorMessageType, s.User, s.Id))
     End Sub
 End Class
@@ -261,6 +262,7 @@ Public Class Session
                 Send(Packed(TelnedorMessage.UpdateUsersTelnedorMessageType, users))
                 ' His own record, with the password the program checks a change of password against.
                 If reply.IsDealer Then
+                    market.Dealers(name).IsLoggedOn = True : market.Dealers(name).ConnectionID = Me.Id
                     Send(Packed(TelnedorMessage.UpdateDealerTelnedorMessageType, market.Dealers(name)))
                 Else
                     Send(Packed(TelnedorMessage.UpdateUserTelnedorMessageType, market.Users(name)))
@@ -448,6 +450,9 @@ Public Class Session
                     p.PasswordError = "The current password is not correct!"
                 Else
                     market.SetPassword(User, p.Password)
+                    ' A changed password runs for the data file's default period.
+                    market.Users(User).PasswordExpiryDate = Date.Today.AddDays(90)
+                    If market.Dealers.Contains(User) Then market.Dealers(User).PasswordExpiryDate = market.Users(User).PasswordExpiryDate
                     p.PasswordError = ""
                 End If
                 Send(Packed(TelnedorMessage.ChangePasswordTelnedorMessageType, p))

@@ -387,6 +387,10 @@ Public Class TradingJobTests
             server.Type("auctionorder|2|YMAZ1 PARYS|YMAZ1|Yellow maize grade 1|RSA|PARYS|BOB01|20|0|31")
             Assert.True(StandInServer.WaitFor(Function() shows(auctions, "175") AndAlso shows(reports, "175") AndAlso orders.Rows.Count = 2))
             Assert.Equal(2, reports.Rows.Count)
+            ' The order created after login is kept: the orders window opened again shows it.
+            Screen(main, "Silo Auction Orders").Close()
+            StandInServer.Menu(main, "mnuSiloAuctionOrders").PerformClick()
+            Assert.Equal(2, StandInServer.Grid(Screen(main, "Silo Auction Orders")).Rows.Count)
         End Using
     End Sub
 

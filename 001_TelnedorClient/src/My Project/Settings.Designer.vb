@@ -24,7 +24,7 @@ Namespace My
         End Property
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:9101/currencies/index.shtm")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://www.fxboard.example/currencies/index.shtm")> _
         Public ReadOnly Property CurrenciesPage() As String
             Get
                 Return CType(Me("CurrenciesPage"), String)
