@@ -47,6 +47,8 @@ Partial Public Class frmNewChart
 
         'load the charts types and switches etc
         MyBase.LoadLayoutAndSettings(caption)
+        ' A restored size was scaled when it was first shown; the designer's AutoScaleBaseSize does not scale it again.
+        If Not GetSetting("Left") Is Nothing Then Me.AutoScale = False
 
         ' Restores the hashtable stored under ChartSettings by SaveLayoutAndSettings.
         Chart1.LoadSettings(CType(GetSetting("ChartSettings"), System.Collections.Hashtable))

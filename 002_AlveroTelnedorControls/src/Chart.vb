@@ -846,7 +846,7 @@ Public Class Chart
                     Exit Sub
                 Case "ShowWideCandles"
                     Exit Sub
-                Case "AddTrendline", "AddEllipse", "AddSpeedLines", "AddGannFan", "AddFibonacciArc", "AddFibonacciFan", "AddFibonacciRetracement", "AddFibonacciTimeZone", "AddTironeLevel", "AddQuadrantLine", "AddRaffRegression", "AddErrorChannel", "SolidRectangle"
+                Case "AddTrendline", "AddEllipse", "AddRectangle", "AddSpeedLines", "AddGannFan", "AddFibonacciArc", "AddFibonacciFan", "AddFibonacciRetracement", "AddFibonacciTimeZone", "AddTironeLevel", "AddQuadrantLine", "AddRaffRegression", "AddErrorChannel", "SolidRectangle"
                     DrawLineStudy(e.Tool.Key)
                     Exit Sub
                 Case "ScrollLeft"
@@ -1271,6 +1271,8 @@ Public Class Chart
             StockChartX1.AddCustomIndDlgIndPropInt(indName, 9, 10)
             StockChartX1.AddCustomIndDlgIndPropInt(indName, 25, 2)
             StockChartX1.AddCustomIndDlgIndPropInt(indName, 9, 3)
+            ' The input that CustomIndicatorNeedData reads when the series is computed again.
+            StockChartX1.IndPropStr(indName, 1) = StockChartX1.Symbol & ".HIGH"
             Dim arr() As Double = GetSafeZoneIndicatorAllValues(StockChartX1.Symbol & ".HIGH", 10, 2, 3)
             StockChartX1.SetCustomIndicatorData(indName, arr, False)
             StockChartX1.Update()

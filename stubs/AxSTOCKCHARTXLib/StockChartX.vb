@@ -1,7 +1,8 @@
 ' Stand-in for the outside StockChartX ActiveX chart (AxSTOCKCHARTXLib, STOCKCHARTXLib): only the
 ' members the Chart calls. It keeps the series the code appends, record by record, and draws each
 ' panel's visible series plainly, as a line or as bars; it computes no indicators beyond a simple
-' moving average of another series, and custom indicators draw the values they are given.
+' moving average of another series, and custom indicators draw the values they are given. The user
+' draws a line study with the mouse, plainly, as a line or the box of an ellipse or rectangle.
 Imports System.Collections.Generic
 Imports System.ComponentModel
 Imports System.IO
@@ -95,7 +96,22 @@ Namespace AxSTOCKCHARTXLib
             Public Values As New Dictionary(Of Double, Double)
         End Class
 
+        ''' <summary>A line study the user drew: its study number (-1 for a trendline) and the two points.</summary>
+        <Serializable()> Private Class Study
+            Public Name As String
+            Public Kind As Integer
+            Public From As Point
+            Public [To] As Point
+        End Class
+
+        ''' <summary>What a general template keeps of the chart's look, beside its indicators.</summary>
+        Private Shared ReadOnly LookProperties() As String = {"ChartBackColor", "ChartForeColor", "Gridcolor", "UpColor", "DownColor", "LineColor", "HorizontalSeparatorColor",
+            "CrossHairs", "DarvasBoxes", "DarvasStopPercent", "DisplayInfoText", "DisplayTitleBorder", "DisplayTitles", "HorizontalSeparators", "PriceStyle", "ScaleAlignment", "ScaleType", "ThreeDStyle", "XGrid", "YGrid"}
+
         Private ReadOnly _series As New List(Of SeriesData)
+        Private ReadOnly _studies As New List(Of Study)
+        ''' <summary>The study the user is drawing: set by AddUserTrendLine or DrawLineStudy, done at the mouse's release.</summary>
+        Private _drawing As Study
         Private ReadOnly _records As New List(Of Double)
         Private ReadOnly _priceStyleParams As New Dictionary(Of Integer, Double)
         Private ReadOnly _panelY1 As New Dictionary(Of Integer, Integer)
@@ -279,9 +295,12 @@ Namespace AxSTOCKCHARTXLib
             _series.Add(New SeriesData With {.Name = name, .Type = type, .Panel = panel})
         End Sub
 
-        ''' <summary>Indicator 0 is a simple moving average of IndPropStr(1) over IndPropInt(2) records.</summary>
+        ''' <summary>Indicator 0 is a simple moving average of IndPropStr(1) over IndPropInt(2) records; with no dialog for the user's
+        ''' parameters, they start at the symbol's close over two records.</summary>
         Public Sub AddIndicatorSeries(ByVal indicatorType As Integer, ByVal name As String, ByVal panel As Integer, ByVal userParams As Boolean)
-            _series.Add(New SeriesData With {.Name = name, .Type = STOCKCHARTXLib.SeriesType.Indicator, .Panel = panel, .Indicator = indicatorType})
+            Dim s As New SeriesData With {.Name = name, .Type = STOCKCHARTXLib.SeriesType.Indicator, .Panel = panel, .Indicator = indicatorType}
+            If indicatorType = 0 Then s.PropStr(1) = Symbol & ".close" : s.PropInt(2) = 2
+            _series.Add(s)
         End Sub
 
         Public Sub AddCustomIndDlgIndPropInt(ByVal name As String, ByVal kind As Integer, ByVal value As Integer)
@@ -391,6 +410,7 @@ Namespace AxSTOCKCHARTXLib
 
         Public Sub RemoveObject(ByVal type As STOCKCHARTXLib.ObjectType, ByVal name As String)
             _series.Remove(Find(name))
+            _studies.RemoveAll(Function(s) s.Name = name)
         End Sub
 
         Public Function ToJulianDate(ByVal year As Integer, ByVal month As Integer, ByVal day As Integer, ByVal hour As Integer, ByVal minute As Integer, ByVal second As Integer) As Double
@@ -425,11 +445,16 @@ Namespace AxSTOCKCHARTXLib
 
 #Region " Templates and view "
 
-        ''' <summary>The layout: the indicators, saved to a file and added back over the data the chart holds then.</summary>
+        ''' <summary>The layout: the indicators and the chart's look, saved to a file and added back over the data the chart holds then.</summary>
         Public Sub SaveGeneralTemplate(ByVal file As String)
+            Dim look As New Dictionary(Of String, Object)
+            For Each name As String In LookProperties
+                look(name) = GetType(AxStockChartX).GetProperty(name).GetValue(Me, Nothing)
+            Next
             Using fs As New FileStream(file, FileMode.Create)
                 Dim bf As New BinaryFormatter
                 bf.Serialize(fs, _series.FindAll(Function(s) s.Indicator >= 0))
+                bf.Serialize(fs, look)
             End Using
         End Sub
 
@@ -443,14 +468,28 @@ Namespace AxSTOCKCHARTXLib
                         _series.Add(s)
                     End If
                 Next
+                For Each look As KeyValuePair(Of String, Object) In CType(bf.Deserialize(fs), Dictionary(Of String, Object))
+                    GetType(AxStockChartX).GetProperty(look.Key).SetValue(Me, look.Value, Nothing)
+                Next
             End Using
         End Sub
 
+        ''' <summary>The objects: the line studies the user drew.</summary>
         Public Sub SaveObjectTemplate(ByVal file As String)
-            IO.File.WriteAllText(file, "")
+            Using fs As New FileStream(file, FileMode.Create)
+                Dim bf As New BinaryFormatter
+                bf.Serialize(fs, _studies)
+            End Using
         End Sub
 
         Public Sub LoadObjectTemplate(ByVal file As String)
+            If Not IO.File.Exists(file) Then Exit Sub
+            Using fs As New FileStream(file, FileMode.Open)
+                Dim bf As New BinaryFormatter
+                For Each s As Study In CType(bf.Deserialize(fs), List(Of Study))
+                    If Not _studies.Exists(Function(x) x.Name = s.Name) Then _studies.Add(s)
+                Next
+            End Using
         End Sub
 
         Public Sub SaveChartBitmap(ByVal file As String)
@@ -461,9 +500,13 @@ Namespace AxSTOCKCHARTXLib
         End Sub
 
         Public Sub AddUserTrendLine(ByVal key As String)
+            DrawLineStudy(-1, key)
         End Sub
 
+        ''' <summary>The user draws the study: pressed at one point, released at another.</summary>
         Public Sub DrawLineStudy(ByVal study As Integer, ByVal key As String)
+            _drawing = New Study With {.Name = key, .Kind = study}
+            Cursor = Cursors.Cross
         End Sub
 
         Public Sub ResetYScale(ByVal panel As Integer)
@@ -508,7 +551,7 @@ Namespace AxSTOCKCHARTXLib
         Public Shadows Sub Update()
             For Each s As SeriesData In _series.ToArray()
                 If s.Indicator = 63 AndAlso s.Values.Count = 0 Then
-                    RaiseEvent CustomIndicatorNeedData(Me, New _DStockChartXEvents_CustomIndicatorNeedDataEvent With {.indicatorName = s.Name})
+                    If _records.Count > 0 Then RaiseEvent CustomIndicatorNeedData(Me, New _DStockChartXEvents_CustomIndicatorNeedDataEvent With {.indicatorName = s.Name})
                 End If
             Next
             If IsHandleCreated AndAlso InvokeRequired Then
@@ -530,6 +573,7 @@ Namespace AxSTOCKCHARTXLib
                 CurrentPanel = PanelAt(e.Y)
                 RaiseEvent OnRButtonDown(Me, EventArgs.Empty)
             Else
+                If _drawing IsNot Nothing Then _drawing.From = e.Location
                 RaiseEvent OnLButtonDown(Me, EventArgs.Empty)
             End If
         End Sub
@@ -540,6 +584,15 @@ Namespace AxSTOCKCHARTXLib
                 RaiseEvent OnRButtonUp(Me, EventArgs.Empty)
             Else
                 RaiseEvent OnLButtonUp(Me, EventArgs.Empty)
+                If _drawing IsNot Nothing Then
+                    Dim done As Study = _drawing
+                    done.To = e.Location
+                    _drawing = Nothing
+                    Cursor = Cursors.Default
+                    _studies.Add(done)
+                    Invalidate()
+                    RaiseEvent UserDrawingComplete(Me, New _DStockChartXEvents_UserDrawingCompleteEvent With {.name = done.Name})
+                End If
             End If
         End Sub
 
@@ -616,6 +669,19 @@ Namespace AxSTOCKCHARTXLib
                 Next
                 RaiseEvent PaintEvent(Me, New _DStockChartXEvents_PaintEvent With {.panel = panel})
             Next
+            ' The studies: an ellipse (0) or a rectangle (1) in the box between the two points, the others a line.
+            Using pen As New Pen(LineColor)
+                For Each s As Study In _studies.ToArray()
+                    Dim box As New Rectangle(Math.Min(s.From.X, s.To.X), Math.Min(s.From.Y, s.To.Y), Math.Abs(s.To.X - s.From.X), Math.Abs(s.To.Y - s.From.Y))
+                    If s.Kind = 0 Then
+                        e.Graphics.DrawEllipse(pen, box)
+                    ElseIf s.Kind = 1 Then
+                        e.Graphics.DrawRectangle(pen, box)
+                    Else
+                        e.Graphics.DrawLine(pen, s.From, s.To)
+                    End If
+                Next
+            End Using
         End Sub
 
 #End Region

@@ -338,6 +338,7 @@ namespace Infragistics.Win.UltraWinToolbars
                     _dropDown.Items.Clear();
                     _dropDown.Items.Add(new ToolStripControlHost(Control));
                 }
+                if (Control != null) Control.Visible = true;
             };
             return item;
         }

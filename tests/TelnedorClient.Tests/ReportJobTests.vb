@@ -6,10 +6,8 @@ Public Class ReportJobTests
     <Fact>
     Public Sub TheChartShowsTheServersBarsOfTheIntervalChosenAndKeepsItsSettings()
         Using server As New StandInServer()
-            Dim main As frmMain = TradingJobTests.Logged(server, New TestDialogs.DialogAnswers())
-            ' Under Mono a chart window is scaled again after its saved size is restored, so it
-            ' grows at every opening; the test starts from no saved layout.
-            StandInServer.Menu(main, "mnuDeleteAllSettings").PerformClick()
+            Dim answers As New TestDialogs.DialogAnswers()
+            Dim main As frmMain = TradingJobTests.Logged(server, answers)
             StandInServer.Menu(main, "mnuNewGraphs").PerformClick()
             Dim window As Form = TradingJobTests.Screen(main, "Chart")
             Dim chart As Object = StandInServer.Field(window, "Chart1")
@@ -18,7 +16,14 @@ Public Class ReportJobTests
             ' The one 60 minute bar of MAR27 ALSI in the server's data, then its three 10 minute bars.
             interval.SelectedIndex = 5
             Assert.Equal({"MAR27 ALSI", "1"}, {sx.Symbol, sx.RecordCount.ToString()})
+            ' A Safe Zone is computed again from its own input when the bars are loaded again, with no error box.
+            Dim manager As Object = StandInServer.Field(chart, "UltraToolbarsManager1")
+            chart.GetType().GetMethod("UltraToolbarsManager1_ToolClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(chart, New Object() {manager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(manager.Tools("SafeZone"))})
+            Dim boxes As Integer = answers.Titles.Count
+            ' An error box has no title.
+            answers.Add("", Sub(f) f.Close())
             interval.SelectedIndex = 2
+            Assert.Equal(boxes, answers.Titles.Count)
             Assert.Equal({"3", "71220"}, {sx.RecordCount.ToString(), sx.GetValue("MAR27 ALSI.close", 3).ToString()})
 
             ' Select More Data asks the server for the bars of the last month, which now hold one more.
