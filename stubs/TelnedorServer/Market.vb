@@ -9,6 +9,8 @@ Public Class Market
     Public ReadOnly Dealers As New TelnedorDealers
     ''' <summary>The key the program's user and dealer passwords are encrypted with.</summary>
     Public Key As String
+    ''' <summary>The days a password runs when the data file gives none, for a new user and after a change.</summary>
+    Public Const PasswordDays As Integer = 90
     Public ReadOnly Contracts As New Contracts
     Public ReadOnly ContractTypes As New Dictionary(Of String, ContractTypes)
     Public ReadOnly DecimalPlaces As New Dictionary(Of String, Short)
@@ -63,7 +65,7 @@ Public Class Market
             Case "user"
                 Dim u As New User
                 u.UserName = f(1) : u.FirstName = f(3) : u.LastName = f(4)
-                u.PasswordExpiryDate = Date.Today.AddDays(If(f.Length > 9, CInt(f(9)), 90))
+                u.PasswordExpiryDate = Date.Today.AddDays(If(f.Length > 9, CInt(f(9)), PasswordDays))
                 For Each code As String In f(8).Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                     Dim a As New Account
                     a.SAFEXCode = code : a.UserName = u.UserName
@@ -234,7 +236,7 @@ Public Class Market
         Next
         If earlier Is Nothing Then
             Replies(u.UserName) = New LoginReplyNew With {.UserName = u.UserName, .FirstName = u.FirstName, .LastName = u.LastName, .SystemType = Replies(dealer).SystemType, .Broker = Replies(dealer).Broker}
-            u.PasswordExpiryDate = Date.Today.AddDays(90)
+            u.PasswordExpiryDate = Date.Today.AddDays(PasswordDays)
             SetPassword(u.UserName, u.Password)
         Else
             u.Password = earlier.Password

@@ -450,8 +450,7 @@ Public Class Session
                     p.PasswordError = "The current password is not correct!"
                 Else
                     market.SetPassword(User, p.Password)
-                    ' A changed password runs for the data file's default period.
-                    market.Users(User).PasswordExpiryDate = Date.Today.AddDays(90)
+                    market.Users(User).PasswordExpiryDate = Date.Today.AddDays(Market.PasswordDays)
                     If market.Dealers.Contains(User) Then market.Dealers(User).PasswordExpiryDate = market.Users(User).PasswordExpiryDate
                     p.PasswordError = ""
                 End If
