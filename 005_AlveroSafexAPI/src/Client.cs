@@ -263,8 +263,8 @@ namespace Alvero.Safex.API
 		}
 
 		/// <summary>
-		/// Always writes the YieldX-shaped prefix with the foreign-client flag and a 51-byte email,
-		/// whatever Helper.Exchange holds, and stops after the staff flag without any trailing
+		/// Writes the country sequence or the foreign-client flag, and the email region, as
+		/// Helper.Exchange requires, and stops after the staff flag without any trailing
 		/// exchange-specific fields.
 		/// </summary>
 		public void Write( System.IO.BinaryWriter bw )
@@ -273,7 +273,10 @@ namespace Alvero.Safex.API
 			bw.Write( masterClientSequenceNumber );
 			bw.Write( memberSequenceNumber );
 			Helper.WriteString( bw, memberCode, 6 );
-			bw.Write( IsForeignClient );
+			if ( Helper.Exchange != OrionExchange.YieldX )
+				bw.Write( CountrySequence );
+			else
+				bw.Write( IsForeignClient );
 			Helper.WriteString( bw, clientCode, 7 );
 			bw.Write( new byte[8] );
 			Helper.WriteString( bw, idNumber, 15 );
@@ -294,7 +297,13 @@ namespace Alvero.Safex.API
 			Helper.WriteString( bw, postalAddressLine2, 51 );
 			Helper.WriteString( bw, postalAddressSuburb, 21 );
 			Helper.WriteString( bw, postalAddressCity, 31 );
-			Helper.WriteString( bw, emailAddress, 51 );
+			if ( Helper.Exchange != OrionExchange.YieldX )
+			{
+				bw.Write( IdClientGlobalMarket );
+				Helper.WriteString( bw, emailAddress, 47 );
+			}
+			else
+				Helper.WriteString( bw, emailAddress, 51 );
 
 			Helper.WriteString( bw, complianceOfficerName, 51 );
 			bw.Write( discretionaryManaged );
