@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Text;
+using System.Globalization;
 using System.Security.Cryptography;
 
 namespace Alvero.Safex.API
@@ -250,9 +251,8 @@ namespace Alvero.Safex.API
             // The year is a two-digit offset from 2000. Character index 0 stands for year 7, so
             // the index is year-7.
             int fieldvalue = year - 7;
-            // This looks up the decimal digits of the offset as a substring of the table rather
-            // than reading the character at that index.
-            string result = year_chars.IndexOf("" + fieldvalue).ToString("00");
+            // The index plus 7 gives the two-digit year back.
+            string result = (fieldvalue + 7).ToString("00");
             return result;
         }
 
@@ -319,7 +319,7 @@ namespace Alvero.Safex.API
                 // and call/put are at positions 3 and 4. A 'D' is inserted between the date and
                 // the group.
                 splits = symbol.Split(' ');
-                fullsymbol = splits[0] + " " + splits[1];
+                fullsymbol = splits[0] + " " + splits[2];
 
                 if (futures.Contains(fullsymbol))
                 {
@@ -487,8 +487,8 @@ namespace Alvero.Safex.API
                 }
                 string strike = name.Substring(10, 8);
                 // Parsing and formatting again removes the zero padding from the strike. Example:
-                // "1500.000" becomes "1500". The format depends on the current culture.
-                strike = double.Parse(strike).ToString();
+                // "1500.000" becomes "1500". The invariant culture is used for both steps.
+                strike = double.Parse(strike, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture);
                 string tail = name.Substring(18, 1);
                 if (ic == InstrumentClass.DeltaOption)
                 {
@@ -502,7 +502,7 @@ namespace Alvero.Safex.API
             else if ((ic == InstrumentClass.FixedRateDerivative))
             {
                 string strike = name.Substring(10, 8);
-                strike = double.Parse(strike).ToString();
+                strike = double.Parse(strike, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture);
                 front = GetMonthString(month) + GetYearString(char.Parse(year)) + " " + group + " " + strike;
             }
             else if ((ic == InstrumentClass.SpotAgri))

@@ -1,6 +1,8 @@
 using System;
+using System.Globalization;
 using System.IO;
 using System.Linq;
+using System.Threading;
 using Alvero.Messaging.Compression;
 using Alvero.Safex.API;
 using Xunit;
@@ -127,6 +129,25 @@ public class SymbolTests
         Assert.Equal(InstrumentType.None, spread.InstrumentType);
 
         Assert.Null(Helper.GetInstrumentDetails("QHQ20 ALSI"));
+    }
+
+    [Fact]
+    public void DeltaOptionSymbolsGoBackToTheExchangeSymbolUnderACommaCulture()
+    {
+        var culture = Thread.CurrentThread.CurrentCulture;
+        Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
+        try
+        {
+            Helper.InitSymbolList(new InstrumentDates(), new Instruments());
+            var delta = Helper.GetInstrumentDetails("YHQ20DALSI1500.000P");
+            Assert.Equal("MAR26 D ALSI 1500 P", delta.Symbol);
+            var futures = new FutureInstruments { new FutureInstrument { Symbol = "MAR26 ALSI", SafexSymbol = "FHQ20 ALSI" } };
+            Assert.Equal("YHQ20DALSI1500.000P", Helper.GetOptionSafexSymbol(delta.Symbol, InstrumentClass.DeltaOption, futures));
+        }
+        finally
+        {
+            Thread.CurrentThread.CurrentCulture = culture;
+        }
     }
 
     [Fact]
