@@ -3,10 +3,10 @@ using System;
 namespace Alvero.Plugins.Interfaces
 {
     /// <summary>
-    /// Serializable because the loader calls it through a remote proxy across domains.
+    /// Marshalled by reference because the loader calls it through a remote proxy across domains.
     /// </summary>
     [Serializable]
-    public class PluginFinder
+    public class PluginFinder : MarshalByRefObject
     {
         private System.Collections.ArrayList m_GoodTypes;
 
