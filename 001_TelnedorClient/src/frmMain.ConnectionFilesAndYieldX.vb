@@ -72,7 +72,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Function GetEchoBuffer(ByVal msg As Telnedor.Echo) As Byte()
-        Return GetObjectBuffer(msg, 200)
+        Return GetObjectBuffer(msg, Constants.commsEcho)
     End Function
 
     Private Sub EchoReceived(ByVal msg As Telnedor.Echo)
@@ -633,7 +633,7 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub PlaceSpotOrder(ByVal msg As Alvero.Safex.API.SpotInsertOrder)
-        SendData(GetBufferFromCFB(GetCompressFormatterBuffer(msg), 241))
+        SendData(GetBufferFromCFB(GetCompressFormatterBuffer(msg), Constants.commsInsertSpotOrder))
     End Sub
 
 #Region "Compressed formatter buffer"

@@ -140,16 +140,16 @@ Partial Public Class frmMain
 
 #Region "CanceledActions"
     Private Sub CancelSpotOrder(ByVal msg As Alvero.Safex.API.SpotSuspendActiveOrder)
-        ' The request is serialized with GetCompressFormatterBuffer, wrapped with 242 by
-        ' GetBufferFromCFB, then sent. The split request uses 243 instead.
-        Dim buff() As Byte = GetBufferFromCFB(GetCompressFormatterBuffer(msg), 242)
+        ' The request is serialized with GetCompressFormatterBuffer, wrapped with commsDeleteSpotOrder by
+        ' GetBufferFromCFB, then sent. The split request uses commsSplitSpotDeal instead.
+        Dim buff() As Byte = GetBufferFromCFB(GetCompressFormatterBuffer(msg), Ralmedex.Telnedor.Constants.commsDeleteSpotOrder)
         SendData(buff)
     End Sub
 #End Region
 
     Private Sub SplitAssignSpotDeal(ByVal msg As Alvero.Safex.API.SpotSplitDeal)
-        ' This uses the same send path as CancelSpotOrder but with 243.
-        Dim buff() As Byte = GetBufferFromCFB(GetCompressFormatterBuffer(msg), 243)
+        ' This uses the same send path as CancelSpotOrder but with commsSplitSpotDeal.
+        Dim buff() As Byte = GetBufferFromCFB(GetCompressFormatterBuffer(msg), Ralmedex.Telnedor.Constants.commsSplitSpotDeal)
         SendData(buff)
     End Sub
 

@@ -51,17 +51,17 @@ Partial Public Class frmMain
     Private Sub PluginRequestData(ByVal msg As Byte, ByVal obj As Alvero.Plugins.Interfaces.IPluginUpdate)
 
         Select Case msg
-            Case 202
+            Case TelnedorMessage.CBOTInstrumentAddTelnedorMessageType
                 'GEt instruments
                 For Each i As Alvero.InstrumentData.ObjectModel.Instrument In _instruments
                     obj.UpdateData(i)
                 Next
-            Case 203
+            Case TelnedorMessage.InstrumentAddTelnedorMessageType
                 'Get instruments
                 For Each i As Alvero.InstrumentData.ObjectModel.Instrument In _instruments
                     obj.UpdateData(i)
                 Next
-            Case 204
+            Case TelnedorMessage.NewsAddTelnedorMessageType
                 For Each i As Alvero.NewsData.ObjectModel.News In _news
                     obj.UpdateData(i)
                 Next
@@ -453,7 +453,7 @@ Partial Public Class frmMain
 
         End With
         Dim buffer As Byte() = p.Encode
-        buffer = CompressBuffer(buffer, 234)
+        buffer = CompressBuffer(buffer, Constants.commsCancelReplaceOrder)
 
 
         Return buffer

@@ -19,7 +19,7 @@ Partial Public Class frmMain
         Dim lBuffer(999) As Byte
 
         bw = New BinaryWriter(New MemoryStream(lBuffer))
-        lMsgID = 88
+        lMsgID = Constants.commsAddDeals
         bw.Write(pSAFEX)
 
         lSize = CInt(bw.BaseStream.Position - 1)
@@ -32,7 +32,7 @@ Partial Public Class frmMain
 
     Private Function GetAddDealsSelectedBuffer(ByVal pDeals As ArrayList) As Byte()
 
-        Return GetObjectBuffer(pDeals, 18)
+        Return GetObjectBuffer(pDeals, Constants.commsCDD)
 
     End Function
 
@@ -45,7 +45,7 @@ Partial Public Class frmMain
         Dim lBuffer(999) As Byte
 
         bw = New BinaryWriter(New MemoryStream(lBuffer))
-        lMsgID = 67
+        lMsgID = Constants.commsAssignClient
         bw.Write(pClient)
         bw.Write(pTrader)
 
@@ -66,7 +66,7 @@ Partial Public Class frmMain
 
 
         bw = New BinaryWriter(New MemoryStream(lBuffer))
-        lMsgID = 44
+        lMsgID = Constants.commsUserAssign
         bw.Write(pUser)
         bw.Write(pTrader)
 
@@ -87,7 +87,7 @@ Partial Public Class frmMain
         Dim lBuffer(999) As Byte
 
         bw = New BinaryWriter(New MemoryStream(lBuffer))
-        lMsgID = 1
+        lMsgID = Constants.commsLogin
         bw.Write(pUserName)
         bw.Write(pPassword)
         bw.Write(pVersion)
@@ -103,24 +103,24 @@ Partial Public Class frmMain
     Private Function GetOKOrderBuffer(ByVal pOrder As Ralmedex.Telnedor.PlaceOrder) As Byte()
 
         'Message ID 94
-        Return Me.GetObjectBuffer(pOrder, 94)
+        Return Me.GetObjectBuffer(pOrder, Constants.commsOrderOK)
 
     End Function
     Private Function GetExcerciseOptionBuffer(ByVal pPoz As Ralmedex.Telnedor.Position) As Byte()
 
-        Return Me.GetObjectBuffer(pPoz, 36)
+        Return Me.GetObjectBuffer(pPoz, Constants.commsExcerciseOption)
 
     End Function
     Private Function GetAssignSplitDealBuffer(ByVal pad As Ralmedex.Telnedor.AssignDeal) As Byte()
 
-        Return Me.GetObjectBuffer(pad, 37)
+        Return Me.GetObjectBuffer(pad, Constants.commsAssignDeal)
 
     End Function
 
     Private Function GetFailedOrderBuffer(ByVal pOrder As Ralmedex.Telnedor.FailedOrder) As Byte()
 
         'Message ID 95
-        Return Me.GetObjectBuffer(pOrder, 95)
+        Return Me.GetObjectBuffer(pOrder, Constants.commsOrderFail)
 
     End Function
 
@@ -134,7 +134,7 @@ Partial Public Class frmMain
 
 
         bw = New BinaryWriter(New MemoryStream(lBuffer))
-        lMsgID = 21
+        lMsgID = Constants.commsSuspendOrder
 
         bw.Write(pSeq)
 
@@ -157,7 +157,7 @@ Partial Public Class frmMain
 
 
         bw = New BinaryWriter(New MemoryStream(lBuffer))
-        lMsgID = 25
+        lMsgID = Constants.commsSuspendStoplossOrder
 
         bw.Write(pRefCode)
 
@@ -180,7 +180,7 @@ Partial Public Class frmMain
 
 
         bw = New BinaryWriter(New MemoryStream(lBuffer))
-        lMsgID = 40
+        lMsgID = Constants.commsSuspendLimitOrder
 
         bw.Write(pRefCode)
 
@@ -198,7 +198,7 @@ Partial Public Class frmMain
     Private Function GetNewOrderBuffer(ByVal pOrder As Ralmedex.Telnedor.PlaceOrder) As Byte()
         'Message ID  20
 
-        Return Me.GetObjectBuffer(pOrder, 20)
+        Return Me.GetObjectBuffer(pOrder, Constants.commsNewOrder)
 
 
     End Function
@@ -214,50 +214,50 @@ Partial Public Class frmMain
 
         sub2.SubscriptionGroups = subscriptionGroups
 
-        Return CompressBuffer(sub2.Encode, 230)
+        Return CompressBuffer(sub2.Encode, Constants.commsSubscribe)
 
     End Function
 
     Private Function GetNewCurrencyWholesaleOrderBuffer(ByVal pOrder As Alvero.YieldX.Data.SingleOrder) As Byte()
         'Message ID  218
 
-        Return Me.CompressBuffer(pOrder.Encode, 218)
+        Return Me.CompressBuffer(pOrder.Encode, Constants.commsSingleOrder)
 
     End Function
 
     Private Function GetTelnedorOrderBuffer(ByVal pOrder As Alvero.YieldX.Data.TelnedorOrder) As Byte()
-        Return Me.CompressBuffer(pOrder.Encode, 224)
+        Return Me.CompressBuffer(pOrder.Encode, Constants.commsTelnedorOrder)
     End Function
 
     Private Function GetGraphSelectedBuffer(ByVal pParams As Ralmedex.Telnedor.ReportParams) As Byte()
 
-        Return GetObjectBuffer(pParams, 84)
+        Return GetObjectBuffer(pParams, Constants.commsGraphRequest)
 
     End Function
 
     Private Function GetDealsSelectedBuffer(ByVal pParams As Ralmedex.Telnedor.ReportParams) As Byte()
 
-        Return GetObjectBuffer(pParams, 126)
+        Return GetObjectBuffer(pParams, Constants.commsRequestReport)
 
     End Function
 
     Private Function GetRequestDealsBuffer(ByVal drs As Ralmedex.Telnedor.RequestDealSaves) As Byte()
 
-        Return GetObjectBuffer(drs, 165)
+        Return GetObjectBuffer(drs, Constants.commsDealSaves)
 
     End Function
 
 
     Private Function GetRequestReportBuffer(ByVal params As Ralmedex.Telnedor.ReportParams) As Byte()
 
-        Return GetObjectBuffer(params, 126)
+        Return GetObjectBuffer(params, Constants.commsRequestReport)
 
     End Function
 
     Private Function GetNewStoplossOrderBuffer(ByVal pOrder As Ralmedex.Telnedor.StoplossOrder) As Byte()
         'Message ID 155
 
-        Return GetObjectBuffer(pOrder, 155)
+        Return GetObjectBuffer(pOrder, Constants.commsNewStoplossOrder)
 
 
     End Function
@@ -265,7 +265,7 @@ Partial Public Class frmMain
     Private Function GetNewLimitOrderBuffer(ByVal pOrder As Ralmedex.Telnedor.LimitOrder) As Byte()
         'Message ID 39
 
-        Return GetObjectBuffer(pOrder, 39)
+        Return GetObjectBuffer(pOrder, Constants.commsNewLimitOrder)
 
 
     End Function
@@ -642,7 +642,7 @@ Partial Public Class frmMain
 
     Private Function GetMessageBuffer(ByVal pMessage As String) As Byte()
 
-        Return GetObjectBuffer(pMessage, 30)
+        Return GetObjectBuffer(pMessage, Constants.commsMessage)
 
 
     End Function

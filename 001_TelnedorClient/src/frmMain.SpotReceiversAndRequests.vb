@@ -480,21 +480,21 @@ Partial Public Class frmMain
         formatter.Serialize(strm, usr)
         Dim xb() As Byte = strm.GetBuffer
         ReDim Preserve xb(0 To strm.Position - 1)
-        xb = CompressBuffer(xb, 47)
+        xb = CompressBuffer(xb, Constants.commsUserSave)
         Return xb
 
     End Function
 
     Private Function GetDeleteUserBuffer(ByVal usr As Telnedor.User) As Byte()
-        Return GetObjectBuffer(usr, 48)
+        Return GetObjectBuffer(usr, Constants.commsUserDelete)
     End Function
 
     Private Function GetDeleteDealerBuffer(ByVal dlr As Telnedor.TelnedorDealer) As Byte()
-        Return GetObjectBuffer(dlr, 156)
+        Return GetObjectBuffer(dlr, Constants.commsDealerDelete)
     End Function
 
     Private Function GetSaveDealerBuffer(ByVal dlr As Telnedor.TelnedorDealer) As Byte()
-        Return GetObjectBuffer(dlr, 157)
+        Return GetObjectBuffer(dlr, Constants.commsDealerSave)
     End Function
 
     Private Function GetDeleteClientBuffer(ByVal pSAFEX As String) As Byte()
@@ -528,29 +528,29 @@ Partial Public Class frmMain
     End Function
 
     Private Function GetChatBuffer(ByVal pChat As ChatMessage) As Byte()
-        Return GetObjectBuffer(pChat, 79)
+        Return GetObjectBuffer(pChat, Constants.commsChat)
     End Function
 
     Private Function GetRequesReportBuffer(ByVal params As ReportParams) As Byte()
-        Return GetObjectBuffer(params, 126)
+        Return GetObjectBuffer(params, Constants.commsRequestReport)
     End Function
     Private Function GetChangePasswordBuffer(ByVal pass As Telnedor.Password) As Byte()
-        Return GetObjectBuffer(pass, 89)
+        Return GetObjectBuffer(pass, Constants.commsChangePassword)
     End Function
 
 
     Private Function GetImportBalancesBuffer(ByVal bals As Balances) As Byte()
-        Return GetObjectBuffer(bals, 171)
+        Return GetObjectBuffer(bals, Constants.commsImportBalances)
     End Function
 
     Private Function GetResetUserPasswordBuffer(ByVal pass As Telnedor.Password) As Byte()
-        Return GetObjectBuffer(pass, 162)
+        Return GetObjectBuffer(pass, Constants.commsResetUserPassword)
     End Function
     Private Function GetResetDealerPasswordBuffer(ByVal pass As Telnedor.Password) As Byte()
-        Return GetObjectBuffer(pass, 163)
+        Return GetObjectBuffer(pass, Constants.commsResetDealerPassword)
     End Function
     Private Function GetAssignDealMemberBuffer(ByVal ad As AssignDealMember) As Byte()
-        Return GetObjectBuffer(ad, 38)
+        Return GetObjectBuffer(ad, Constants.commsAssignDealMember)
     End Function
 
 #End Region

@@ -375,7 +375,7 @@ End Class
     ReadOnly Property Code() As Byte Implements IBroadcast.Code
         Get
             ' This value becomes the first header byte of the serialized message.
-            Return 203
+            Return Definitions.MessageNumbers.CurrencyInstumentData
         End Get
     End Property
 
@@ -420,7 +420,7 @@ End Class
     ReadOnly Property Code() As Byte Implements IBroadcast.Code
         Get
             ' This value becomes the first header byte of the serialized message.
-            Return 202
+            Return Definitions.MessageNumbers.CBOTInstumentData
         End Get
     End Property
 

@@ -9,7 +9,7 @@ Imports Alvero.Broadcast
     ''' </summary>
     Public Shadows Property MessageNumber() As Byte Implements IBroadcast.MessageNumber
         Get
-            Return 204
+            Return Alvero.Services.Protocol.Definitions.MessageNumbers.NewsData
         End Get
         Set(ByVal Value As Byte)
         End Set
@@ -24,7 +24,7 @@ Imports Alvero.Broadcast
 
     Public ReadOnly Property Code() As Byte Implements IBroadcast.Code
         Get
-            Return 204
+            Return Alvero.Services.Protocol.Definitions.MessageNumbers.NewsData
         End Get
     End Property
 
