@@ -247,12 +247,8 @@ namespace Alvero.Safex.API
 
         public static string GetYearString(int year)
         {
-            string year_chars = "789ABCDEFGHIJKLMNOPQRSTUVWXYZ[\\]^_?abcdefghijklmnopqrstuvwxyz";
-            // The year is a two-digit offset from 2000. Character index 0 stands for year 7, so
-            // the index is year-7.
-            int fieldvalue = year - 7;
-            // The index plus 7 gives the two-digit year back.
-            string result = (fieldvalue + 7).ToString("00");
+            // The year is a two-digit offset from 2000.
+            string result = year.ToString("00");
             return result;
         }
 
