@@ -41,7 +41,7 @@ Public Class BroadcastDepth
             If Not Client Is Nothing Then
 
                 For Each del As OnMsgArrivedDel In onMsgArrived.GetInvocationList
-                    If del.Target.Equals(Client) = True Then
+                    If del.Target IsNot Nothing AndAlso del.Target.Equals(Client) = True Then
                         Try
                             del.Invoke(depth)
                         Catch ex As Exception
