@@ -6,8 +6,9 @@ Public Class BroadcastQuote
     ''' exception is discarded.
     ''' </summary>
     Public Shared Sub SendMsg(ByVal quote As Alvero.YieldX.Data.CurrencyFutureQuote)
-        If Not (onMsgArrived Is Nothing) Then
-            For Each del As OnMsgArrivedDel In onMsgArrived.GetInvocationList
+        Dim handlers As OnMsgArrivedDel = onMsgArrived
+        If Not (handlers Is Nothing) Then
+            For Each del As OnMsgArrivedDel In handlers.GetInvocationList
                 Try
                     del.Invoke(quote)
                 Catch ex As Exception
@@ -18,13 +19,18 @@ Public Class BroadcastQuote
 
     Public Delegate Sub OnMsgArrivedDel(ByVal quote As Alvero.YieldX.Data.CurrencyFutureQuote)
     Public Shared onMsgArrived As OnMsgArrivedDel
+    Private Shared ReadOnly subscribersLock As New Object
     Public Shared Sub ClientConnect(ByVal onMsgArrivedObj As OnMsgArrivedDel)
         ' Combining with an empty list yields just the new handler. Removing the last handler
         ' leaves Nothing, which SendMsg checks for.
-        onMsgArrived = [Delegate].Combine(onMsgArrived, onMsgArrivedObj)
+        SyncLock subscribersLock
+            onMsgArrived = [Delegate].Combine(onMsgArrived, onMsgArrivedObj)
+        End SyncLock
     End Sub
     Public Shared Sub ClientDisconnect(ByVal onMsgArrivedObj As OnMsgArrivedDel)
-        onMsgArrived = [Delegate].Remove(onMsgArrived, onMsgArrivedObj)
+        SyncLock subscribersLock
+            onMsgArrived = [Delegate].Remove(onMsgArrived, onMsgArrivedObj)
+        End SyncLock
     End Sub
 
 End Class
