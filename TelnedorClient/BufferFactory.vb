@@ -620,8 +620,8 @@ Public Class BufferFactory
             Dim obj As New Graph
             obj.Contract = CStr(_contractkeys(CInt(reader.ReadOptimizedInt32)))
             obj.Interval = CShort(reader.ReadOptimizedInt32)
-            obj.GraphDate = New DateTime(reader.ReadOptimizedInt64)
-            obj.Low = CSng(System.Math.Round(New Decimal(reader.ReadOptimizedInt32), decplaces))
+            obj.GraphDate = reader.ReadOptimizedDateTime
+            obj.Low = CSng(System.Math.Round(reader.ReadOptimizedDecimal, decplaces))
             obj.Open = obj.Low + CSng(System.Math.Round(reader.ReadOptimizedDecimal, decplaces))
             obj.High = obj.Low + CSng(System.Math.Round(reader.ReadOptimizedDecimal, decplaces))
             obj.Close = obj.Low + CSng(System.Math.Round(reader.ReadOptimizedDecimal, decplaces))
