@@ -36,7 +36,7 @@ Public Class PrivateBroadcaster
         Dim dels() As [Delegate] = onMsgArrived.GetInvocationList
         Dim i As Integer
         For i = 0 To dels.Length - 1
-          If DirectCast(dels(i), OnMsgArrivedDel).Target.Equals(Client) Then
+          If Object.Equals(DirectCast(dels(i), OnMsgArrivedDel).Target, Client) Then
             DirectCast(dels(i), OnMsgArrivedDel)(msg)
             Exit For
           End If
