@@ -63,7 +63,7 @@ Public Class ReadAccountBalances
 
             For Each r In tbTotal.Rows
 
-                Dim acc As ClientBalances = CType(h(CStr(r("ClientRegCode"))), ClientBalances)
+                Dim acc As ClientBalances = CType(h(CStr(r("ClientRegCode")).Trim), ClientBalances)
                 Dim tt As String = "ClientAcctBal"
                 ' Layouts differ in the cash column name, so the older one is used only when
                 ' the newer is absent.
@@ -87,7 +87,7 @@ Public Class ReadAccountBalances
                 Else
                     acc.MarginBalance = 0
                 End If
-                h.Item(CStr(r("ClientRegCode"))) = acc
+                h.Item(CStr(r("ClientRegCode")).Trim) = acc
 
             Next
 
@@ -220,6 +220,7 @@ Public Class ReadAccountBalances
         Dim i As Integer = 1
         Dim aTime As DateTime
         Dim b As Balances = New Balances
+        Try
         While myStreamReader.Peek() >= 0
             Dim aRecord As String = myStreamReader.ReadLine
             ' Split with no arguments breaks on every single space, so runs of spaces give
@@ -273,7 +274,9 @@ Public Class ReadAccountBalances
             End If
             i = i + 1
         End While
-        myStreamReader.Close()
+        Finally
+            myStreamReader.Close()
+        End Try
         Return b
     End Function
 
@@ -285,6 +288,7 @@ Public Class ReadAccountBalances
         Dim myStreamReader As StreamReader = File.OpenText(pPath)
 
         Dim sl As New SortedList
+        Try
         Do While myStreamReader.Peek() >= 0
             Dim aRecord As String = myStreamReader.ReadLine
 
@@ -331,7 +335,9 @@ Public Class ReadAccountBalances
                 chineseXMLBalance.Add(b)
             End If
         Loop
-        myStreamReader.Close()
+        Finally
+            myStreamReader.Close()
+        End Try
         Return chineseXMLBalance
     End Function
 
@@ -345,7 +351,7 @@ Public Class ReadAccountBalances
             Dim theParts() As String = aRecord.Split(","c)
             Dim b2 As Balance
             ' Lines without exactly three comma fields are skipped. A three-field header would
-            ' fail CDbl and stop the read at once.
+            ' fail CDbl and is skipped as well.
             If theParts.Length = 3 Then
                 Try
                     b2 = New Balance
@@ -357,8 +363,8 @@ Public Class ReadAccountBalances
                     End With
                     b.Add(b2)
                 Catch ex As Exception
-                    'probably an extra line at the end
-                    Exit While
+                    'probably a header or an extra line, so skip it
+                    Continue While
                 End Try
             End If
         End While
