@@ -69,10 +69,13 @@ Public Class Trend
                         g.DrawRectangle(myPen, DisplayRectangle.Width - counter * 10, 1, 8, DisplayRectangle.Height - 3)
                         If Not myBrush Is Nothing Then
                             g.FillRectangle(myBrush, DisplayRectangle.Width - counter * 10, 1, 8, DisplayRectangle.Height - 3)
+                            myBrush.Dispose()
                         End If
                         ' Clearing the brush keeps a later outline-only entry from being
                         ' filled with this entry's colour.
                         myBrush = Nothing
+                        myPen.Dispose()
+                        myPen = Nothing
                     End If
 
                     counter = counter - 1
@@ -111,7 +114,9 @@ Public Class Trend
                 _Queue.Dequeue()
             End While
         End SyncLock
-        _LastChange = t
+        If value <> _LastValue Then
+            _LastChange = t
+        End If
         _LastValue = value
         Invalidate()
     End Sub
