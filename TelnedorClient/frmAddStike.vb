@@ -90,7 +90,7 @@ Public Class frmAddStike
                 Dim index As Integer = cbSAFEXCode.FindString(pDefaultAccount)
                 If index <> -1 Then
                     cbSAFEXCode.SelectedIndex = index
-                    m_SelectedAccount = GetAccount(pDefaultAccount)
+                    m_SelectedAccount = GetAccount(cbSAFEXCode.Text)
                     m_MaxOrderQty = GetMaxOrderQty(m_SelectedAccount)
                 End If
             End If
@@ -577,6 +577,7 @@ Public Class frmAddStike
                 m_Order.Volatility = vols
                 m_Calculating = False
             Catch ex As Exception
+                m_Calculating = False
                 RaiseEvent AddStrikeError("CalcOptionVols : " + ex.ToString)
             End Try
         End If
@@ -599,6 +600,7 @@ Public Class frmAddStike
                 m_Order.Price = price
                 m_Calculating = False
             Catch ex As Exception
+                m_Calculating = False
                 RaiseEvent AddStrikeError("CalcOptionPrice : " + ex.ToString)
             End Try
         End If
