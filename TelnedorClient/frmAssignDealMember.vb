@@ -38,8 +38,8 @@ Public Class frmAssignDealMember
                 Exit Sub
             End If
 
-            If intQty = 0 Then
-                MessageBox.Show("Quantity may not be zero!", "Assign Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If intQty <= 0 Then
+                MessageBox.Show("Quantity must be greater than zero!", "Assign Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 tbQty.Text = _Deal.Qty.ToString
                 Exit Sub
             End If
