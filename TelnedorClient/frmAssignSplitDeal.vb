@@ -87,8 +87,8 @@ Public Class frmAssignSplitDeal
                 MessageBox.Show("You can not assign/split more than the deal qty of " & _Deal.Qty.ToString, "Assign/Split Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.tbQty.Text = _Deal.Qty.ToString
                 Exit Sub
-            ElseIf NewQty = 0 Then
-                MessageBox.Show("Quantity may not be zero!", "Assign/Split Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ElseIf NewQty <= 0 Then
+                MessageBox.Show("Quantity must be greater than zero!", "Assign/Split Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.tbQty.Text = _Deal.Qty.ToString
                 Exit Sub
             End If
@@ -152,8 +152,8 @@ Public Class frmAssignSplitDeal
 
     Private Sub tbQty_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbQty.TextChanged
         Try
-            ' Empty text fails too, so clearing the box puts 0 back in, which raises this event
-            ' once more.
+            ' Empty text is allowed while the user retypes the value; btnOK checks it later.
+            If Me.tbQty.Text = "" Then Exit Sub
             Dim MyInt As Integer = CInt(Me.tbQty.Text)
         Catch ex As Exception
             MessageBox.Show("Value must be a number")
@@ -165,6 +165,7 @@ Public Class frmAssignSplitDeal
 
     Private Sub tbPrice_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbPrice.TextChanged
         Try
+            If Me.tbPrice.Text = "" Then Exit Sub
             Dim MyInt As Integer = CInt(Me.tbPrice.Text)
         Catch ex As Exception
             MessageBox.Show("Value must be a number")
