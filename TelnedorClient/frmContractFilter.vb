@@ -135,6 +135,7 @@ Partial Public Class frmContractFilter
             AddHandler fm.MonthsSelected, AddressOf MonthsSelected
             AddHandler fm.Cancel, AddressOf Cancel
             fm.ShowDialog()
+            fm.Dispose()
         Else
             ' Clearing both here lets MonthsSelected append to an empty label later.
             l.Text = ""
@@ -245,6 +246,7 @@ Partial Public Class frmContractFilter
             Dim fso As New frmSortOrder(ht)
             AddHandler fso.SortOrderDone, AddressOf SortOrderDone
             fso.ShowDialog()
+            fso.Dispose()
         Else
             MessageBox.Show("No contracts selected!", "Selection", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
