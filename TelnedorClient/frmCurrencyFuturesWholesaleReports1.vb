@@ -159,7 +159,7 @@ Public Class frmCurrencyFuturesWholesaleReports1
 
             If pBackColor <> Nothing Then
                 GridControl1.Styles(pName).BackColor = pBackColor
-                GridControl1.Styles(pName).Options = CType(2, DevExpress.Utils.StyleOptions)
+                GridControl1.Styles(pName).Options = GridControl1.Styles(pName).Options Or CType(2, DevExpress.Utils.StyleOptions)
             End If
 
             GridView1.ViewStyles.Add(pName + "View", "Custom" + m_iStyleCount.ToString)
@@ -291,14 +291,14 @@ Public Class frmCurrencyFuturesWholesaleReports1
 #Region "Remove groups, filters and sorting"
 
     Private Sub mnuRemoveAllGroups_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRemoveAllGroups.Click
-        ' Grouped column names are gathered before ClearGrouping, since afterwards no column
+        ' Grouped column field names are gathered before ClearGrouping, since afterwards no column
         ' has a group index left to test.
         Dim columnNames As New ArrayList()
         Dim maxVisibleIndex As Integer = 0
 
         For Each col As DevExpress.XtraGrid.Columns.GridColumn In GridView1.Columns
             If col.GroupIndex <> -1 Then
-                columnNames.Add(col.Name)
+                columnNames.Add(col.FieldName)
             End If
             If col.VisibleIndex > maxVisibleIndex Then maxVisibleIndex = col.VisibleIndex
         Next
