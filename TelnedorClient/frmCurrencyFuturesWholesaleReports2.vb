@@ -130,7 +130,7 @@ Public Class frmCurrencyFuturesWholesaleReports2
             End If
             If pBackColor <> Nothing Then
                 GridControl1.Styles(pName).BackColor = pBackColor
-                GridControl1.Styles(pName).Options = StyleOptions.UseBackColor
+                GridControl1.Styles(pName).Options = GridControl1.Styles(pName).Options Or StyleOptions.UseBackColor
             End If
 
             ' Code below is needed or else there will be no CustomDrawCell calls for this style
@@ -254,7 +254,7 @@ Public Class frmCurrencyFuturesWholesaleReports2
         Dim grouping As New ArrayList
         Dim maxVisibleIndex As Integer = 0
         For Each c As GridColumn In GridView1.Columns
-            If c.GroupIndex <> -1 Then grouping.Add(c.Name)
+            If c.GroupIndex <> -1 Then grouping.Add(c.FieldName)
             If c.VisibleIndex > maxVisibleIndex Then maxVisibleIndex = c.VisibleIndex
         Next
         ' ClearGrouping resets every GroupIndex to -1, so the grouped columns have to be collected
