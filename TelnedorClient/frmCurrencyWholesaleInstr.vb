@@ -382,9 +382,10 @@ Public Class frmCurrencyWholesaleInstr
 			' rather than written into the grid.
 			m_InInit = True
 			MyBase.LoadLayoutAndSettings("")
-			m_InInit = False
 		Catch e As Exception
 			RaiseEvent InstrumentFormError("LoadLayoutAndSettings " & e.ToString)
+		Finally
+			m_InInit = False
 		End Try
 	End Sub
 
@@ -394,8 +395,9 @@ Public Class frmCurrencyWholesaleInstr
 		Dim contractName As String
 
 		row = GridView1.GetDataRow(m_Row)
+		If row Is Nothing Then Return
 		contractName = CType(row.Item("Contract"), String)
-		q = m_Quotes.Item(contractName)
+		m_Quotes.TryGetValue(contractName, q)
 
 
 		If Not q Is Nothing Then
@@ -428,7 +430,7 @@ Public Class frmCurrencyWholesaleInstr
 
         For Each col In GridView1.Columns
             If col.GroupIndex <> -1 Then
-                al.Add(col.Name)
+                al.Add(col.FieldName)
             End If
             ' Grouped columns are recorded before ClearGrouping, then placed after the highest
             ' visible index in column-collection order. For example, with visible indexes 0 to 7
