@@ -169,15 +169,15 @@ Public Class frmDealReport
 
     End Sub
 
-    Private Sub clbAccounts_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles clbAccounts.SelectedIndexChanged
+    Private Sub clbAccounts_ItemCheck(ByVal sender As Object, ByVal e As ItemCheckEventArgs) Handles clbAccounts.ItemCheck
         ' Only a change on the "All" entry (index 0) is copied onto every account. Ticking single
         ' accounts never updates "All".
-        If clbAccounts.SelectedIndex = 0 Then
-            If clbAccounts.GetItemCheckState(0) = CheckState.Checked Then
+        If e.Index = 0 Then
+            If e.NewValue = CheckState.Checked Then
                 For i As Integer = 1 To clbAccounts.Items.Count - 1
                     clbAccounts.SetItemChecked(i, True)
                 Next
-            ElseIf clbAccounts.GetItemCheckState(0) = CheckState.Unchecked Then
+            ElseIf e.NewValue = CheckState.Unchecked Then
                 For i As Integer = 1 To clbAccounts.Items.Count - 1
                     clbAccounts.SetItemChecked(i, False)
                 Next
