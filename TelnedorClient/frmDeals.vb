@@ -167,8 +167,8 @@ Public Class frmDeals
         LvItem.SubItems.Add(item.BuySell)
         LvItem.SubItems.Add(item.Qty)
         LvItem.SubItems.Add(item.Price)
-        ' "hh" is the 12-hour clock with no AM/PM marker, so 14:30 shows as "02:30".
-        LvItem.SubItems.Add(item.Time.ToString("hh:mm"))
+        ' "HH" is the 24-hour clock, so 14:30 shows as "14:30".
+        LvItem.SubItems.Add(item.Time.ToString("HH:mm"))
         LvItem.SubItems.Add(item.ExchangeRef)
         LvItem.SubItems.Add(item.DealSeq)
         LvItem.SubItems.Add(item.Principle)
@@ -195,7 +195,7 @@ Public Class frmDeals
         lvitem.SubItems.Item(1).Text = item.BuySell
         lvitem.SubItems.Item(2).Text = item.Qty
         lvitem.SubItems.Item(3).Text = item.Price
-        lvitem.SubItems.Item(4).Text = item.Time.ToString("hh:mm")
+        lvitem.SubItems.Item(4).Text = item.Time.ToString("HH:mm")
         lvitem.SubItems.Item(5).Text = item.ExchangeRef
         lvitem.SubItems.Item(6).Text = item.DealSeq
         lvitem.SubItems.Item(7).Text = item.Principle
