@@ -33,12 +33,19 @@ Partial Public Class frmErrors
     '///////////////////////////////////////////////////////////////////////////////////////
     '///////////////////////////////////////////////////////////////////////////////////////
 #Region "Public Functions"
+    Private Delegate Sub SetErrorTextDel(ByVal pText As String)
+
     Public Sub SetErrorText(ByVal pText As String)
         Try
-            ' The whole text is reassigned on each append, and any exception is swallowed, so that
-            ' message is dropped.
+            If Me.InvokeRequired Then
+                Me.BeginInvoke(New SetErrorTextDel(AddressOf SetErrorText), New Object() {pText})
+                Return
+            End If
+            ' The whole text is reassigned on each append; if that fails, the message is written
+            ' to the trace output instead.
             Me.tbErrors.Text = Me.tbErrors.Text + pText + vbCrLf
-        Catch
+        Catch ex As Exception
+            System.Diagnostics.Trace.WriteLine(pText)
         End Try
     End Sub
 
