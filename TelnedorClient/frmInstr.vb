@@ -142,19 +142,21 @@ Public Class frmInstr
     End Sub
 
     ''' <summary>
-    ''' Single-contract broadcast. It is ignored while m_InInit is set and for other contract types.
+    ''' Single-contract broadcast. It is ignored while m_InInit is set. Only this form's contract
+    ''' type is stored and shown, but a futures depth also refreshes option and delta rows.
     ''' m_Depths is kept in step, adding an unseen contract or replacing the stored one.
     ''' </summary>
     Private Sub onMsgArrived(ByVal pDepth As Ralmedex.Telnedor.Depth)
         If Not m_InInit Then
-            If pDepth.ContractType <> m_Type Then Exit Sub
-            If Not m_Depths.Contains(pDepth.Contract) Then
-                m_Depths.Add(pDepth)
-            Else
-                m_Depths(pDepth.Contract) = pDepth
-            End If
+            If pDepth.ContractType = m_Type Then
+                If Not m_Depths.Contains(pDepth.Contract) Then
+                    m_Depths.Add(pDepth)
+                Else
+                    m_Depths(pDepth.Contract) = pDepth
+                End If
 
-            SetData(pDepth)
+                SetData(pDepth)
+            End If
             If pDepth.ContractType = Ralmedex.Telnedor.ContractTypes.Future Or pDepth.ContractType = Ralmedex.Telnedor.ContractTypes.EquityFutures Then
                 If m_Type = Ralmedex.Telnedor.ContractTypes.Delta Or m_Type = Ralmedex.Telnedor.ContractTypes.EquityDelta Or m_Type = Ralmedex.Telnedor.ContractTypes.EquityOption Or m_Type = Ralmedex.Telnedor.ContractTypes.Option Then
                     UpdateVolsMid(pDepth)
@@ -607,9 +609,10 @@ Public Class frmInstr
         Try
             m_InInit = True
             MyBase.LoadLayoutAndSettings("")
-            m_InInit = False
         Catch ex As Exception
             RaiseEvent InstrumentFormError("LoadLayoutAndSettings " & ex.ToString)
+        Finally
+            m_InInit = False
         End Try
     End Sub
 
@@ -622,15 +625,19 @@ Public Class frmInstr
     End Sub
 
     Private Sub mnuProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuProperties.Click
-        Dim lRow As DataRow = GridView1.GetDataRow(m_Row)
-        Dim lContract As String = CStr(lRow("Contract"))
-        ' Properties open only when the contract is still in m_Depths.
-        Dim lDepth As Ralmedex.Telnedor.Depth = m_Depths(lContract)
-        If Not lDepth Is Nothing Then
-            Dim pf As New frmProperties
-            pf.PropertyObject = lDepth
-            pf.Show()
-        End If
+        Try
+            Dim lRow As DataRow = GridView1.GetDataRow(m_Row)
+            Dim lContract As String = CStr(lRow("Contract"))
+            ' Properties open only when the contract is still in m_Depths.
+            Dim lDepth As Ralmedex.Telnedor.Depth = m_Depths(lContract)
+            If Not lDepth Is Nothing Then
+                Dim pf As New frmProperties
+                pf.PropertyObject = lDepth
+                pf.Show()
+            End If
+        Catch ex As Exception
+            RaiseEvent InstrumentFormError(ex.ToString)
+        End Try
     End Sub
 
     Private Sub frmInstr_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
