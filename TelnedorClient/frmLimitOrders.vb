@@ -215,6 +215,7 @@ Public Class frmLimitOrders
             Me.SaveSetting("SortColumn", 4)
         End If
 
+        Me.mSortColumn = CType(Me.GetSetting("SortOrder"), String)
         Me.lv.ListViewItemSorter = New ListViewSort(CType(Me.GetSetting("SortOrder"), String), CType(Me.GetSetting("SortColumn"), Integer))
 
         Me.lv.Sort()
