@@ -194,6 +194,7 @@ Partial Public Class frmMTM
 			SaveSetting("SortOrder", "DESC")
 			SaveSetting("SortColumn", 4)
 		End If
+		mMTMSortOrder = CType(GetSetting("SortOrder"), String)
 
 		lv.ListViewItemSorter = New MTMListViewSort(CType(GetSetting("SortOrder"), String), CType(GetSetting("SortColumn"), Integer))
 		lv.Sort()
