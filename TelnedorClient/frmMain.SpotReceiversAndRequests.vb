@@ -81,6 +81,9 @@ Partial Public Class frmMain
                 If (spotDeals.ContainsKey(deal.SequenceNumber)) Then
                     spotDeals.Remove(deal.SequenceNumber)
                 End If
+                If (Not m_SpotDeals Is Nothing) Then
+                    m_SpotDeals.SetData(Me.spotDeals)
+                End If
             End If
         Next
     End Sub
@@ -300,7 +303,7 @@ Partial Public Class frmMain
 
     Private Sub UserConnectedForm(ByVal user As Telnedor.User, ByVal ConnectionID As Int32, ByVal time As String)
         If (Not m_ClientConn Is Nothing) Then
-            m_ClientConn.UserConnect(user.UserName, DateTime.Now.ToLongTimeString, user.SoftwareVersion, ConnectionID)
+            m_ClientConn.UserConnect(user.UserName, time, user.SoftwareVersion, ConnectionID)
         End If
     End Sub
 
