@@ -493,16 +493,17 @@ Partial Public Class frmMain
 
     Private Sub LoadSettingsOld()
         ' binary deseralize Object
-        Dim myStream As System.IO.Stream
+        Dim myStream As System.IO.Stream = Nothing
         Dim Formatter As System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
         Try
             Try
-                myStream = File.OpenRead(Application.StartupPath & " \Settings.txt")
+                myStream = File.OpenRead(Application.StartupPath & "\Settings.txt")
                 Formatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
                 m_Settings = CType(Formatter.Deserialize(myStream), Settings)
                 myStream.Close()
             Catch ex As Exception
                 m_ErrorList.Add("LoadSettings: " & ex.ToString)
+                If Not myStream Is Nothing Then myStream.Close()
                 Exit Sub
             End Try
 
