@@ -67,7 +67,7 @@ Partial Public Class frmMain
 
 					' The time is written as hour and minute only; seconds and the date are
 					' not shown.
-					Dim temp As String = deal.Time.Hour.ToString() & ":" & deal.Time.Minute.ToString()
+					Dim temp As String = deal.Time.Hour.ToString() & ":" & deal.Time.Minute.ToString("00")
 
 					reportitem = New ReportText(temp, x)
 					x += 30
@@ -174,9 +174,11 @@ Partial Public Class frmMain
 	Private Sub PrintPreviewDealReport()
 		Try
 			Dim report As Report = Me.CreateDealReport()
-
-			report.Preview(Me.Icon, "Deals Report Preview")
-			report.Dispose()
+			Try
+				report.Preview(Me.Icon, "Deals Report Preview")
+			Finally
+				report.Dispose()
+			End Try
 		Catch ex As Exception
 			' Any failure while building or previewing the report is shown to the user with
 			' the full exception text, instead of propagating to the menu handler.
@@ -285,7 +287,7 @@ Partial Public Class frmMain
 		reportitem = New ReportText("Totals", 10)
 		totalsgroup.Items.Add(reportitem)
 
-		reportitem = New ReportText(totalqty.ToString(), 270)
+		reportitem = New ReportText(totalqty.ToString(), 250)
 		reportitem.Alignment = HorizontalAlignment.Right
 		totalsgroup.Items.Add(reportitem)
 
