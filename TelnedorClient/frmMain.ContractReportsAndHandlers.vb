@@ -245,7 +245,7 @@ Partial Public Class frmMain
                     Next
                     m_ClientConn.MdiParent = Me
                     m_ClientConn.Show()
-                    m_ClientConn.SaveLayoutAndSettings()
+                    m_ClientConn.LoadLayoutAndSettings()
                 End If
             End If
         End If
