@@ -107,7 +107,7 @@ Partial Public Class frmMain
                 End If
             End If
 
-            Dim frm As New frmOKOrder
+            Using frm As New frmOKOrder
             AddHandler frm.OrderOK, AddressOf OrderOK
             AddHandler frm.OrderFailed, AddressOf OrderFailed
             Dim a As Ralmedex.Telnedor.Account = GetAccountForSAFEX(pOrder.SAFEXCode)
@@ -147,6 +147,7 @@ Partial Public Class frmMain
                 frm.Init(pOrder, 0, 0, 0, a.MarginPercentage)
             End If
             frm.ShowDialog()
+            End Using
         Catch ex As Exception
             m_ErrorList.Add("NewOrderReceived : " & ex.ToString)
         End Try
@@ -405,6 +406,7 @@ Partial Public Class frmMain
         ElseIf Not m_LoginReply.IsDealer Then
             If m_Users.Contains(pass.UserName) Then
                 Dim u As Ralmedex.Telnedor.User = m_Users(pass.UserName)
+                u.Password = pass.Password
                 _CurrentPassword = pass.Password
                 m_Users(pass.UserName) = u
             End If
@@ -412,6 +414,7 @@ Partial Public Class frmMain
         Else
             If m_Dealers.Contains(pass.UserName) Then
                 Dim d As Ralmedex.Telnedor.TelnedorDealer = m_Dealers(pass.UserName)
+                d.Password = pass.Password
                 _CurrentPassword = pass.Password
                 m_Dealers(pass.UserName) = d
             End If
