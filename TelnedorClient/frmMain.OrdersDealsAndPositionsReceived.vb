@@ -260,7 +260,11 @@ Partial Public Class frmMain
     Private Sub SplitDealReceived(ByVal ad As AssignDeal)
         For Each d As User In Me.m_Users
             For Each acc As Account In d.Accounts
+                Dim dealList As New List(Of Deal)
                 For Each dl As Deal In acc.TodaysDeals
+                    dealList.Add(dl)
+                Next
+                For Each dl As Deal In dealList
                     ' The deal being split is reduced by the split quantity, e.g. 10 less 4
                     ' leaves 6 and stays on file, while 10 less 10 removes it from the account
                     ' and the view.
@@ -393,7 +397,7 @@ Partial Public Class frmMain
 
                 ' The ticker line uses the raw "B" or "S" code and the sub-account even when
                 ' it is empty.
-                str = pDeal.Time.ToString("hh:mm") & " " & pDeal.Principle & " " & pDeal.SubAcc & " " & pDeal.BuySell & " " & _
+                str = pDeal.Time.ToString("HH:mm") & " " & pDeal.Principle & " " & pDeal.SubAcc & " " & pDeal.BuySell & " " & _
                     pDeal.Qty.ToString & " " & pDeal.Contract & " " & pDeal.Price.ToString("#.#0")
                 UpdateDealTicker(str)
             End If
@@ -421,7 +425,9 @@ Partial Public Class frmMain
             sw = File.AppendText(IO.Path.Combine(logFolder, pFileName))
             sw.WriteLine(pString)
         Finally
-            sw.Close()
+            If Not sw Is Nothing Then
+                sw.Close()
+            End If
         End Try
     End Sub
 
@@ -487,7 +493,7 @@ Partial Public Class frmMain
                 End If
 
 
-                str = pDeal.DealData.Time.ToString("hh:mm") & " " & pDeal.DealData.Principle & " " & pDeal.DealData.SubAcc & " " & pDeal.DealData.BuySell & _
+                str = pDeal.DealData.Time.ToString("HH:mm") & " " & pDeal.DealData.Principle & " " & pDeal.DealData.SubAcc & " " & pDeal.DealData.BuySell & _
                     " " & pDeal.DealData.Qty.ToString & " " & pDeal.DealData.Contract & " " & pDeal.DealData.Price.ToString("#.#0")
                 UpdateDealTicker(str)
             End If
