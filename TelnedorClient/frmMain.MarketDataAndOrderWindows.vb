@@ -273,6 +273,8 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Image 0 is the connected icon and image 1 the disconnected icon in imlToolbar.
     ''' </summary>
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub SetTCPConnectedState(ByVal connected As Boolean)
 
         Try
@@ -304,7 +306,11 @@ Partial Public Class frmMain
 
                 m_Connected = False
             End If
-            TCP_connection.Icon = System.Drawing.Icon.FromHandle(CType(imlToolbar.Images(index), Bitmap).GetHicon)
+            Dim hTcpIcon As IntPtr = CType(imlToolbar.Images(index), Bitmap).GetHicon
+            Using lTcpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hTcpIcon)
+                TCP_connection.Icon = CType(lTcpIcon.Clone, System.Drawing.Icon)
+            End Using
+            DestroyIcon(hTcpIcon)
         Catch ex As Exception
             m_ErrorList.Add("SetTCPConnectedState : " & ex.ToString)
         End Try
@@ -340,7 +346,11 @@ Partial Public Class frmMain
                 index = 1
                 net_connection.Text = "Not connected to Internet"
             End If
-            net_connection.Icon = System.Drawing.Icon.FromHandle(CType(imlToolbar.Images(index), Bitmap).GetHicon)
+            Dim hNetIcon As IntPtr = CType(imlToolbar.Images(index), Bitmap).GetHicon
+            Using lNetIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hNetIcon)
+                net_connection.Icon = CType(lNetIcon.Clone, System.Drawing.Icon)
+            End Using
+            DestroyIcon(hNetIcon)
         Catch ex As Exception
             m_ErrorList.Add("SetInternetConnectedState : " & ex.ToString)
         End Try
