@@ -211,10 +211,14 @@ Partial Public Class frmMain
 	''' Removes from grs every graph whose contract IsNotValid rejects.
 	''' </summary>
 	Public Function DeleteGraphsNotFutures(ByVal grs As Graphs)
+		Dim toRemove As New List(Of Graph)
 		For Each g As Graph In grs
 			If IsNotValid(g.Contract) Then
-				grs.Remove(g)
+				toRemove.Add(g)
 			End If
+		Next
+		For Each g As Graph In toRemove
+			grs.Remove(g)
 		Next
 	End Function
 
