@@ -699,6 +699,7 @@ Partial Public Class frmMain
     Dim isoStore As IsolatedStorageFile = IsolatedStorageFile.GetStore( _
      IsolatedStorageScope.User Or IsolatedStorageScope.Domain Or _
      IsolatedStorageScope.Assembly Or IsolatedStorageScope.Roaming, Nothing, Nothing)
+    isoStore.Close()
 
     Try
       Try
@@ -708,10 +709,10 @@ Partial Public Class frmMain
         ' args(0) is the executable path; any extra argument requires company, IP and port in
         ' args(1) to args(3), with the user name optional.
         If args.Length > 1 Then
-          _useCommandline = True
           _commandCompany = args(1)
           _commandIP = args(2)
           _commandPort = CInt(args(3))
+          _useCommandline = True
           If args.Length > 4 Then
             _userName = args(4)
           End If

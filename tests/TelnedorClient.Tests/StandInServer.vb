@@ -63,11 +63,10 @@ Public Class StandInServer
         End If
         Dim main As New frmMain
         _programs.Add(main)
-        answers.Add("Login", Sub(f) f.Close())
         answers.Add("Connection Closed", Sub(f) f.Close())
         answers.Add("Connection failed", Sub(f) f.Close())
+        ' The test host's own arguments are no command line of this program, so the start does not connect.
         main.Show()
-        WaitFor(Function() answers.Titles.Contains("Connection Closed") OrElse answers.Titles.Contains("Connection failed"))
         GetType(frmMain).GetField("_useCommandline", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(main, False)
         main.SaveSetting("IP", "127.0.0.1")
         main.SaveSetting("Port", Port)
