@@ -80,9 +80,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub CheckForSoftwareUpgrades(ByVal state As Object)
+        Dim UC As UpgradeCheck = CType(state, UpgradeCheck)
         Try
-            Dim UC As UpgradeCheck
-            UC = CType(state, UpgradeCheck)
             Dim upgradeDir As String = UC.Dir
             Dim upgrades As String = ""
             If CheckMustUpgrade(upgradeDir, upgrades) Then
@@ -103,7 +102,8 @@ Partial Public Class frmMain
         Catch ex As Exception
             upgradeException = ex
 
-            Me.BeginInvoke(New EmptyInvoker(AddressOf ShowUpgradeError))
+            ' A failed check that nobody asked for stays quiet, as a passed one does.
+            If UC.ShowDialog Then Me.BeginInvoke(New EmptyInvoker(AddressOf ShowUpgradeError))
 
         End Try
 
@@ -174,6 +174,7 @@ Partial Public Class frmMain
                             Dim vparts As String() = vpair(1).Split(".")
                             Dim pparts As String() = ppair(1).Split(".")
                             For i1 As Integer = 0 To vparts.Length - 1
+                                If CInt(vparts(i1)) > CInt(pparts(i1)) Then Exit For
                                 If CInt(vparts(i1)) < CInt(pparts(i1)) Then majorminor = True : Exit For
                             Next
 
@@ -207,6 +208,7 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             m_ErrorList.Add("CheckMustUpgrade :" & ex.ToString)
+            Throw
 
         End Try
 
@@ -294,7 +296,7 @@ Partial Public Class frmMain
             Dim str1 As Byte() = p_Software.GetNewVersionsZip(1, client, sendfiles)
             Dim fileloc As String = Application.StartupPath & "\Upgrade.zip"
             Dim f As FileStream
-            If Not File.Exists(fileloc) Then f = File.Create(fileloc) Else f = File.OpenWrite(fileloc)
+            If Not File.Exists(fileloc) Then f = File.Create(fileloc) Else f = New FileStream(fileloc, FileMode.Truncate)
             f.Write(str1, 0, str1.Length)
             f.Close()
             'Unzip file
@@ -327,15 +329,15 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             MessageBox.Show(Me, "The Upgrade process failed! " + ex.ToString, "Restarting Application", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            general.Text = "Upgrade failed!"
 
 
         Finally
-            general.Text = "Upgrade failed!"
 
             btnDisconnect.Enabled = True
             btnConnect.Enabled = True
-            mnuConnect.Enabled = False
-            mnuDisconnect.Enabled = False
+            mnuConnect.Enabled = True
+            mnuDisconnect.Enabled = True
 
         End Try
     End Sub
@@ -391,7 +393,8 @@ Partial Public Class frmMain
             Dim returnValue As String = InputBox(strMsg, strTitle, defaultValue)
 
             If returnValue Is "" Then returnValue = defaultValue
-            Dim quantitity As Integer = Integer.Parse(returnValue)
+            Dim quantitity As Integer
+            If Not Integer.TryParse(returnValue, quantitity) Then Return
 
             If Not quantitity = order.Qty Then
                 EditOrderReceived(order, quantitity)
@@ -524,7 +527,7 @@ Partial Public Class frmMain
 
     Private Sub SaveContracts(ByVal c As Contracts)
         Dim bf As New BinaryFormatter
-        Dim f As New FileStream("c:/contracts.bin", FileMode.CreateNew)
+        Dim f As New FileStream("c:/contracts.bin", FileMode.Create)
         bf.Serialize(f, c)
         f.Close()
     End Sub
@@ -532,14 +535,14 @@ Partial Public Class frmMain
 
     Private Sub SaveDeals(ByVal c As Deals)
         Dim bf As New BinaryFormatter
-        Dim f As New FileStream("c:/deals.bin", FileMode.CreateNew)
+        Dim f As New FileStream("c:/deals.bin", FileMode.Create)
         bf.Serialize(f, c)
         f.Close()
     End Sub
     'Serialiseer posisies vir later intydingsdoeleindes.
     Private Sub SavePositions(ByVal c As Positions)
         Dim bf As New BinaryFormatter
-        Dim f As New FileStream("c:/positions.bin", FileMode.CreateNew)
+        Dim f As New FileStream("c:/positions.bin", FileMode.Create)
         bf.Serialize(f, c)
         f.Close()
     End Sub
@@ -547,7 +550,7 @@ Partial Public Class frmMain
     'Serialiseer Aktiewe Bestellings
     Private Sub SaveActiveOrders(ByVal c As Orders)
         Dim bf As New BinaryFormatter
-        Dim f As New FileStream("c:/orders.bin", FileMode.CreateNew)
+        Dim f As New FileStream("c:/orders.bin", FileMode.Create)
         bf.Serialize(f, c)
         f.Close()
     End Sub

@@ -110,7 +110,7 @@ Public Class SettingsJobTests
         Using server As New StandInServer()
             Dim answers As New TestDialogs.DialogAnswers()
             Dim main As frmMain = TradingJobTests.Logged(server, answers)
-            ' The program reports versions ok after a failed call too, but logs the failure; the check at start comes first.
+            ' A failed check at start is only logged; the check at start comes first.
             Dim failures = Function() CType(StandInServer.Field(main, "m_ErrorList"), ArrayList).Cast(Of String)().Count(Function(e) e.StartsWith("CheckMustUpgrade"))
             Assert.True(StandInServer.WaitFor(Function() failures() > 0 OrElse server.Log.Contains("<- GetVersions")))
             Dim before As Integer = failures()
