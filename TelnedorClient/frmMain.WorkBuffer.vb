@@ -219,6 +219,7 @@ Partial Public Class frmMain
                     Next
                     BufferFactory.SetContractKeys(_ContractKeys)
                 Catch ex As Exception
+                    ClientError("WorkBuffer: " + nr.ToString + " " + y.ToString + vbNewLine + ex.ToString)
                 End Try
 
             Case TelnedorMessage.ContractsCompressedDeltaTelnedorMessageType
@@ -338,7 +339,6 @@ Partial Public Class frmMain
                 Dim objBuffer() As Byte
                 objBuffer = QuickCompression.Decompress(sw.ReadBytes(y))
 
-                quotes.Clear()
                 Dim thisQuotes As New CurrencyFutureQuotes
                 thisQuotes.Decode(objBuffer)
                 quotes = thisQuotes.Quotes
@@ -747,7 +747,7 @@ Partial Public Class frmMain
                 Dim list As ArrayList
                 objBuffer = QuickCompression.Decompress(sw.ReadBytes(y))
                 list = ReadFile(objBuffer)
-                MessageBox.Show(CStr(list.Count))
+                Me.BeginInvoke(New MessageInvoker(AddressOf ShowMessageMust), New Object() {CStr(list.Count)})
 
             Case TelnedorMessage.SiloAuctionFilesTelnedorMessageType
                 Dim objBuffer() As Byte
