@@ -81,6 +81,7 @@ Public Class frmMarginCash
         'If the current account is the one being updated,
         'refresh the screen.
         If acc.SAFEXCode = m_SelectedAccount.SAFEXCode Then
+            m_SelectedAccount = acc
             RefreshEverything(m_SelectedAccount)
         End If
     End Sub
@@ -412,8 +413,12 @@ Public Class frmMarginCash
         ' populates standard type class
         Dim XMLSER As New System.Xml.Serialization.XmlSerializer(GetType(StandardXML.StandardBankReport))
         Dim fs As New FileStream("FAR031.XML", FileMode.Open)
-        Dim dr As StandardXML.StandardBankReport = XMLSER.Deserialize(fs)
-        fs.Close()
+        Dim dr As StandardXML.StandardBankReport = Nothing
+        Try
+            dr = XMLSER.Deserialize(fs)
+        Finally
+            fs.Close()
+        End Try
 
         Dim mcdate As String
 
@@ -462,7 +467,7 @@ Public Class frmMarginCash
                     mci.Premium.ToString
                 WriteToMarginParamsFile(stro)
             Next
-            Dim sngMarginDiff As Double = ((margin / drAccount.Summary.TotalMargin) - margin) * 100
+            Dim sngMarginDiff As Double = ((margin / drAccount.Summary.TotalMargin) - 1) * 100
             Dim sngMarginDiff2dec As Single = sngMarginDiff.ToString("#.#0")
             Dim strMargin As String = drAccount.Principle & "," & margin.ToString & "," & _
                     drAccount.Summary.TotalMargin.ToString & "," & CInt(margin - drAccount.Summary.TotalMargin).ToString & "," & _
@@ -496,11 +501,12 @@ Public Class frmMarginCash
         Dim dr As DialogResult = SaveFileDialog1.ShowDialog(Me)
         If dr = DialogResult.OK Then
 
+            Dim sw As StreamWriter = Nothing
             Try
                 'Load the account
                 Dim acc As Ralmedex.Telnedor.Account = m_SelectedAccount
 
-                Dim sw As StreamWriter = New StreamWriter(SaveFileDialog1.OpenFile)
+                sw = New StreamWriter(SaveFileDialog1.OpenFile)
                 Dim filename As String = SaveFileDialog1.FileName
                 'Write the headers
                 sw.WriteLine("OpenCashBalance," & acc.OpenCashBalance.ToString("#.#0"))
@@ -533,6 +539,10 @@ Public Class frmMarginCash
             Catch ex As Exception
                 MessageBox.Show(Me, "Error in saving account file to disk : " & ex.ToString, "Account file save error", _
     MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Finally
+                If Not sw Is Nothing Then
+                    sw.Close()
+                End If
             End Try
         Else
             Return
