@@ -100,6 +100,7 @@ Public Class frmNewDeals
             Dim strMonth As String
             If Not dr Is Nothing Then
                 dr.BeginEdit()
+                Try
                 dr(0) = pDeal.Contract
                 dr(1) = pDeal.BuySell
                 dr(2) = pDeal.Qty
@@ -127,6 +128,10 @@ Public Class frmNewDeals
                 dr(13) = GetGroupName(pDeal.Contract)
                 dr(14) = pDeal.ReferenceCode
                 dr.EndEdit()
+                Catch
+                    dr.CancelEdit()
+                    Throw
+                End Try
             Else
                 ' Fifteen slots, indexes 0 to 14, fill the columns in the order InitData adds
                 ' them. The DataTable converts each string to its column type, so this order
@@ -261,6 +266,7 @@ Public Class frmNewDeals
 
     Public Sub ClearData()
         data.Rows.Clear()
+        pnlCount.Text = "Total # of deals : " & CalcTotalDeals().ToString()
     End Sub
 
 #End Region
@@ -280,7 +286,7 @@ Public Class frmNewDeals
                 gc.Options = gc.Options Or CType(1, DevExpress.XtraGrid.Columns.ColumnOptions)
                 If gc.Name = "Time" Then
                     gc.FormatType = CType(2, FormatTypeEnum)
-                    gc.FormatString = "hh:mm:ss"
+                    gc.FormatString = "HH:mm:ss"
                 End If
                 If gc.Name = "Date" Then
                     gc.FormatType = CType(2, FormatTypeEnum)
@@ -327,6 +333,7 @@ Public Class frmNewDeals
 
                 data.EndInit()
                 Me.ResumeLayout(True)
+                pnlCount.Text = "Total # of deals : " & CalcTotalDeals().ToString()
 
             Catch ex As Exception
                 RaiseEvent DealFormError(ex.ToString)
@@ -336,6 +343,7 @@ Public Class frmNewDeals
 
     Public Sub DeleteAllDeals()
         data.Rows.Clear()
+        pnlCount.Text = "Total # of deals : " & CalcTotalDeals().ToString()
     End Sub
 
 #End Region
@@ -552,20 +560,31 @@ Public Class frmNewDeals
     Private Sub mnuAddAllDealsGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAddAllDealsGroup.Click
         Dim bIsGroupRow As Boolean = Me.GridView1.IsGroupRow(m_Row)
         If bIsGroupRow Then
-            Dim rows As Integer = Me.GridView1.GetChildRowCount(m_Row)
             Dim map As New SortedList
-            For i As Integer = 0 To (rows - 1)
-                Dim childRow As Integer = Me.GridView1.GetChildRowHandle(m_Row, i)
+            AddGroupPrinciples(m_Row, map)
+            For Each s As String In map.Values()
+                RaiseEvent AddDeals(s)
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A child that is itself a group row holds no data row, so its own children are collected.
+    ''' </summary>
+    Private Sub AddGroupPrinciples(ByVal groupRow As Integer, ByVal map As SortedList)
+        Dim rows As Integer = Me.GridView1.GetChildRowCount(groupRow)
+        For i As Integer = 0 To (rows - 1)
+            Dim childRow As Integer = Me.GridView1.GetChildRowHandle(groupRow, i)
+            If Me.GridView1.IsGroupRow(childRow) Then
+                AddGroupPrinciples(childRow, map)
+            Else
                 Dim dr As DataRow = Me.GridView1.GetDataRow(childRow)
                 Dim principle As String = dr("Principle")
                 If Not map.ContainsKey(principle) Then
                     map.Add(principle, principle)
                 End If
-            Next
-            For Each s As String In map.Values()
-                RaiseEvent AddDeals(s)
-            Next
-        End If
+            End If
+        Next
     End Sub
 
     ''' <summary>
