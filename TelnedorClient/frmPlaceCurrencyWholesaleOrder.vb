@@ -118,7 +118,7 @@ Public Class frmPlaceCurrencyWholesaleOrder
                 i = cbSAFEXCode.FindString(pDefaultAccount)
                 If i <> -1 Then
                     cbSAFEXCode.SelectedIndex = i
-                    Me.m_SelectedAccount = GetAccount(pDefaultAccount)
+                    Me.m_SelectedAccount = GetAccount(cbSAFEXCode.Text)
                     m_MaxOrderQty = GetMaxOrderQty(m_SelectedAccount)
                 End If
             End If
