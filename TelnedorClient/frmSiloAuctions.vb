@@ -266,7 +266,7 @@ Public Class frmSiloAuctions
         Dim maxvis As Integer = 0
         For Each c As GridColumn In Me.GridView1.Columns
             If c.GroupIndex <> -1 Then
-                groupedcolumns.Add(c.Name)
+                groupedcolumns.Add(c.FieldName)
             End If
             If c.VisibleIndex > maxvis Then maxvis = c.VisibleIndex
         Next
