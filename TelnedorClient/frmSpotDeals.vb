@@ -186,11 +186,11 @@ Public Class frmSpotDeals
 
         SyncLock Me
             Try
-                Dim keys(1) As Object
-                keys(0) = pContract
-                keys(1) = pPrinciple
-                Dim row As DataRow = data.Rows.Find(keys)
-                row.Delete()
+                For Each row As DataRow In data.Select()
+                    If row("SpotContractName").ToString() = pContract AndAlso row("Principal").ToString() = pPrinciple Then
+                        row.Delete()
+                    End If
+                Next
             Catch ex As Exception
                 RaiseEvent FormError(ex.ToString)
             End Try
@@ -289,7 +289,7 @@ Public Class frmSpotDeals
         Dim startIndex As Integer = 0
         For Each col In GridView1.Columns
             If col.GroupIndex <> -1 Then
-                groupedColumns.Add(col.Name)
+                groupedColumns.Add(col.FieldName)
             End If
             ' startIndex ends as the highest visible index. For example, with columns visible at 0
             ' to 5, two formerly grouped columns get 6 and 7, in column-collection order.
