@@ -245,10 +245,12 @@ Public Class Chart
         While _RunDepthQueue
             While _DepthQueue.Count > 0
                 dp = _DepthQueue.Dequeue
-                If _LastDepth Is Nothing Then
+                If _LastDepth Is Nothing OrElse _LastDepth.Contract <> dp.Contract Then
                     V = 1
                 ElseIf dp.Volume > _LastDepth.Volume Then
                     V = dp.Volume - _LastDepth.Volume
+                Else
+                    V = 0
                 End If
                 _LastDepth = dp
                 ' With no interval chosen the thread ends here for good; only another
@@ -733,6 +735,7 @@ Public Class Chart
 
                     tempSymbol = StockChartX1.Symbol
                     tempenum = 501
+                    _CurrentSeriesType = tempenum
 
                     ' To display a Candlestick - we make all 4 price fields visible
                     ' and make the Close Only line series invisible.
@@ -758,6 +761,7 @@ Public Class Chart
 
                     tempSymbol = StockChartX1.Symbol
                     tempenum = 506
+                    _CurrentSeriesType = tempenum
                     StockChartX1.SeriesType(StockChartX1.Symbol & ".high") = tempenum
                     StockChartX1.SeriesType(StockChartX1.Symbol & ".low") = tempenum
                     StockChartX1.SeriesType(StockChartX1.Symbol & ".close") = tempenum
@@ -1198,8 +1202,11 @@ Public Class Chart
         bf.Binder = New ChartSettingsBinder
         Dim ht As Hashtable
         Dim fs As New FileStream(fname, FileMode.Open)
-        ht = bf.Deserialize(fs)
-        fs.Close()
+        Try
+            ht = bf.Deserialize(fs)
+        Finally
+            fs.Close()
+        End Try
         StockChartX1.LoadGeneralTemplate(ht("GeneralTemplate"))
         StockChartX1.LoadObjectTemplate(ht("ObjectTemplate"))
         StockChartX1.Update()
@@ -1358,9 +1365,9 @@ Public Class Chart
                     lookbackcount = 1
                 End If
                 If inputtype = 0 Then
-                    test(i) = StockChartX1.GetValue(StockChartX1.Symbol & "." & input, i) - (coff * (sum / lookbackcount))
+                    test(i) = StockChartX1.GetValue(StockChartX1.Symbol & "." & input, i + 1) - (coff * (sum / lookbackcount))
                 Else
-                    test(i) = StockChartX1.GetValue(StockChartX1.Symbol & "." & input, i) + (coff * (sum / lookbackcount))
+                    test(i) = StockChartX1.GetValue(StockChartX1.Symbol & "." & input, i + 1) + (coff * (sum / lookbackcount))
                 End If
                 val = 0
                 If inputtype = 0 Then
