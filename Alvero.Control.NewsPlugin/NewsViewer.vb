@@ -42,7 +42,7 @@ Public Class NewsViewer
             End If
 
         Catch ex As Exception
-
+            System.Diagnostics.Trace.WriteLine(ex.ToString())
         End Try
 
         SortList("DESC", 2)
@@ -97,8 +97,9 @@ Public Class NewsViewer
     End Sub
 
     Private Sub ShowBody(ByVal news As NewsData.ObjectModel.News)
-        If (System.IO.File.Exists("news.html")) Then System.IO.File.Delete("news.html")
-        Dim htmlFile As StreamWriter = System.IO.File.CreateText("news.html")
+        Dim htmlPath As String = System.IO.Path.Combine(Application.StartupPath, "news.html")
+        If (System.IO.File.Exists(htmlPath)) Then System.IO.File.Delete(htmlPath)
+        Dim htmlFile As StreamWriter = System.IO.File.CreateText(htmlPath)
 
         htmlFile.Write("<b>" & HtmlText(news.Headline) & "</b><br><br>&nbsp;")
         htmlFile.Write(news.Body)
