@@ -203,10 +203,13 @@
         Else
             ' When the order does not add to the position, the probe goes into the real
             ' active-order list for the duration of one calculation. It is added with Seq 0 and
-            ' removed again by that Seq, so nothing may run between these three lines.
+            ' removed again by that Seq, so nothing may run between adding and removing it.
             TodaysActiveOrders.Add(ord)
-            newtotalwithorders = CalcProfitLossAndMargin(True, False, pContracts)
-            TodaysActiveOrders.Remove(ord.Seq)
+            Try
+                newtotalwithorders = CalcProfitLossAndMargin(True, False, pContracts)
+            Finally
+                TodaysActiveOrders.Remove(ord.Seq)
+            End Try
         End If
 
         Dim newmarginwithorders As Integer = _CurrentMargin
@@ -347,9 +350,12 @@
             _TempOrders.Clear()
         Else
             TodaysActiveOrders.Add(ord)
-            newtotalwithorders = CalcProfitLossAndMargin(True, False, pContracts)
-            currentmarginwithorders = _CurrentMargin
-            TodaysActiveOrders.Remove(ord.Seq)
+            Try
+                newtotalwithorders = CalcProfitLossAndMargin(True, False, pContracts)
+                currentmarginwithorders = _CurrentMargin
+            Finally
+                TodaysActiveOrders.Remove(ord.Seq)
+            End Try
         End If
 
         Dim currentcashwithoutorders As Double = OpenCashBalance + OpenMarginBalance
@@ -1526,6 +1532,9 @@
                             If .CurrentPrice = 0 Then
                                 .CurrentPrice = .OpenPrice
                             End If
+                            If Not .ClosePos = 0 Then
+                                newmarginpositions.Add(mpos)
+                            End If
                         End With
                     End If
 
@@ -1567,7 +1576,7 @@
                             If Not fut Is Nothing Then
                                 .SecondUnderlying = fut
                             End If
-                            If .SecondUnderlying.Depth IsNot Nothing Then
+                            If .SecondUnderlying IsNot Nothing AndAlso .SecondUnderlying.Depth IsNot Nothing Then
                                 .CurrentPrice = CDbl(.SecondUnderlying.Depth.Last.ToString("#.#0"))
                             Else
                                 .CurrentPrice = .OpenPrice
