@@ -39,7 +39,7 @@ Public Class ContractBase
             End If
 
             If _Underlying.Depth Is Nothing Then
-                Return CSng((_Underlying.StrikeInterval / 100).ToString("#.##"))
+                Return CSng((_Underlying.StrikeInterval / 100).ToString("0.##"))
             End If
 
 
@@ -1424,8 +1424,8 @@ Public Class ContractBase
 
         Vol = pVol / 100
 
-        ' At or past settlement the call value is its intrinsic value.
-        If DeltaT <= 0 Then
+        ' At or past settlement, or with zero volatility, the call value is its intrinsic value.
+        If DeltaT <= 0 Or Vol = 0 Then
             BS = System.Math.Max(FuturePrice - ExercisePrice, 0)
         Else
             Dim LogFutureExercise, VolSq, Betta, Demi As Double
@@ -1590,6 +1590,7 @@ Public Class ContractBase
         SigmaGuess = pGuess
 
         FNew = BLK(pPutCall, pCurrentPrice, pExercisePrice, 10, pMaturityDate, pCalcDate) - pOptionPrice
+        SigmaU = 10
 
         For I = 1 To Imax
 
