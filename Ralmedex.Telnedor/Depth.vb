@@ -227,7 +227,7 @@
 	End Property
 
 	Public Function CompareTo(ByVal obj As Object) As Integer Implements IComparable.CompareTo
-		Dim TelnedorCT As Depth = CType(obj, Depth)
+		Dim TelnedorCT As DepthFix = CType(obj, DepthFix)
 		Return Contract.CompareTo(TelnedorCT.Contract)
 	End Function
 
@@ -507,7 +507,7 @@ End Class
         ' reader stays aligned with the record layout.
         For index = 0 To 8
             Dim i As Int32 = br.ReadInt32
-            Dim qty As Int16 = CType(i, Int16)
+            Dim qty As Int32 = i
 
             If qty > 0 Then
                 Me.BidQtys.Add(qty)
@@ -530,7 +530,7 @@ End Class
         x = 0
         For index = 0 To 8
             Dim i As Int32 = br.ReadInt32
-            Dim qty As Int16 = CType(i, Int16)
+            Dim qty As Int32 = i
 
             If qty > 0 Then
                 Me.OfferQtys.Add(qty)
@@ -838,7 +838,7 @@ End Class
 	End Property
 
 	Public Function CompareTo(ByVal obj As Object) As Integer Implements IComparable.CompareTo
-		Dim TelnedorCT As Depth = CType(obj, Depth)
+		Dim TelnedorCT As DepthNew = CType(obj, DepthNew)
 		Return Contract.CompareTo(TelnedorCT.Contract)
 	End Function
 
