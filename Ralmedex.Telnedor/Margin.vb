@@ -18,9 +18,9 @@ Public Class Margin
         TTM = diff.Days / 365
         Dim volatility As Double
         volatility = pVol / 100
-        ' At or past maturity only intrinsic value is used. This also avoids dividing by a zero
-        ' square root below.
-        If TTM <= 0 Then
+        ' At or past maturity, or with no volatility, only intrinsic value is used. This also
+        ' avoids dividing by zero below.
+        If TTM <= 0 Or volatility = 0 Then
             BLM = Math.Max(currentPrice - exercisePrice, 0)
         Else
             logCPrice = ((Math.Log(currentPrice / exercisePrice)) + (0.5) * (Math.Pow(volatility, 2)) * (TTM)) / (volatility * Math.Sqrt(TTM))
@@ -93,18 +93,19 @@ Public Class Margin
         ' The price at 10 percent vol seeds the previous-value slot for the first secant step.
         valueOfOption = BLKM(pPutCall, pCurrentPrice, pExercisePrice, 10, pMaturityDate, pCalcDate) - _
           pOptionPrice
+        temp = 10
 
         For loopCounter = 1 To CMAX_ITERATIONS
             estimate = BLKM(pPutCall, pCurrentPrice, pExercisePrice, lastGuess, pMaturityDate, pCalcDate) _
               - pOptionPrice
             ' This is a secant step between the last two guesses. temp holds the older guess and
-            ' is zero on the first pass.
+            ' is 10 on the first pass.
             nextGuess = lastGuess - estimate * (temp - lastGuess) / (valueOfOption - estimate)
             ' The change is relative to the new guess, so the search stops once it is within 0.001
             ' percent.
             change = (Math.Abs((nextGuess - lastGuess) / nextGuess))
             If change <= CACCURACY Then
-                Return lastGuess * 100
+                Return lastGuess
             End If
 
             ' The current values become the previous ones for the next step.
