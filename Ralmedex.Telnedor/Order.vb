@@ -366,14 +366,14 @@ End Class
 <Serializable()> Public Class Orders : Inherits ReaderWriterList
 
     ''' <summary>
-    ''' If the base Add throws, the exception is discarded and Nothing is returned instead of the
-    ''' order.
+    ''' If the base Add throws, the exception is passed on to the caller and no order is returned.
     ''' </summary>
     Public Function Add(ByVal value As Order) As Order
         Try
             MyBase.Add(value)
             Return value
         Catch ex As Exception
+            Throw
         End Try
     End Function
 
