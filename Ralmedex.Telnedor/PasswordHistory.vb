@@ -55,7 +55,7 @@ Public Class PasswordHistories
             For i = 0 To Me.Count - 1
                 pwhtemp = CType(Me.Item(i), PasswordHistory)
                 If pwhtemp.UserName = username Then
-                    If pwhtemp.PasswordID > temp Then pwh = pwhtemp
+                    If pwhtemp.PasswordID > temp Then pwh = pwhtemp : temp = pwhtemp.PasswordID
                 End If
             Next
             Return pwh
@@ -75,7 +75,7 @@ Public Class PasswordHistories
             For i = 0 To Me.Count - 1
                 pass = CType(Me.Item(i), PasswordHistory)
                 If pass.UserName = username Then
-                    If pass.PasswordID > temp Then lastPassword = pass.Password
+                    If pass.PasswordID > temp Then lastPassword = pass.Password : temp = pass.PasswordID
                 End If
             Next
             Return lastPassword
