@@ -55,7 +55,10 @@ Public Class Passwords
             For i = 0 To Me.Count - 1
                 pass = CType(Me.Item(i), Password)
                 If pass.UserName = username Then
-                    If pass.PasswordID > temp Then lastPassword = pass.Password
+                    If pass.PasswordID > temp Then
+                        lastPassword = pass.Password
+                        temp = pass.PasswordID
+                    End If
                 End If
             Next
             Return lastPassword
