@@ -88,7 +88,7 @@
     End Property
 
     Public Function CompareTo(ByVal obj As Object) As Integer Implements IComparable.CompareTo
-        Dim TelnedorPO As PlaceOrder = CType(obj, PlaceOrder)
+        Dim TelnedorPO As SSFOrder = CType(obj, SSFOrder)
         Return ReferenceCode.CompareTo(TelnedorPO.ReferenceCode)
     End Function
 End Class
