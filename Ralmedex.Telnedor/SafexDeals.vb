@@ -4,7 +4,7 @@ Imports Bamboo.Prevalence.Collections
 ''' <summary>
 ''' Flat copy of a deal's fields, plus Date holding only the day part of Time.
 ''' </summary>
-Public Class SafexDeal
+<Serializable()> Public Class SafexDeal
 	Private _Contract As String
 	Private _Seq As Long
 	Private _Qty As Integer
