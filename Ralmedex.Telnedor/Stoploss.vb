@@ -131,7 +131,7 @@ Imports Bamboo.Prevalence.Collections
             If _Qty = Nothing Then Return "Quantity can not be zero!"
             If IsStringEmpty(_BuySell) Then Return "Buy/Sell can not be empty!"
             If IsStringEmpty(_SAFEXCode) Then Return "You must select an account!"
-            If IsStringEmpty(CStr(_BidType)) Then Return "You must select a bid type!"
+            If _BidType = Nothing OrElse IsStringEmpty(CStr(_BidType)) Then Return "You must select a bid type!"
             If IsStringEmpty(Contract) Then Return "You must select a contract!"
             Return ""
         End Get
