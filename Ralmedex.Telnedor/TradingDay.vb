@@ -368,7 +368,14 @@ Public Class TradingDay
             Case 2010
                 Return New Date(2010, 4, 2)
             Case Else
-                Return New Date(year, 4, 1)
+                ' Easter Sunday by the Gregorian computus; Good Friday is two days before.
+                Dim a As Integer = year Mod 19
+                Dim b As Integer = year \ 100
+                Dim c As Integer = year Mod 100
+                Dim h As Integer = (19 * a + b - (b \ 4) - ((b - ((b + 8) \ 25) + 1) \ 3) + 15) Mod 30
+                Dim l As Integer = (32 + 2 * (b Mod 4) + 2 * (c \ 4) - h - (c Mod 4)) Mod 7
+                Dim n As Integer = h + l - 7 * ((a + 11 * h + 22 * l) \ 451) + 114
+                Return New Date(year, n \ 31, (n Mod 31) + 1).AddDays(-2)
         End Select
 
     End Function
