@@ -39,6 +39,7 @@ Public Class DataSync
         filedate = filename.Substring(0, 2)
         day = filename.Substring(2, 2)
         fs = New FileStream(fname, FileMode.Open)
+        Try
         sr = New StreamReader(fs)
         oGroupList = New GroupList
 
@@ -128,7 +129,9 @@ Public Class DataSync
                 End If
             End If
         Loop
-        fs.Close()
+        Finally
+            fs.Close()
+        End Try
         Return oGroupList
     End Function
 
