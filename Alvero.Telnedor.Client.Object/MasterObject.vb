@@ -100,12 +100,25 @@ Public Class TradeDataList
 
         BuildBars = New BarList
 
-        For Each oTradeData In Me
-            Dim oBars = oTradeData.Trades.BuildBars(Interval, starttime, endtime)
-            For Each oBar In oBars
+        If Interval = -100 Then
+            ' Weekly bars span several days, so all trades are barred together in date order.
+            Dim oDays As New ArrayList(Me)
+            oDays.Sort(New TradeDataDateComparer)
+            Dim oAll As New TradeList
+            For Each oTradeData In oDays
+                oAll.AddRange(oTradeData.Trades)
+            Next
+            For Each oBar In oAll.BuildBars(Interval, starttime, endtime)
                 BuildBars.Add(oBar)
             Next
-        Next
+        Else
+            For Each oTradeData In Me
+                Dim oBars = oTradeData.Trades.BuildBars(Interval, starttime, endtime)
+                For Each oBar In oBars
+                    BuildBars.Add(oBar)
+                Next
+            Next
+        End If
         ' ArrayList.Sort is not stable, so bars with equal times end up in no fixed order.
         BuildBars.Sort(New BarTimeComparer)
     End Function
