@@ -15,9 +15,15 @@ Imports Alvero.Broadcast
         End Set
     End Property
 
+    Public Sub New()
+        MyBase.New()
+        MyBase.MessageNumber = Me.MessageNumber
+    End Sub
+
     Public Shadows Function Serialize() As Byte() Implements Alvero.Broadcast.IBroadcast.Serialize
         ' Copies 204 into the base field that the header writes. A call through a News or
-        ' ISocketMessage reference skips this step and writes the base value instead.
+        ' ISocketMessage reference skips this step and writes the base value, which the
+        ' constructor also sets to 204.
         MyBase.MessageNumber = Me.MessageNumber
         Return MyBase.Serialize()
     End Function
