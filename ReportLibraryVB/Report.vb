@@ -95,6 +95,7 @@ Public Class Report
         p.ShowInTaskbar = False
         p.WindowState = FormWindowState.Maximized
         Preview(p)
+        p.Dispose()
     End Sub
     Public Sub Preview(ByVal dialog As PrintPreviewDialog)
         dialog.Document = mDocument
@@ -142,7 +143,8 @@ Public Class Report
         Dim ri As IReportItem
         Dim leftPosWidth As Integer = ev.MarginBounds.Width - rightWidth
         Dim g As New ReportGroup(0, Width, 40)
-        g.BorderPen = New Pen(Brushes.Black, 2)
+        Dim borderPen As New Pen(Brushes.Black, 2)
+        g.BorderPen = borderPen
         ' Stacks the spacer and both rows vertically.
         g.FixedTop = False
         ' Group 1 : Title + Page #
@@ -150,7 +152,8 @@ Public Class Report
         g.Items.Add(g2)
         g2 = New ReportGroup
         Dim rt As ReportText = New ReportText(Me.Title, 5)
-        rt.Font = New Font(Me.DefaultFont.FontFamily, Me.DefaultFont.Size, FontStyle.Bold)
+        Dim titleFont As New Font(Me.DefaultFont.FontFamily, Me.DefaultFont.Size, FontStyle.Bold)
+        rt.Font = titleFont
         g2.Items.Add(rt)
         g2.Items.Add(New ReportText("Page :", leftPosWidth))
         rt = New ReportText(mPage.ToString, leftPosWidth, rightWidth)
@@ -177,6 +180,8 @@ Public Class Report
         For Each ri In headerItems
             y += ri.Print(ev, ev.MarginBounds.Left, y, DefaultFont)
         Next
+        borderPen.Dispose()
+        titleFont.Dispose()
     End Sub
     ''' <summary>
     ''' For example, an 850 wide page with 55 margins gives 740.
