@@ -65,8 +65,7 @@ Public Class ReportText
         Dim rect As RectangleF
         ' Taken after auto-sizing, so the returned advance includes the computed height.
         Dim curHeight As Single = Heigth
-        ' Holds the width before measuring; the measured width only sizes the background and
-        ' border.
+        ' Holds the width before measuring, so the caller's width can be restored at the end.
         Dim curWidth As Single = Width
         If curWidth = 0 Then
             Me.Width = ev.Graphics.MeasureString(Me.Text, font).Width + Me.Margin.Left + Me.Margin.Right
@@ -76,10 +75,10 @@ Public Class ReportText
 
         ' On affiche le texte uniquement si tout est dans la page
         ' permet d'afficher uniquement entiere une cellule d'un tableau.
-        rect = New RectangleF(Left + x + Margin.Left, y + Margin.Top, curWidth - Margin.Right, Heigth - Margin.Bottom)
+        rect = New RectangleF(Left + x + Margin.Left, y + Margin.Top, Width - Margin.Right, Heigth - Margin.Bottom)
         If rect.Right <= ev.MarginBounds.Right Then
 
-            Dim sf As New StringFormat
+            Using sf As New StringFormat
 
             ' Left needs no change, since a new StringFormat already aligns near.
             If Alignment = HorizontalAlignment.Center Then
@@ -92,6 +91,7 @@ Public Class ReportText
             ev.Graphics.DrawString(Me.Text, font, Me.ForeColor, _
                 rect, _
                 sf)
+            End Using
         End If
         If autoHeigth Then
             Heigth = 0
