@@ -22,13 +22,14 @@ Public Class BaseForm
 
             If _Settings Is Nothing Then LoadSettings()
 
-            _Settings.SaveSetting("Left", Left)
-            _Settings.SaveSetting("Top", Top)
+            Dim b As System.Drawing.Rectangle = If(WindowState = FormWindowState.Minimized, RestoreBounds, Bounds)
+            _Settings.SaveSetting("Left", b.Left)
+            _Settings.SaveSetting("Top", b.Top)
 
-            _Settings.SaveSetting("Height", Height)
-            _Settings.SaveSetting("Width", Width)
+            _Settings.SaveSetting("Height", b.Height)
+            _Settings.SaveSetting("Width", b.Width)
 
-            _Settings.SaveSetting("WindowState", WindowState)
+            _Settings.SaveSetting("WindowState", If(WindowState = FormWindowState.Minimized, FormWindowState.Normal, WindowState))
             _Settings.Save()
         Catch ex As Exception
 
