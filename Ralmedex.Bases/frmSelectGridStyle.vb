@@ -16,7 +16,7 @@ Public Class frmSelectGridStyle
 		InitializeComponent()
 		If Not styles Is Nothing Then
 			lbFormats.Items.AddRange(styles)
-			lbFormats.SelectedIndex = 1
+			If styles.Length > 0 Then lbFormats.SelectedIndex = 0
 		End If
 		'Add any initialization after the InitializeComponent() call
 
