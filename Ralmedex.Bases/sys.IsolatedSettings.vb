@@ -45,7 +45,7 @@ Public Class IsolatedSettings
         Dim store As IsolatedStorageFile = GetStore()
         For Each s As String In ht.Keys
             Dim b() As Byte = ht(s)
-            Dim isfs As Stream
+            Dim isfs As Stream = Nothing
 
             Try
                 isfs = New IsolatedStorageFileStream(s, FileMode.Create, store)
@@ -53,7 +53,7 @@ Public Class IsolatedSettings
             Catch ex As Exception
                 Throw New Exception("User settings could not be saved to isolated storage", ex)
             Finally
-                isfs.Close()
+                If isfs IsNot Nothing Then isfs.Close()
             End Try
         Next
     End Sub
