@@ -27,8 +27,8 @@ Public Class TCPListViewSort
 
             ElseIf SortColumn = 1 Then
                 ' The cell text is parsed as a date using the current culture.
-                value1 = CType(CType(lViewItem1.SubItems(SortColumn).Text, Date), IComparable)
-                value2 = CType(CType(lViewItem2.SubItems(SortColumn).Text, Date), IComparable)
+                value1 = ToDateKey(lViewItem1)
+                value2 = ToDateKey(lViewItem2)
 
             ElseIf SortColumn = 2 Then
                 value1 = lViewItem1.SubItems(SortColumn).Text
@@ -37,25 +37,51 @@ Public Class TCPListViewSort
             Else
                 ' Every column after the third is parsed as Double, so an empty cell counts as
                 ' unreadable.
-                value1 = CType(CType(lViewItem1.SubItems(SortColumn).Text, Double), IComparable)
-                value2 = CType(CType(lViewItem2.SubItems(SortColumn).Text, Double), IComparable)
+                value1 = ToDoubleKey(lViewItem1)
+                value2 = ToDoubleKey(lViewItem2)
             End If
 
             ' Any order other than "asc", in any letter case, sorts descending. A Nothing order
             ' throws and is caught below.
             If SortOrder.ToUpper = "ASC" Then
-                lResult = value1.CompareTo(value2)
+                lResult = CompareKeys(value1, value2)
             Else
-                lResult = value2.CompareTo(value1)
+                lResult = CompareKeys(value2, value1)
             End If
 
         Catch ex As Exception
-            ' Unreadable dates or numbers, a missing subitem, or input that is not a ListViewItem
-            ' all end here, so those rows compare as equal.
+            ' A missing subitem in a text column, or input that is not a ListViewItem
+            ' ends here, so those rows compare as equal.
             lResult = 0
 
         End Try
         Return lResult
+    End Function
+
+    ' Unreadable or missing dates and numbers give Nothing, which sorts before any readable value.
+    Private Function ToDateKey(ByVal pItem As ListViewItem) As IComparable
+        Try
+            Return CType(CType(pItem.SubItems(SortColumn).Text, Date), IComparable)
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
+
+    Private Function ToDoubleKey(ByVal pItem As ListViewItem) As IComparable
+        Try
+            Return CType(CType(pItem.SubItems(SortColumn).Text, Double), IComparable)
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
+
+    Private Function CompareKeys(ByVal pA As IComparable, ByVal pB As IComparable) As Integer
+        If pA Is Nothing Then
+            If pB Is Nothing Then Return 0
+            Return -1
+        End If
+        If pB Is Nothing Then Return 1
+        Return pA.CompareTo(pB)
     End Function
 
     Public Sub New(ByVal pSortOrder As String, ByVal pSortColumn As Integer)
