@@ -42,6 +42,8 @@ Public Class frmAccount
             ' AddEditAccountDone so the caller can tell adding from editing.
             If tbSAFEX.Text = "" Then
                 m_Add = True
+            Else
+                m_Add = False
             End If
             tbCash.Text = .LatestBalance.CashBalance
             tbComms.Text = .CommsPoints
