@@ -118,7 +118,8 @@ Public Class frmTCPConnections
 
     Private connid As Integer
     Private Sub mnuDisconnectUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDisconnectUser.Click
-        RaiseEvent DisconnectUser(m_IsUser, connid)
+        If lv.SelectedItems.Count = 0 Then Exit Sub
+        RaiseEvent DisconnectUser(m_IsUser, CInt(lv.SelectedItems(0).Tag))
     End Sub
 
     Private Sub mnuDisconnectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDisconnectAll.Click
@@ -131,8 +132,8 @@ Public Class frmTCPConnections
 
     Private Sub lv_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lv.SelectedIndexChanged
         If lv.SelectedItems.Count > 0 Then
-            ' connid keeps the last selected id when the selection is cleared, and the disconnect
-            ' menu sends that id.
+            ' connid keeps the last selected id when the selection is cleared; the disconnect
+            ' menu reads the current selection instead.
             connid = CInt(lv.SelectedItems(0).Tag)
         End If
 
