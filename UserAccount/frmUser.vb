@@ -224,6 +224,7 @@ Public Class frmUser
             ' Modal; the AddEditAccountDone handler updates this form's lists before ShowDialog
             ' returns.
             frm.ShowDialog()
+            frm.Dispose()
         End If
     End Sub
 
@@ -303,6 +304,7 @@ Public Class frmUser
             If myresult = DialogResult.Yes Then
                 '  go delete the account
                 m_User.Accounts.Remove(m_SelectedAccount.SAFEXCode)
+                m_SelectedAccount = Nothing
                 LoadAccounts(m_User.Accounts)
             End If
         End If
@@ -326,6 +328,7 @@ Public Class frmUser
             If myresult = DialogResult.Yes Then
                 '  go delete the account
                 CFDAccounts.Remove(m_SelectedCFDAccount.AccountNumber)
+                m_SelectedCFDAccount = Nothing
                 LoadCFDAccounts(CFDAccounts)
             End If
         End If
