@@ -498,8 +498,8 @@ Public Class MarginCalculator
         'pVol is a percentage. Make it per unit.
         Dim blkStdDev As Double = pVol / 100
 
-        ' At or after maturity only intrinsic value is left, e.g. F 105 and K 100 give 5.
-        If blkT <= 0 Then
+        ' At or after maturity, or with no volatility, only intrinsic value is left, e.g. F 105 and K 100 give 5.
+        If blkT <= 0 Or blkStdDev = 0 Then
             blkPrice = Math.Max(blkFU - blkEX, 0)
         Else
             'Calculate d1 and d2
@@ -633,7 +633,7 @@ Public Class MarginCalculator
         Dim IV_D As Double
         Dim IV_Diff As Double
         Dim IV_Iteration As Integer
-        Dim IV_PrevVol As Double
+        Dim IV_PrevVol As Double = 10
         Dim IV_Vol As Double = pGuess
         IV_ProbeOlsVol = BLK(pPutCall, pCurrentPrice, pExercisePrice, 10, pMaturityDate, pCalcDate) - pOptionPrice
         For IV_Iteration = 1 To IV_Maximum_Iterations

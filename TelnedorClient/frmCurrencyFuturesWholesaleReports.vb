@@ -171,9 +171,8 @@ Public Class frmCurrencyFuturesWholesaleReports
 				' Set format string.
 				If column.Name = "Time" Then
 					column.FormatType() = Columns.FormatTypeEnum.DateTime
-					' "hh" is the 12-hour clock with no AM/PM marker, so 14:05:09 shows as
-					' 02:05:09.
-					column.FormatString() = "hh:mm:ss"
+					' "HH" is the 24-hour clock, so 14:05:09 shows as 14:05:09.
+					column.FormatString() = "HH:mm:ss"
 				End If
 
 				If column.Name = "Order Price" Or column.Name = "Price" Then
@@ -350,7 +349,7 @@ Public Class frmCurrencyFuturesWholesaleReports
         ' highest visible index of 5 and two grouped columns, they land at 6 and 7.
         For Each column In GridView1.Columns
             If column.GroupIndex <> -1 Then
-                columnsToMove.Add(column.Name)
+                columnsToMove.Add(column.FieldName)
             End If
 
             ' Find the maximum index for visibe index in the grid.

@@ -141,7 +141,7 @@ Public Class frmUnmatchedDeals
                 col.Options = col.Options Or DevExpress.XtraGrid.Columns.ColumnOptions.CanGrouped
                 If col.Name = "Time" Then
                     col.FormatType = DevExpress.XtraGrid.Columns.FormatTypeEnum.DateTime
-                    col.FormatString = "hh:mm:ss"
+                    col.FormatString = "HH:mm:ss"
                 End If
             Next
         Catch ex As Exception
