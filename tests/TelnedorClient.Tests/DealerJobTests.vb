@@ -200,4 +200,16 @@ Public Class DealerJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ACsvBankFileKeepsTheBalancesBelowAHeaderRow()
+        Dim file As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllLines(file, {"Account,Margin,Cash", "BOB01,120000,50000", "ANN01,80000,25000"})
+        Try
+            Dim read As Ralmedex.Telnedor.Balances = New ReadAccountBalances().ReadCSV(file)
+            Assert.Equal({"BOB01", "ANN01"}, read.Cast(Of Ralmedex.Telnedor.Balance)().Select(Function(b) b.SAFEXCode))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class

@@ -149,4 +149,60 @@ Public Class GraphsTests
         Assert.Equal(CShort(15), first.Interval)
     End Sub
 
+    <Fact>
+    Public Sub AGraphSelectionBufferDecodesToTheBarsItWasMadeFrom()
+        Dim keys As New Hashtable
+        keys("MAR26 ALSI") = 1
+        keys(1) = "MAR26 ALSI"
+        TelnedorClient.BufferFactory.SetContractKeys(keys)
+        TelnedorClient.BufferFactory.SetDecimalPlaces(2)
+        Dim bars As New Graphs
+        bars.Add(Bar(5, 100.25F, 101.5F, 99.75F, 101.0F, 7))
+        bars.Add(Bar(10, 101.0F, 102.0F, 100.5F, 100.75F, 3))
+
+        Dim buffer As Byte() = TelnedorClient.BufferFactory.GetGraphRequestBuffer(bars)
+        ' The tag byte and the length come before the payload.
+        Dim decoded As Graphs = CType(TelnedorClient.BufferFactory.GetObject(buffer.Skip(5).ToArray(), buffer(0)), Graphs)
+
+        Assert.Equal({"MAR26 ALSI 5 09:05 100.25 101.5 99.75 101 7", "MAR26 ALSI 5 09:10 101 102 100.5 100.75 3"},
+            decoded.Cast(Of Graph)().Select(Function(g) String.Join(" ", g.Contract, g.Interval, g.GraphDate.ToString("HH:mm"), g.Open, g.High, g.Low, g.Close, g.Volume)))
+    End Sub
+
+    <Fact>
+    Public Sub TheTradesOfOneWeekMakeOneWeeklyBar()
+        Dim days As New Alvero.Telnedor.Client.Object.TradeDataList
+        ' Tuesday's trades are filed before Monday's.
+        For Each day As Object() In {New Object() {15, 104.0, 101.0}, New Object() {14, 100.0, 103.0}}
+            Dim data As New Alvero.Telnedor.Client.Object.TradeData
+            data.Date = New Date(2026, 12, CInt(day(0)))
+            data.Trades = New Alvero.Telnedor.Client.Object.TradeList
+            For Each price As Double In {CDbl(day(1)), CDbl(day(2))}
+                Dim trade As New Alvero.Telnedor.Client.Object.Tradex
+                trade.TradeData = data
+                trade.Time = data.Date.AddHours(10 + data.Trades.Count)
+                trade.Price = price
+                trade.Volume = 2
+                data.Trades.Add(trade)
+            Next
+            days.Add(data)
+        Next
+
+        Dim bars As Alvero.Telnedor.Client.Object.BarList = days.BuildBars(-100, New Date(2026, 12, 14, 9, 0, 0), New Date(2026, 12, 14, 17, 0, 0))
+
+        Dim week = bars.Cast(Of Alvero.Telnedor.Client.Object.Bar)().Single()
+        Assert.Equal({100.0, 104.0, 100.0, 101.0}, {week.Open, week.High, week.Low, week.Close})
+        Assert.Equal(8, week.Volume)
+    End Sub
+
+End Class
+
+Public Class TradingDayTests
+
+    <Fact>
+    Public Sub GoodFridayAndFamilyDayAreNoTradingDays()
+        ' Easter Sunday 2027 falls on 28 March, so the Thursday before it is followed by Tuesday 30 March.
+        Assert.Equal(New Date(2027, 3, 30), New TradingDay().GetNextTradingDay(New Date(2027, 3, 25)))
+        Assert.Equal(New Date(2027, 4, 1), New TradingDay().GetNextTradingDay(New Date(2027, 3, 31)))
+    End Sub
+
 End Class
