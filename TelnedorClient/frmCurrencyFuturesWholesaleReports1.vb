@@ -132,7 +132,7 @@ Public Class frmCurrencyFuturesWholesaleReports1
 
             'set columns read only
             For Each col As DevExpress.XtraGrid.Columns.GridColumn In GridView1.Columns
-                col.Options = col.Options Or CType(4, DevExpress.XtraGrid.Columns.ColumnOptions)
+                col.Options = col.Options Or DevExpress.XtraGrid.Columns.ColumnOptions.CanGrouped
             Next
 
         Catch ex As Exception
@@ -154,12 +154,12 @@ Public Class frmCurrencyFuturesWholesaleReports1
             ' leaves that colour unset.
             If pColor <> Nothing Then
                 GridControl1.Styles(pName).ForeColor = pColor
-                GridControl1.Styles(pName).Options = CType(32, DevExpress.Utils.StyleOptions)
+                GridControl1.Styles(pName).Options = DevExpress.Utils.StyleOptions.UseForeColor
             End If
 
             If pBackColor <> Nothing Then
                 GridControl1.Styles(pName).BackColor = pBackColor
-                GridControl1.Styles(pName).Options = GridControl1.Styles(pName).Options Or CType(2, DevExpress.Utils.StyleOptions)
+                GridControl1.Styles(pName).Options = GridControl1.Styles(pName).Options Or DevExpress.Utils.StyleOptions.UseBackColor
             End If
 
             GridView1.ViewStyles.Add(pName + "View", "Custom" + m_iStyleCount.ToString)
@@ -278,9 +278,9 @@ Public Class frmCurrencyFuturesWholesaleReports1
     Private Sub HideGroupPanel(ByVal hide As Boolean)
         If (hide) Then
             ' Only this one flag is cleared or set; all other view options keep their values.
-            GridView1.ViewOptions = GridView1.ViewOptions And Not CType(64, DevExpress.XtraGrid.Views.Grid.ViewOptionsFlags)
+            GridView1.ViewOptions = GridView1.ViewOptions And Not DevExpress.XtraGrid.Views.Grid.ViewOptionsFlags.ShowGroupPanel
         Else
-            GridView1.ViewOptions = GridView1.ViewOptions Or CType(64, DevExpress.XtraGrid.Views.Grid.ViewOptionsFlags)
+            GridView1.ViewOptions = GridView1.ViewOptions Or DevExpress.XtraGrid.Views.Grid.ViewOptionsFlags.ShowGroupPanel
         End If
         ' The choice is saved on every change, so LoadLayoutAndSettings can restore it.
         SaveSetting("HideGroupPanel", hide)

@@ -107,7 +107,7 @@ Public Class frmCurrencyFuturesWholesaleReports2
             GridControl1.DefaultView.PopulateColumns()
 
             For Each c As GridColumn In GridView1.Columns
-                c.Options = c.Options Or CType(4, ColumnOptions)
+                c.Options = c.Options Or ColumnOptions.CanGrouped
             Next
         Catch ex As Exception
             RaiseEvent SiloAuctionOrdersFormError(ex.ToString)

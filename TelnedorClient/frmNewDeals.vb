@@ -281,15 +281,15 @@ Public Class frmNewDeals
             Me.GridControl1.DefaultView.PopulateColumns()
 
             For Each gc As GridColumn In CType(GridView1, ColumnView).Columns
-                gc.Options = gc.Options Or CType(4, DevExpress.XtraGrid.Columns.ColumnOptions)
-                gc.Options = gc.Options Or CType(2, DevExpress.XtraGrid.Columns.ColumnOptions)
-                gc.Options = gc.Options Or CType(1, DevExpress.XtraGrid.Columns.ColumnOptions)
+                gc.Options = gc.Options Or DevExpress.XtraGrid.Columns.ColumnOptions.CanGrouped
+                gc.Options = gc.Options Or DevExpress.XtraGrid.Columns.ColumnOptions.CanMoved
+                gc.Options = gc.Options Or DevExpress.XtraGrid.Columns.ColumnOptions.CanFocused
                 If gc.Name = "Time" Then
-                    gc.FormatType = CType(2, FormatTypeEnum)
+                    gc.FormatType = FormatTypeEnum.DateTime
                     gc.FormatString = "HH:mm:ss"
                 End If
                 If gc.Name = "Date" Then
-                    gc.FormatType = CType(2, FormatTypeEnum)
+                    gc.FormatType = FormatTypeEnum.DateTime
                     gc.FormatString = "yyyy-MM-dd"
                 End If
             Next
@@ -694,9 +694,9 @@ Public Class frmNewDeals
     ''' </summary>
     Private Sub HideGroupPanel(ByVal hide As Boolean)
         If hide Then
-            MyBase.GridView1.ViewOptions = MyBase.GridView1.ViewOptions And (Not CType(64, ViewOptionsFlags))
+            MyBase.GridView1.ViewOptions = MyBase.GridView1.ViewOptions And (Not ViewOptionsFlags.ShowGroupPanel)
         Else
-            MyBase.GridView1.ViewOptions = MyBase.GridView1.ViewOptions Or CType(64, ViewOptionsFlags)
+            MyBase.GridView1.ViewOptions = MyBase.GridView1.ViewOptions Or ViewOptionsFlags.ShowGroupPanel
         End If
 
         MyBase.SaveSetting("HideGroupPanel", hide)

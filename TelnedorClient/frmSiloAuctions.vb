@@ -127,7 +127,7 @@ Public Class frmSiloAuctions
             ' OR keeps each column's existing options and adds this one. It must come after
             ' PopulateColumns, which creates the columns.
             For Each c As GridColumn In GridView1.Columns
-                c.Options = c.Options Or CType(4, DevExpress.XtraGrid.Columns.ColumnOptions)
+                c.Options = c.Options Or DevExpress.XtraGrid.Columns.ColumnOptions.CanGrouped
             Next
 
         Catch ex As Exception
@@ -150,7 +150,7 @@ Public Class frmSiloAuctions
             m = m + 1
             Me.GridControl1.Styles.Add(pName, "Custom" & m.ToString)
             Me.GridControl1.Styles(pName).ForeColor = pColor
-            Me.GridControl1.Styles(pName).Options = CType(32, DevExpress.Utils.StyleOptions)
+            Me.GridControl1.Styles(pName).Options = DevExpress.Utils.StyleOptions.UseForeColor
             Me.GridView1.ViewStyles.Add(pName & "View", "Custom" & m.ToString)
             Me.GridView1.ViewStyles(pName & "View") = pName
             Dim cnd As New DevExpress.XtraGrid.StyleFormatCondition(pCondition, Nothing, pName, 0, 0, Me.GridView1.Columns(pColumn))
@@ -249,9 +249,9 @@ Public Class frmSiloAuctions
     ''' </summary>
     Private Sub HideGroupPanel(ByVal hide As Boolean)
         If hide Then
-            Me.GridView1.ViewOptions = (Me.GridView1.ViewOptions And Not CType(64, DevExpress.XtraGrid.Views.Grid.ViewOptionsFlags))
+            Me.GridView1.ViewOptions = (Me.GridView1.ViewOptions And Not DevExpress.XtraGrid.Views.Grid.ViewOptionsFlags.ShowGroupPanel)
         Else
-            Me.GridView1.ViewOptions = (Me.GridView1.ViewOptions Or CType(64, DevExpress.XtraGrid.Views.Grid.ViewOptionsFlags))
+            Me.GridView1.ViewOptions = (Me.GridView1.ViewOptions Or DevExpress.XtraGrid.Views.Grid.ViewOptionsFlags.ShowGroupPanel)
         End If
         MyBase.SaveSetting("HideGroupPanel", hide)
     End Sub
