@@ -8,7 +8,7 @@ Public Class frmLimitOrders
     Event CloseForm()
     Event OrderFormError(ByVal pError As String)
     Event SuspendLimitOrder(ByVal pRefCode As String)
-    Private mSortColumn As String
+    Private mSortOrder As String
 
 
     Public Sub New()
@@ -142,15 +142,15 @@ Public Class frmLimitOrders
 
         ' Every click flips the direction, even when a different column is clicked. With no saved
         ' direction, sorting starts ascending.
-        If Me.mSortColumn = "" Then
-            Me.mSortColumn = "ASC"
+        If Me.mSortOrder = "" Then
+            Me.mSortOrder = "ASC"
 
-        ElseIf Me.mSortColumn = "DESC" Then
-            Me.mSortColumn = "ASC"
-        ElseIf Me.mSortColumn = "ASC" Then
-            Me.mSortColumn = "DESC"
+        ElseIf Me.mSortOrder = "DESC" Then
+            Me.mSortOrder = "ASC"
+        ElseIf Me.mSortOrder = "ASC" Then
+            Me.mSortOrder = "DESC"
         End If
-        Me.SaveSetting("SortOrder", mSortColumn)
+        Me.SaveSetting("SortOrder", mSortOrder)
 
         Me.SaveSetting("SortColumn", e.Column)
 
@@ -215,7 +215,7 @@ Public Class frmLimitOrders
             Me.SaveSetting("SortColumn", 4)
         End If
 
-        Me.mSortColumn = CType(Me.GetSetting("SortOrder"), String)
+        Me.mSortOrder = CType(Me.GetSetting("SortOrder"), String)
         Me.lv.ListViewItemSorter = New ListViewSort(CType(Me.GetSetting("SortOrder"), String), CType(Me.GetSetting("SortColumn"), Integer))
 
         Me.lv.Sort()
