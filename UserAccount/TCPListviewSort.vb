@@ -27,8 +27,8 @@ Public Class TCPListViewSort
 
             ElseIf SortColumn = 1 Then
                 ' The cell text is parsed as a date using the current culture.
-                value1 = ToDateKey(lViewItem1)
-                value2 = ToDateKey(lViewItem2)
+                value1 = ToKey(lViewItem1, True)
+                value2 = ToKey(lViewItem2, True)
 
             ElseIf SortColumn = 2 Then
                 value1 = lViewItem1.SubItems(SortColumn).Text
@@ -37,8 +37,8 @@ Public Class TCPListViewSort
             Else
                 ' Every column after the third is parsed as Double, so an empty cell counts as
                 ' unreadable.
-                value1 = ToDoubleKey(lViewItem1)
-                value2 = ToDoubleKey(lViewItem2)
+                value1 = ToKey(lViewItem1, False)
+                value2 = ToKey(lViewItem2, False)
             End If
 
             ' Any order other than "asc", in any letter case, sorts descending. A Nothing order
@@ -59,16 +59,9 @@ Public Class TCPListViewSort
     End Function
 
     ' Unreadable or missing dates and numbers give Nothing, which sorts before any readable value.
-    Private Function ToDateKey(ByVal pItem As ListViewItem) As IComparable
+    Private Function ToKey(ByVal pItem As ListViewItem, ByVal pIsDate As Boolean) As IComparable
         Try
-            Return CType(CType(pItem.SubItems(SortColumn).Text, Date), IComparable)
-        Catch ex As Exception
-            Return Nothing
-        End Try
-    End Function
-
-    Private Function ToDoubleKey(ByVal pItem As ListViewItem) As IComparable
-        Try
+            If pIsDate Then Return CType(CType(pItem.SubItems(SortColumn).Text, Date), IComparable)
             Return CType(CType(pItem.SubItems(SortColumn).Text, Double), IComparable)
         Catch ex As Exception
             Return Nothing
