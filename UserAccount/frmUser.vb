@@ -241,6 +241,7 @@ Public Class frmUser
             AddHandler frm.CloseForm, AddressOf CloseAccountForm
             frm.Owner = Me
             frm.ShowDialog()
+            frm.Dispose()
         End If
     End Sub
     Private Sub AddEditCFDAccountDone(ByVal pAccount As Alvero.YieldX.Data.Account, ByVal pAdd As Boolean)

@@ -87,6 +87,7 @@ Public Class frmUsers
         AddHandler frm.AddEditUserDone, AddressOf AddEditUserDone
         frm.Owner = Me
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub AddEditUserDone(ByVal pUser As User, ByVal cfdaccounts As Dictionary(Of String, Alvero.YieldX.Data.Account), ByVal pAdd As Boolean)
