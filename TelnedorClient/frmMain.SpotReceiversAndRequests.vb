@@ -81,7 +81,10 @@ Partial Public Class frmMain
                 If (spotDeals.ContainsKey(deal.SequenceNumber)) Then
                     spotDeals.Remove(deal.SequenceNumber)
                 End If
+                ' SetData only adds and updates rows, so the window is emptied and filled again
+                ' from the deals that remain.
                 If (Not m_SpotDeals Is Nothing) Then
+                    m_SpotDeals.DeleteAllPositions()
                     m_SpotDeals.SetData(Me.spotDeals)
                 End If
             End If
