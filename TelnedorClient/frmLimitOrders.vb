@@ -216,7 +216,7 @@ Public Class frmLimitOrders
         End If
 
         Me.mSortOrder = CType(Me.GetSetting("SortOrder"), String)
-        Me.lv.ListViewItemSorter = New ListViewSort(CType(Me.GetSetting("SortOrder"), String), CType(Me.GetSetting("SortColumn"), Integer))
+        Me.lv.ListViewItemSorter = New ListViewSort(Me.mSortOrder, CType(Me.GetSetting("SortColumn"), Integer))
 
         Me.lv.Sort()
     End Sub

@@ -196,7 +196,7 @@ Partial Public Class frmMTM
 		End If
 		mMTMSortOrder = CType(GetSetting("SortOrder"), String)
 
-		lv.ListViewItemSorter = New MTMListViewSort(CType(GetSetting("SortOrder"), String), CType(GetSetting("SortColumn"), Integer))
+		lv.ListViewItemSorter = New MTMListViewSort(mMTMSortOrder, CType(GetSetting("SortColumn"), Integer))
 		lv.Sort()
 
 	End Sub
