@@ -163,7 +163,7 @@ Public Class frmNewDeals
             RaiseEvent DealFormError(ex.ToString)
         End Try
         ' update the deals count
-        pnlCount.Text = "Total # of deals : " & CalcTotalDeals().ToString()
+        ShowDealCount()
         Me.ResumeLayout(True)
     End Sub
 
@@ -201,7 +201,7 @@ Public Class frmNewDeals
                 RaiseEvent DealFormError(ex.ToString)
             End Try
         Next
-        pnlCount.Text = "Total # of deals : " & CalcTotalDeals().ToString()
+        ShowDealCount()
         data.EndInit()
         Me.ResumeLayout(True)
     End Sub
@@ -220,6 +220,10 @@ Public Class frmNewDeals
     ''' Sums Qty over every row in the table rather than counting rows, and ignores any grid
     ''' filter. Rows with Qty 5 and 3 show 8.
     ''' </summary>
+    Private Sub ShowDealCount()
+        pnlCount.Text = "Total # of deals : " & CalcTotalDeals().ToString()
+    End Sub
+
     Private Function CalcTotalDeals() As Integer
         Dim total As Integer = data.Rows.Count
         Dim unmatchedSize As Integer = 0
@@ -266,7 +270,7 @@ Public Class frmNewDeals
 
     Public Sub ClearData()
         data.Rows.Clear()
-        pnlCount.Text = "Total # of deals : " & CalcTotalDeals().ToString()
+        ShowDealCount()
     End Sub
 
 #End Region
@@ -333,7 +337,7 @@ Public Class frmNewDeals
 
                 data.EndInit()
                 Me.ResumeLayout(True)
-                pnlCount.Text = "Total # of deals : " & CalcTotalDeals().ToString()
+                ShowDealCount()
 
             Catch ex As Exception
                 RaiseEvent DealFormError(ex.ToString)
@@ -343,7 +347,7 @@ Public Class frmNewDeals
 
     Public Sub DeleteAllDeals()
         data.Rows.Clear()
-        pnlCount.Text = "Total # of deals : " & CalcTotalDeals().ToString()
+        ShowDealCount()
     End Sub
 
 #End Region
