@@ -32,7 +32,7 @@ Public Class TestDialogs
                 Try
                     Answer()
                 Catch ex As InvalidOperationException
-                    ' The open forms changed while they were read; read them again.
+                    ' The open forms changed while they were read, or a dialog shown has no window yet; read them again.
                 End Try
             End While
         End Sub
@@ -43,15 +43,28 @@ Public Class TestDialogs
                 SyncLock _answers
                     Dim i As Integer = _answers.FindIndex(Function(a) a.Key Is Nothing OrElse a.Key = f.Text)
                     If Not _seen.Contains(f) AndAlso f.Visible AndAlso f.Modal AndAlso i >= 0 Then
+                        ' A form is visible before its window is made; until then BeginInvoke throws and the dialog waits for the next pass.
+                        Dim answer As KeyValuePair(Of String, Action(Of Form)) = _answers(i)
+                        f.BeginInvoke(New MethodInvoker(Sub() Give(f, answer)))
                         _seen.Add(f)
-                        Titles.Add(f.Text)
-                        Dim answer As Action(Of Form) = _answers(i).Value
                         _answers.RemoveAt(i)
-                        f.BeginInvoke(New MethodInvoker(Sub() answer(f)))
                         Return
                     End If
                 End SyncLock
             Next
+        End Sub
+
+        ''' <summary>A box that opened over this one before the answer came leaves it disabled, and a disabled form ignores a close; it is answered once it is on top again.</summary>
+        Private Sub Give(ByVal f As Form, ByVal answer As KeyValuePair(Of String, Action(Of Form)))
+            If f.Enabled Then
+                Titles.Add(f.Text)
+                answer.Value.Invoke(f)
+            Else
+                SyncLock _answers
+                    _seen.Remove(f)
+                    _answers.Insert(0, answer)
+                End SyncLock
+            End If
         End Sub
     End Class
 
