@@ -269,6 +269,9 @@ Public Class Session
                 End If
                 Send(Fast(BufferFactory.GetBuffer(market.Members)))
                 Send(Fast(BufferFactory.GetBuffer(market.Contracts)))
+                ' The depths and marks are read by the members' and contracts' keys. A program that has just started may hold the frames
+                ' back a while and then read them in any order, so these wait until the keys are read.
+                Threading.Thread.Sleep(1000)
                 Send(Fast(BufferFactory.GetBuffer(market.GetDepths())))
                 Send(Fast(BufferFactory.GetBuffer(market.GetMarkToMarkets())))
                 For Each o As Order In market.Book.Where(Function(x) market.Sees(name, x.Principle))
