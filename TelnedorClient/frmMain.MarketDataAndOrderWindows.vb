@@ -270,11 +270,22 @@ Partial Public Class frmMain
         general.Text = "Login for " + GetSetting("UserName") + " denied.."
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
+    ''' <summary>
+    ''' A copy of toolbar image pIndex becomes the panel's icon, and the handle made for it is destroyed.
+    ''' </summary>
+    Private Sub SetPanelIcon(ByVal pPanel As StatusBarPanel, ByVal pIndex As Integer)
+        Dim hIcon As IntPtr = CType(imlToolbar.Images(pIndex), Bitmap).GetHicon
+        Using lIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+            pPanel.Icon = CType(lIcon.Clone, System.Drawing.Icon)
+        End Using
+        DestroyIcon(hIcon)
+    End Sub
+
     ''' <summary>
     ''' Image 0 is the connected icon and image 1 the disconnected icon in imlToolbar.
     ''' </summary>
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub SetTCPConnectedState(ByVal connected As Boolean)
 
         Try
@@ -306,11 +317,7 @@ Partial Public Class frmMain
 
                 m_Connected = False
             End If
-            Dim hTcpIcon As IntPtr = CType(imlToolbar.Images(index), Bitmap).GetHicon
-            Using lTcpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hTcpIcon)
-                TCP_connection.Icon = CType(lTcpIcon.Clone, System.Drawing.Icon)
-            End Using
-            DestroyIcon(hTcpIcon)
+            SetPanelIcon(TCP_connection, index)
         Catch ex As Exception
             m_ErrorList.Add("SetTCPConnectedState : " & ex.ToString)
         End Try
@@ -346,11 +353,7 @@ Partial Public Class frmMain
                 index = 1
                 net_connection.Text = "Not connected to Internet"
             End If
-            Dim hNetIcon As IntPtr = CType(imlToolbar.Images(index), Bitmap).GetHicon
-            Using lNetIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hNetIcon)
-                net_connection.Icon = CType(lNetIcon.Clone, System.Drawing.Icon)
-            End Using
-            DestroyIcon(hNetIcon)
+            SetPanelIcon(net_connection, index)
         Catch ex As Exception
             m_ErrorList.Add("SetInternetConnectedState : " & ex.ToString)
         End Try
