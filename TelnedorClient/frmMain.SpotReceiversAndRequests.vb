@@ -81,14 +81,14 @@ Partial Public Class frmMain
                 If (spotDeals.ContainsKey(deal.SequenceNumber)) Then
                     spotDeals.Remove(deal.SequenceNumber)
                 End If
-                ' SetData only adds and updates rows, so the window is emptied and filled again
-                ' from the deals that remain.
-                If (Not m_SpotDeals Is Nothing) Then
-                    m_SpotDeals.DeleteAllPositions()
-                    m_SpotDeals.SetData(Me.spotDeals)
-                End If
             End If
         Next
+        ' SetData only adds and updates rows, so after a removal the window is emptied and filled
+        ' again from the deals that remain.
+        If (list.Action = FileActions.Remove And Not m_SpotDeals Is Nothing) Then
+            m_SpotDeals.DeleteAllPositions()
+            m_SpotDeals.SetData(Me.spotDeals)
+        End If
     End Sub
 
     Private Sub SpotFileMessageReceived(ByVal msg As Alvero.Safex.API.SpotFileMessage)
