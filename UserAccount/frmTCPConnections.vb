@@ -116,7 +116,6 @@ Public Class frmTCPConnections
         lv.EndUpdate()
     End Sub
 
-    Private connid As Integer
     Private Sub mnuDisconnectUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDisconnectUser.Click
         If lv.SelectedItems.Count = 0 Then Exit Sub
         RaiseEvent DisconnectUser(m_IsUser, CInt(lv.SelectedItems(0).Tag))
@@ -130,14 +129,6 @@ Public Class frmTCPConnections
         If e.Button = System.Windows.Forms.MouseButtons.Right Then lv.ContextMenu = ContextMenu1
     End Sub
 
-    Private Sub lv_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lv.SelectedIndexChanged
-        If lv.SelectedItems.Count > 0 Then
-            ' connid keeps the last selected id when the selection is cleared; the disconnect
-            ' menu reads the current selection instead.
-            connid = CInt(lv.SelectedItems(0).Tag)
-        End If
-
-    End Sub
 #End Region
 
 End Class
