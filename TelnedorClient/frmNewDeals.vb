@@ -216,14 +216,14 @@ Public Class frmNewDeals
         Return arr(1)
     End Function
 
-    ''' <summary>
-    ''' Sums Qty over every row in the table rather than counting rows, and ignores any grid
-    ''' filter. Rows with Qty 5 and 3 show 8.
-    ''' </summary>
     Private Sub ShowDealCount()
         pnlCount.Text = "Total # of deals : " & CalcTotalDeals().ToString()
     End Sub
 
+    ''' <summary>
+    ''' Sums Qty over every row in the table rather than counting rows, and ignores any grid
+    ''' filter. Rows with Qty 5 and 3 show 8.
+    ''' </summary>
     Private Function CalcTotalDeals() As Integer
         Dim total As Integer = data.Rows.Count
         Dim unmatchedSize As Integer = 0
