@@ -242,12 +242,12 @@ Partial Public Class frmMain
         Dim dr As DialogResult = Me.OpenFileDialog1.ShowDialog(Me)
         If dr = DialogResult.OK Then
             Try
-                DeleteAllSettings()
                 Dim sPath As String = OpenFileDialog1.FileName
-                Dim binaryFormat As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                Dim binaryFormat As New Runtime.Serialization.Formatters.Binary.BinaryFormatter With {.Binder = New TemplateBinder}
                 Dim mystream As New FileStream(sPath, FileMode.Open)
                 Dim ht As Hashtable = CType(binaryFormat.Deserialize(mystream), Hashtable)
                 mystream.Close()
+                DeleteAllSettings()
                 Dim iso As New Ralmedex.Bases.IsolatedSettings
                 iso.SaveTemplateFiles(ht)
                 LoadSettings()
@@ -257,6 +257,18 @@ Partial Public Class frmMain
             End Try
         End If
     End Sub
+
+    ''' <summary>
+    ''' A template is a Hashtable of settings file names and their bytes; a file holding any other
+    ''' type is refused before it is read.
+    ''' </summary>
+    Private Class TemplateBinder
+        Inherits Runtime.Serialization.SerializationBinder
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            If typeName = GetType(Hashtable).FullName Then Return GetType(Hashtable)
+            Throw New Runtime.Serialization.SerializationException(typeName & " is not part of a template")
+        End Function
+    End Class
 
 #Region "Fast serialization code"
 

@@ -65,6 +65,15 @@ Public Class SettingsJobTests
             answers.Add(Nothing, Sub(f) ChooseFile(f, file))
             StandInServer.Menu(main, "mnuLoadTemplate").PerformClick()
             Assert.Equal({"Futures", "Positions"}, main.MdiChildren.Select(Function(f) f.Text).OrderBy(Function(t) t))
+            ' A file that is no template is refused, and the settings that were there stay.
+            Dim kept As Integer = New Ralmedex.Bases.IsolatedSettings().LoadCurrentFiles().Count
+            IO.File.WriteAllText(file, "not a template")
+            ' The open dialog shows the form that it showed before, which the first answers have seen.
+            answers = New TestDialogs.DialogAnswers()
+            answers.Add(Nothing, Sub(f) ChooseFile(f, file))
+            answers.Add("Template file error", Sub(f) f.Close())
+            StandInServer.Menu(main, "mnuLoadTemplate").PerformClick()
+            Assert.Equal(kept, New Ralmedex.Bases.IsolatedSettings().LoadCurrentFiles().Count)
             Forget(main)
         End Using
     End Sub
