@@ -46,9 +46,9 @@ Public Class MarginCalculator
                 Dim tmp() As String = _ContractName.Split(" ")
                 Me.UnderlyingName = tmp(0) & " " & tmp(1)
                 Me.Group = tmp(1)
-                ' An option is recognised by a length over 10 and a " P" or " C" after the
-                ' first character. The setter never sets IsOption back to False.
-                If _ContractName.Length > 10 AndAlso (_ContractName.IndexOf(" P") > 0 Or _ContractName.IndexOf(" C") > 0) Then
+                ' An option is recognised by a length over 10 and a last word of P or C. The
+                ' setter never sets IsOption back to False.
+                If _ContractName.Length > 10 AndAlso (_ContractName.EndsWith(" P") Or _ContractName.EndsWith(" C")) Then
                     Me.IsOption = True
                     Me.PutCall = tmp(tmp.Length - 1)
                     ' The strike is the second-to-last token, parsed by CDbl with the current
@@ -191,8 +191,8 @@ Public Class MarginCalculator
                         End If
                     Next
                     If ctm.IMR < objGroup2.MinIMR Then objGroup2.MinIMR = ctm.IMR
-                    ' Falls back to this contract's IMR while MinIMR is still zero; only the
-                    ' first contract of a group sets MinIMR.
+                    ' Falls back to this contract's IMR while MinIMR is still zero; each later
+                    ' contract of the group lowers it to its own IMR when that is less.
                     If objGroup2.MinIMR = 0 Then objGroup2.MinIMR = ctm.IMR
                     objGroup2.CDM = ctm.CDM
                     objGroup2.SSMR = ctm.SSMR
@@ -210,6 +210,7 @@ Public Class MarginCalculator
                         End If
                     Next
                     objGroup.CDM = objGroup.CDM + ctm.CDM
+                    If ctm.IMR < objGroup.MinIMR Then objGroup.MinIMR = ctm.IMR
                 End If
             Next
 

@@ -10,6 +10,10 @@ Public Class MarginTests
         calc.AddItem("MAR26 ALSI", 0, 0, 10, 2, 100, 400, Settlement, 60, 50, 30)
         ' A long of 2 loses 2 x 400 in the full down move.
         Assert.Equal(800, calc.Calculate(Date.Today, True))
+        ' A future with a word that starts with C in its name is not taken for an option.
+        Dim copper As New MarginCalculator
+        copper.AddItem("MAR26 COPPER", 0, 0, 10, 2, 100, 400, Settlement, 60, 50, 30)
+        Assert.Equal(800, copper.Calculate(Date.Today, True))
     End Sub
 
     <Fact>
@@ -20,6 +24,20 @@ Public Class MarginTests
         ' Worst move: -800 on the long two, +400 on the short one = 400. Spread charges:
         ' delta 2 x CSMR 50 + delta 1 x CSMR 50 = 150. Total 550.
         Assert.Equal(550, calc.Calculate(Date.Today, True))
+    End Sub
+
+    <Fact>
+    Public Sub AGroupsSpreadChargeIsReadOverTheLowestInitialMarginOfItsContracts()
+        Dim margin = Function(marchImr As Double, marchPos As Integer, juneImr As Double, junePos As Integer)
+                         Dim calc As New MarginCalculator
+                         calc.AddItem("MAR26 ALSI", 0, 0, 10, marchPos, 100, marchImr, Settlement, 60, 50, 30)
+                         calc.AddItem("JUN26 ALSI", 0, 0, 10, junePos, 100, juneImr, Settlement, 60, 50, 30)
+                         calc.AddItem("MAR26 DTOP", 0, 0, 10, -1, 100, 300, Settlement, 60, 50, 30)
+                         Return calc.Calculate(Date.Today, True)
+                     End Function
+        ' The two ALSI months swap their IMR and position, so the margin may not depend on which
+        ' month the group meets first.
+        Assert.Equal(margin(400, 2, 200, -1), margin(200, -1, 400, 2))
     End Sub
 
     <Fact>
