@@ -956,8 +956,8 @@ namespace Alvero.Safex.API
         }
 
         /// <summary>
-        /// Lists the futures for this market that have not expired. Here the contract fee is taken
-        /// directly from the instrument's fee field.
+        /// Lists the futures for this market that have not expired. With no fee table to look the
+        /// instrument's fee code up in, the contract fee stays at its default.
         /// </summary>
         public static FutureInstruments GetFutures(InstrumentDates instrumentdates, Instruments instruments, MarketNumber market)
         {
@@ -975,7 +975,6 @@ namespace Alvero.Safex.API
                             {
                                 FutureInstrument fi = new FutureInstrument();
                                 fi.InstrumentType = instrument.InstrumentType;
-                                fi.ContractFee = instrument.FutureFee;
                                 fi.Description = instrument.Description;
                                 fi.ExpiryDate = instrumentdate.ExpiryDate;
                                 fi.FixedMargin = instrumentdate.FixMargin;

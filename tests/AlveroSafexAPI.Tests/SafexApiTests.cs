@@ -167,6 +167,16 @@ public class SymbolTests
         Assert.Equal(InstrumentType.CurrencyFuture, option.InstrumentType);
         Assert.Equal("JUN30 USDZ 18.5 C", option.Symbol);
     }
+
+    [Fact]
+    public void AFutureIsChargedTheFeeThatItsFeeCodeNamesAndNoneWithoutAFeeTable()
+    {
+        var instruments = new Instruments { { 4, new Instrument { InstrumentSequence = 4, Name = "ALSI", FutureFee = 7 } } };
+        var dates = new InstrumentDates { { 6, new InstrumentDate { InstrumentDateSequence = 6, InstrumentSequence = 4, ExpiryDate = new DateTime(2030, 3, 20) } } };
+        var fees = new FeeDatas { { 7, new FeeData { Fee = 12.5 } } };
+        Assert.Equal(12.5, Helper.GetFutures(dates, instruments, fees, MarketNumber.Financial).Single().ContractFee);
+        Assert.Equal(0, Helper.GetFutures(dates, instruments, MarketNumber.Financial).Single().ContractFee);
+    }
 }
 
 public class SpotFileTests
