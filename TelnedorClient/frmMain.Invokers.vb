@@ -59,6 +59,8 @@ Partial Public Class frmMain
     Delegate Sub DealActionInvoker(ByVal msg As Ralmedex.Telnedor.DealAction)
     Delegate Sub PositionActionInvoker(ByVal msg As Ralmedex.Telnedor.PositionAction)
     Delegate Sub OrderActionInvoker(ByVal msg As Ralmedex.Telnedor.OrderAction)
+    Delegate Sub SiloAuctionActionInvoker(ByVal msg As Alvero.YieldX.Data.SiloAuctionAction)
+    Delegate Sub SiloAuctionOrderActionInvoker(ByVal msg As Alvero.YieldX.Data.SiloAuctionOrderAction)
     Delegate Sub PacketReceivedInvoker(ByVal PacketSize As Integer)
     Delegate Sub PositionInvoker(ByVal poz As Ralmedex.Telnedor.Position)
     Delegate Sub SuspendStoplossOrderInvoker(ByVal refcode As String, ByVal safex As String)

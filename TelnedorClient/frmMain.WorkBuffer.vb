@@ -763,7 +763,7 @@ Partial Public Class frmMain
                 objBuffer = QuickCompression.Decompress(sw.ReadBytes(y))
                 message = New SiloAuctionAction
                 message.Decode(objBuffer)
-                SiloAuctionActionReceived(message)
+                Me.BeginInvoke(New SiloAuctionActionInvoker(AddressOf SiloAuctionActionReceived), New Object() {message})
 
             Case TelnedorMessage.SiloAuctionOrderActionTelnedorMessage
                 Dim objBuffer() As Byte
@@ -771,7 +771,7 @@ Partial Public Class frmMain
                 objBuffer = QuickCompression.Decompress(sw.ReadBytes(y))
                 message = New SiloAuctionOrderAction
                 message.Decode(objBuffer)
-                SiloAuctionOrderActionReceived(message)
+                Me.BeginInvoke(New SiloAuctionOrderActionInvoker(AddressOf SiloAuctionOrderActionReceived), New Object() {message})
 
             Case TelnedorMessage.SiloCertificateActiveOrdersListTelnedorMessageType
                 Dim objBuffer() As Byte
